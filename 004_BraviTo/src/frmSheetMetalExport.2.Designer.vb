@@ -1,0 +1,53 @@
+Partial Class frmSheetMetalExport
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents fdbFlatPatternExport As FolderBrowserDialog
+    Friend WithEvents StatusStrip1 As StatusStrip
+    Friend WithEvents TSFileStatusExport As ToolStripStatusLabel
+    Friend WithEvents TSProgressBar1 As ToolStripProgressBar
+    Friend WithEvents grpExportProperties As GroupBox
+    Friend WithEvents chkExceptFromExport As CheckBox
+    Friend WithEvents chkPolyLine As CheckBox
+    Friend WithEvents chkEnableFeatureLines As CheckBox
+    Friend WithEvents chkEnableBendLines As CheckBox
+    Friend WithEvents lblProgressExport As Label
+    Friend WithEvents rbnExportOptionsSTEP As RadioButton
+    Friend WithEvents rbnExportOptionsDWG As RadioButton
+    Friend WithEvents rbnExportOptionsDXF As RadioButton
+    Friend WithEvents grpFileLocations As GroupBox
+    Friend WithEvents txtFlatPatternSubFolder As TextBox
+    Friend WithEvents chkFlatPatternSubFolders As CheckBox
+    Friend WithEvents rbnFlatPatternLocation As RadioButton
+    Friend WithEvents rbnFlatPatternFolder As RadioButton
+    Friend WithEvents btnFlatPatternMap As Button
+    Friend WithEvents DataGridView1 As DataGridView
+    Friend WithEvents btnApply As Button
+    Friend WithEvents btnCancel As Button
+    Friend WithEvents btnExportFlatPattern As Button
+    Friend WithEvents ToolStripStatusLabel1 As ToolStripStatusLabel
+    Friend WithEvents btnOpenFlatPatternFolder As Button
+    Friend WithEvents rbnExportOptionsPDF As RadioButton
+    Friend WithEvents cmsSheetMetal As ContextMenuStrip
+    Friend WithEvents tsmiOpenPart As ToolStripMenuItem
+    Friend WithEvents tsmiOpenDrawing As ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As ToolStrip
+    Friend WithEvents tsImage1 As ToolStripLabel
+    Friend WithEvents tsCB0 As ToolStripComboBox
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents TSDropDownButton2 As ToolStripDropDownButton
+    Friend WithEvents tsmiAbout As ToolStripMenuItem
+    Friend WithEvents picPreview As PictureBox
+    Friend WithEvents TSDropDownButton1 As ToolStripDropDownButton
+    Friend WithEvents tsmAddToVault As ToolStripMenuItem
+    Friend WithEvents tsmSeparator4 As ToolStripSeparator
+    Friend WithEvents tsmiChangeLanguage As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents grbMergePDF As GroupBox
+    Friend WithEvents btnFrontSheetFolder As Button
+    Friend WithEvents CHKPDFDeleteMerge As CheckBox
+    Friend WithEvents txtFrontSheetFolder As TextBox
+    Friend WithEvents chkPDFMergeAll As CheckBox
+    Friend WithEvents chkPDFMergeFrontSheet As CheckBox
+    Friend WithEvents ofdFrontSheetFolder As OpenFileDialog
+End Class

@@ -1,0 +1,52 @@
+Partial Class frmSheetMetalExport
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConvertPartUnitsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmToggleUnitsToIN As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmToggleUnitsToMM As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSetDim As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmResetDisplayName As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cboFlatPatternMap As System.Windows.Forms.ComboBox
+    Friend WithEvents tsmiPartsLists As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmPartsListCSV As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmPartsListPDF As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCreateDrawings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsCustomLocations As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmsiAddToFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsiDeleteFromFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsiOpenFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiHelp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuColumn As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tt1 As System.Windows.Forms.ToolTip
+    Friend WithEvents tsmiQtyField As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents btnHelp As System.Windows.Forms.Button
+    Friend WithEvents mnuColumn2 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiCheckBendColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmiOverwriteFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCheckFeatColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiColumnsVisibility As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiFileNameColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiKfactorColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiDrawingColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiBendColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiFeatColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiPolyLineColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiRowsVisibility As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiWithoutFlat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiExcludedParts As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmSelectAllRows As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsmiSetFilter As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsmiReference As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiItemColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmiCheckPolyColumn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+End Class

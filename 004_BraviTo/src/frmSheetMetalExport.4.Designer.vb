@@ -1,0 +1,55 @@
+Partial Class frmSheetMetalExport
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmiPrintDrawing As ToolStripMenuItem
+    Friend WithEvents tsmiCreateDrawing As ToolStripMenuItem
+    Friend WithEvents cboChangeColumnVendor As ToolStripComboBox
+    Friend WithEvents tslVersion As ToolStripLabel
+    Friend WithEvents ToolStripSeparator11 As ToolStripSeparator
+    Friend WithEvents tsmiWhereUsed As ToolStripMenuItem
+    Friend WithEvents chkEnableTangentLines As CheckBox
+    Friend WithEvents tsSeparator3 As ToolStripSeparator
+    Friend WithEvents tsLabel2 As ToolStripLabel
+    Friend WithEvents tsmJobNumber As ToolStripTextBox
+    Friend WithEvents tsSeparator2 As ToolStripSeparator
+    Friend WithEvents tsLabel3 As ToolStripLabel
+    Friend WithEvents tsmUpdateQty As ToolStripTextBox
+    Friend WithEvents tsbUpdateQty As ToolStripButton
+    Friend WithEvents rbnExportOptions3DPDF As RadioButton
+    Friend WithEvents cmsFlatPatternCheck As ContextMenuStrip
+    Friend WithEvents tsmFlatPattern1 As ToolStripMenuItem
+    Friend WithEvents tsmiPartsListExcel As ToolStripMenuItem
+    Friend WithEvents pnlDatagridview As Panel
+    Friend WithEvents Panel1 As Panel
+    Friend WithEvents lblDescription As TextBox
+    Friend WithEvents tsmiInseparable As ToolStripMenuItem
+    Friend WithEvents tsmiColumnsVisibility2 As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents tsmiDrawingColumn2 As ToolStripMenuItem
+    Friend WithEvents tsmiRowsVisibility2 As ToolStripMenuItem
+    Friend WithEvents tsmiReference2 As ToolStripMenuItem
+    Friend WithEvents tsmiInseparable2 As ToolStripMenuItem
+    Friend WithEvents tsmiPhantom2 As ToolStripMenuItem
+    Friend WithEvents tsmiPhantom As ToolStripMenuItem
+    Friend WithEvents tsmiSaveLineSettings As ToolStripMenuItem
+    Friend WithEvents tsmiItemColumn2 As ToolStripMenuItem
+    Friend WithEvents tsmiDefaulSort2 As ToolStripMenuItem
+    Friend WithEvents tsmiDefaulSort As ToolStripMenuItem
+    Friend WithEvents rbnExportOptionsBatch As RadioButton
+    Friend WithEvents tsmBatchEditor As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents ChangeCornersToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents btnToggle As Button
+    Friend WithEvents rbnExportOptionsSTEPflat As RadioButton
+    Friend WithEvents rbnExportOptionsGEO As RadioButton
+    Friend WithEvents tsmiModal As ToolStripMenuItem
+    Friend WithEvents TabControlExport As TabControl
+    Friend WithEvents TabModel As TabPage
+    Friend WithEvents TabDrawing As TabPage
+    Friend WithEvents rbnExportDrawingDXF As RadioButton
+    Friend WithEvents rbnExportDrawingDWG As RadioButton
+    Friend WithEvents TabBatch As TabPage
+    Friend WithEvents chkInclMasterDrawing As CheckBox
+    Friend WithEvents tsmiPurchased2 As ToolStripMenuItem
+End Class
