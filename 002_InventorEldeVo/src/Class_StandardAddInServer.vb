@@ -41,8 +41,8 @@ Namespace InventorEldeVo
         Private EldeVoPlaceviewspanel As RibbonPanel
 
         'Paths of the tool libraries
-        Private BraviToExist As String = My.Application.Info.DirectoryPath & "\EldevoPublishTool.dll"
-        Private EldeVoActivationExist As String = My.Application.Info.DirectoryPath & "\EldevoConnect.dll"
+        Private BraviToExist As String = My.Application.Info.DirectoryPath & "\BraviTo.dll"
+        Private EldeVoActivationExist As String = My.Application.Info.DirectoryPath & "\MatPropActivation.dll"
         Private EldeVoBatchToolExist As String = My.Application.Info.DirectoryPath & "\Lib\PublishToolBatch.exe"
         Private AssemblyFolder As String = My.Application.Info.DirectoryPath & "\"
 
@@ -262,7 +262,7 @@ Namespace InventorEldeVo
 
         Private Sub m_EldeVoAbout_OnExecute(ByVal Context As NameValueMap) Handles m_EldeVoAboutButton.OnExecute
 
-            Dim v_class As String = "EldevoConnect.clsConnections"
+            Dim v_class As String = "MatPropActivation.clsConnections"
             Dim dll As Reflection.Assembly = Assembly.Load(System.IO.File.ReadAllBytes(EldeVoActivationExist))
             Dim oType As Type = dll.GetType(v_class)
             Dim v As Object = Activator.CreateInstance(oType, {strVersion, "Publish Tool", AssemblyFolder})
@@ -289,7 +289,7 @@ Namespace InventorEldeVo
 #Region "Load parameters"
 
         'Part and sheetmetal geometry handle
-        Private Sub m_ApplicationEvents_OnSaveDocument(ByVal DocumentObject As _Document, ByVal BeforeOrAfter As EventTimingEnum, ByVal Context As NameValueMap, ByRef HandlingCode As HandlingCodeEnum)
+        Private Sub m_ApplicationEvents_OnSaveDocument(ByVal DocumentObject As _Document, ByVal BeforeOrAfter As EventTimingEnum, ByVal Context As NameValueMap, ByRef HandlingCode As HandlingCodeEnum) Handles m_appEvents.OnSaveDocument
 
             ' Save events arrive both before and after the save. Work is done only before, so the
             ' changed parameters or scale are stored with the document.
@@ -310,7 +310,7 @@ Namespace InventorEldeVo
         End Sub
 
         Sub LoadLicense()
-            Dim v_class As String = "EldevoConnect.SecurityManager"
+            Dim v_class As String = "MatPropActivation.SecurityManager"
             Dim dll As Reflection.Assembly = Assembly.Load(System.IO.File.ReadAllBytes(EldeVoActivationExist))
             Dim oType As Object = dll.CreateInstance(v_class)
 
@@ -352,7 +352,7 @@ Namespace InventorEldeVo
         End Sub
 
         Sub LoadSheetMetalDrawingScale()
-            Activator.CreateInstance(Reflection.Assembly.LoadFrom(BraviToExist).GetType("BraviTo.DrawingScale")).DrawingScale()
+            Activator.CreateInstance(Reflection.Assembly.LoadFrom(BraviToExist).GetType("BraviTo.DrawingScale"))
         End Sub
 
 #End Region

@@ -91,7 +91,10 @@ Public Class SecurityManager
         result = result.Insert(4, "-")
         Return result = key
     End Function
-    Public Function CheckDate(ByVal expDate As Boolean) As Boolean
+    ''' <summary>Set by the add-in that loads this class by name before it asks CheckDate.</summary>
+    Public Property InventorVersion As String
+    Public Property App As String
+    Public Function CheckDate(Optional ByVal expDate As Boolean = False) As Boolean
         TrialStart = DateAndTime.Now.Subtract(New Date(1970, 1, 1)).Ticks / 10000000
         regVersion = Registry.CurrentUser.OpenSubKey("SOFTWARE\\MatProp\\2012", False)
         If regVersion IsNot Nothing Then
@@ -111,6 +114,7 @@ Public Class SecurityManager
             regVersion.SetValue("Version", CInt(varTestString))
             regVersion.SetValue("GUID", g)
             regVersion.Close()
+            TrialReg = varTestString
         End If
         If TrialStart < TrialReg + (Trialdays * 86400) Then
             expDate = True

@@ -48,7 +48,9 @@ Public Class frmActivation
             txtActivation.Text = lng("License expiration: No expiration") 'licensed
         Else
             If TheSecurityManager1.CheckDate(bCheckDate) Then
-                Dim oEerstKeerStart As Integer = CType((regVersion.GetValue("Version", 0)), Integer)
+                ' The key is read afresh: CheckDate above may just have made it, and closing its handle
+                ' there empties other open handles to it under Mono.
+                Dim oEerstKeerStart As Integer = CType((Registry.CurrentUser.OpenSubKey("SOFTWARE\\MatProp\\2012", False).GetValue("Version", 0)), Integer)
                 ' Values are seconds, 86400 per day, and a partial day rounds up. Example: start
                 ' 1000000, 30 trial days, GetTrialStart 1907200 gives (1000000 + 2592000 -
                 ' 1907200) / 86400 = 19.5, shown as 20.

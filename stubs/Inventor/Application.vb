@@ -16,6 +16,8 @@ Partial Public Class ApplicationAddInSite
     Public ReadOnly Property Application As Application
 End Class
 
+''' <summary>CreateObject("Inventor.Application") makes one, as COM would start Inventor.</summary>
+<Runtime.InteropServices.ProgId("Inventor.Application")>
 Partial Public Class Application
     Public Sub New()
         Documents = New Documents(Me)
