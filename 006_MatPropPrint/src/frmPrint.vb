@@ -9,16 +9,16 @@ Public Class frmPrint
     Dim oSketchedSymbol As SketchedSymbol
 
     ''' <summary>
-    ''' The constructor needs a running Inventor session to attach to.
+    ''' The caller hands over the running Inventor session with its licence text.
     ''' </summary>
-    Public Sub New(ByVal SheetMetalLic As String)
+    Public Sub New(ByVal invApp As Inventor.Application, ByVal SheetMetalLic As String)
 
         ' This call is required by the designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
         'Register current inventor session
-        _invApp = System.Runtime.InteropServices.Marshal.GetActiveObject("Inventor.Application")
+        _invApp = invApp
         Me.Icon = My.Resources.LogoPublishTool
         'Load installed printers and plotters onto drop down lists
         Dim strPrinter As String

@@ -20,6 +20,11 @@ Friend Module Dialogs
         Assert.True(seen, "no dialog was shown")
     End Sub
 
+    ''' <summary>The text of a message box (Mono's message box draws it, it is no control).</summary>
+    Friend Function MessageText(box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(box))
+    End Function
+
     Friend Function Field(Of T As Control)(f As Form, name As String) As T
         Return CType(f.Controls.Find(name, True).Single(), T)
     End Function
