@@ -20,7 +20,7 @@ Public Class HostForm
     Inherits Form
 
     Public ReadOnly InventorApp As New Inventor.Application()
-    Private ReadOnly _tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 130}
+    Private _tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 130}
     Private ReadOnly _status As New Label With {.Dock = DockStyle.Bottom, .Height = 40}
     Private ReadOnly _menu As New MenuStrip()
 
@@ -37,7 +37,6 @@ Public Class HostForm
         ribbon.DropDownItems.Add("Reset", Nothing, Sub() RunSafe(Sub() InventorApp.UserInterfaceManager.ResetRibbonInterface()))
         _menu.Items.Add(file)
         _menu.Items.Add(ribbon)
-        Controls.Add(_tabs)
         Controls.Add(_status)
         Controls.Add(_menu)
         MainMenuStrip = _menu
@@ -82,7 +81,10 @@ Public Class HostForm
 
     ''' <summary>Draws the tabs, panels and controls of the ribbon that fits the active document.</summary>
     Public Sub ShowRibbon()
-        _tabs.TabPages.Clear()
+        ' A new tab control each time (clearing one trips Mono); the chosen tab stays chosen.
+        Dim selected As String = If(_tabs.SelectedTab Is Nothing, "", _tabs.SelectedTab.Name)
+        Dim old As TabControl = _tabs
+        _tabs = New TabControl With {.Dock = DockStyle.Top, .Height = 130}
         Dim ribbon As Inventor.Ribbon = InventorApp.UserInterfaceManager.ActiveRibbon
         For Each tab As Inventor.RibbonTab In ribbon.RibbonTabs
             If Not tab.Visible Then Continue For
@@ -117,7 +119,13 @@ Public Class HostForm
             Next
             page.Controls.Add(flow)
             _tabs.TabPages.Add(page)
+            If page.Name = selected Then _tabs.SelectedTab = page
         Next
+        Controls.Add(_tabs)
+        _tabs.BringToFront()
+        _menu.SendToBack()
+        Controls.Remove(old)
+        old.Dispose()
         Dim doc As Inventor.Document = CType(InventorApp.ActiveDocument, Inventor.Document)
         _status.Text = If(doc Is Nothing, "No document open", doc.FullFileName) & "   (ribbon: " & ribbon.InternalName & ")"
     End Sub
@@ -133,13 +141,15 @@ Public Class HostForm
 
     ''' <summary>An error in an add-in is shown, as Inventor would, and the host goes on.</summary>
     Private Sub RunSafe(ByVal work As Action)
+        Dim problem As String = Nothing
         Try
             work()
         Catch ex As Exception
             Dim inner As Exception = If(TypeOf ex Is TargetInvocationException AndAlso ex.InnerException IsNot Nothing, ex.InnerException, ex)
-            _status.Text = inner.GetType().Name & ": " & inner.Message
+            problem = inner.GetType().Name & ": " & inner.Message
             Console.Error.WriteLine(inner.ToString())
         End Try
         If Visible Then ShowRibbon()
+        If problem IsNot Nothing Then _status.Text = problem
     End Sub
 End Class
