@@ -162,6 +162,7 @@ Partial Public MustInherit Class _Document
         Visible = True
         App.Documents.Active = CType(Me, Document)
         App.ApplicationEvents.RaiseActivate(Me, EventTimingEnum.kAfter)
+        App.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange(App.UserInterfaceManager.ActiveEnvironment)
     End Sub
 
     ''' <summary>Writes the XML to FullFileName, with OnSaveDocument before and after.</summary>

@@ -122,7 +122,7 @@ Partial Public Class DrawingPrintManager
         If Printer = "" Then Throw New InvalidOperationException("No printer is set.")
         Dim line As String = String.Join(";", {_doc.FullFileName, Printer, PaperSize.ToString(), Orientation.ToString(), PrintRange.ToString(),
                                                ScaleMode.ToString(), "Copies=" & NumberOfCopies, "AllColorsAsBlack=" & AllColorsAsBlack, ColorMode.ToString()})
-        IO.File.AppendAllText(_doc.FullFileName & ".print.txt", line & Environment.NewLine)
+        IO.File.AppendAllText(_doc.FullFileName & ".print.txt", line & System.Environment.NewLine)
     End Sub
 End Class
 

@@ -61,6 +61,9 @@ Partial Public Class UserInterfaceManager
         Ribbons.Add("Assembly", {"id_TabAssemble|Assemble", "id_TabWeld|Weld", "id_TabTools|Tools"})
         Ribbons.Add("Drawing", {"id_TabPlaceViews|Place Views", "id_TabAnnotate|Annotate", "id_TabTools|Tools"})
         Ribbons.Add("Presentation", {"id_TabPresentation|Presentation", "id_TabTools|Tools"})
+        Ribbons.Add("iFeatures", {"id_TabiFeatures|iFeatures"})
+        Ribbons.Add("UnknownDocument", {"id_GetStarted|Get Started"})
+        AddStockPanels()
     End Sub
 
     Public ReadOnly Property Ribbons As Ribbons
@@ -121,7 +124,7 @@ End Class
 Partial Public Class Ribbon
     Friend Sub New(ByVal name As String)
         InternalName = name
-        RibbonTabs = New RibbonTabs()
+        RibbonTabs = New RibbonTabs() With {.Owner = Me}
     End Sub
     Public ReadOnly Property InternalName As String
     Public ReadOnly Property RibbonTabs As RibbonTabs
@@ -138,7 +141,7 @@ Partial Public Class RibbonTabs
                         Optional ByVal TargetTabInternalName As String = "", Optional ByVal InsertBeforeTargetTab As Boolean = False,
                         Optional ByVal Contextual As Boolean = False) As RibbonTab
         If Find(InternalName) IsNot Nothing Then Throw New ArgumentException("A tab named " & InternalName & " exists already.")
-        Dim t As New RibbonTab(DisplayName, InternalName, ClientId)
+        Dim t As New RibbonTab(DisplayName, InternalName, ClientId) With {.Parent = Owner}
         Insert(t, TargetTabInternalName, InsertBeforeTargetTab)
         Return t
     End Function

@@ -45,6 +45,7 @@ Public Class HostForm
         AddHandler InventorApp.ApplicationEvents.OnActivateDocument, Sub(d, t, c, ByRef h) ShowRibbon()
         AddHandler InventorApp.ApplicationEvents.OnCloseDocument, Sub(d, n, t, c, ByRef h) ShowRibbon()
         LoadAddIns()
+        InventorApp.ApplicationEvents.RaiseReady()
         ShowRibbon()
     End Sub
 
