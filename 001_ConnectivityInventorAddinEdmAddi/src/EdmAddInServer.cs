@@ -19,7 +19,7 @@ namespace Connectivity.InventorAddin.EdmAddin
     /// Puts the data-management server commands on the ribbon and keeps their enabled state matched
     /// to the vault and content sign-in state and to which add-ins are registered as consumers.
     /// </summary>
-    internal class EdmAddInServer
+    public partial class EdmAddInServer : Inventor.ApplicationAddInServer
     {
         private Inventor.Application m_InventorApplication;
         private const string m_dmserverPopUpCmdBarInternalName = "DMServerPopUp";

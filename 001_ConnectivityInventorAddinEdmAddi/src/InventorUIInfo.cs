@@ -1,6 +1,5 @@
 using Connectivity.InventorAddin.EdmAddin.UI;
 using Inventor;
-using Microsoft.VisualBasic.Compatibility.VB6;
 using System;
 using System.Collections.Generic;
 using System.Collections.ObjectModel;
@@ -39,7 +38,7 @@ namespace Connectivity.InventorAddin.EdmAddin
             CommandControls fileBrowserControls = uiManager.FileBrowserControls as CommandControls;
 
             // A snapshot of AppMenuItems is taken, and null entries are skipped.
-            var itemsToAdd = new List<System.Tuple<ElementLocation, UIElement>>(UIInfo.AppMenuItems);
+            var itemsToAdd = new List<System.Tuple<ElementLocation, UIElement>>(AppMenuItems);
             foreach (var i in itemsToAdd)
             {
                 if (i == null)
@@ -482,7 +481,7 @@ namespace Connectivity.InventorAddin.EdmAddin
         {
             Inventor.CommandControls helpControls = _inventorApp.UserInterfaceManager.HelpControls;
 
-            foreach (var i in UIInfo.HelpMenuItems)
+            foreach (var i in HelpMenuItems)
             {
                 var elementLocation = i.Item1;
                 var element = i.Item2;
