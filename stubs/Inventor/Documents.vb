@@ -161,8 +161,8 @@ Partial Public MustInherit Class _Document
         App.ApplicationEvents.RaiseActivate(Me, EventTimingEnum.kBefore)
         Visible = True
         App.Documents.Active = CType(Me, Document)
-        App.ApplicationEvents.RaiseActivate(Me, EventTimingEnum.kAfter)
         App.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange(App.UserInterfaceManager.ActiveEnvironment)
+        App.ApplicationEvents.RaiseActivate(Me, EventTimingEnum.kAfter)
     End Sub
 
     ''' <summary>Writes the XML to FullFileName, with OnSaveDocument before and after.</summary>

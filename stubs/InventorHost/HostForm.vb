@@ -83,6 +83,9 @@ Public Class HostForm
 
     ''' <summary>Draws the tabs, panels and controls of the ribbon that fits the active document.</summary>
     Public Sub ShowRibbon()
+        ' The tab shown stays shown; focus leaves the pages first, or Mono's TabControl fails to clear them.
+        Dim shown As String = If(_tabs.SelectedTab Is Nothing, "", _tabs.SelectedTab.Name)
+        ActiveControl = _tabs
         _tabs.TabPages.Clear()
         Dim ribbon As Inventor.Ribbon = InventorApp.UserInterfaceManager.ActiveRibbon
         For Each tab As Inventor.RibbonTab In ribbon.RibbonTabs
@@ -118,6 +121,7 @@ Public Class HostForm
             Next
             page.Controls.Add(flow)
             _tabs.TabPages.Add(page)
+            If page.Name = shown Then _tabs.SelectedTab = page
         Next
         Dim doc As Inventor.Document = CType(InventorApp.ActiveDocument, Inventor.Document)
         _status.Text = If(doc Is Nothing, "No document open", doc.FullFileName) & "   (ribbon: " & ribbon.InternalName & ")"

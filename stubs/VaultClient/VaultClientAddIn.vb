@@ -28,9 +28,11 @@ Public Class VaultClientAddInServer
         ShowVaultTab()
     End Sub
 
+    ''' <summary>The plain Vault tab is shown on the active ribbon, the upgrade tab hidden.</summary>
     Private Sub ShowVaultTab()
-        Dim tab As Inventor.RibbonTab = _app.UserInterfaceManager.ActiveRibbon.RibbonTabs.Cast(Of Inventor.RibbonTab)().FirstOrDefault(Function(t) t.InternalName = "id_TabVault")
-        If tab IsNot Nothing Then tab.Visible = True
+        For Each tab As Inventor.RibbonTab In _app.UserInterfaceManager.ActiveRibbon.RibbonTabs
+            If tab.InternalName.StartsWith("id_TabVault") Then tab.Visible = (tab.InternalName = "id_TabVault")
+        Next
     End Sub
 
     ''' <summary>Saves the active document and checks it into the vault of the signed-in session.</summary>
