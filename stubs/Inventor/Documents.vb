@@ -161,6 +161,7 @@ Partial Public MustInherit Class _Document
         App.ApplicationEvents.RaiseActivate(Me, EventTimingEnum.kBefore)
         Visible = True
         App.Documents.Active = CType(Me, Document)
+        App.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange(App.UserInterfaceManager.ActiveEnvironment)
         App.ApplicationEvents.RaiseActivate(Me, EventTimingEnum.kAfter)
     End Sub
 
