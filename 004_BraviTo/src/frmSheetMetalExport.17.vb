@@ -141,7 +141,7 @@ Partial Public Class frmSheetMetalExport
     Public Function GetTopFaceOfFlat() As Inventor.Face
         oDoc = IV.ActiveDocument
         ' The cast throws unless the active document is a sheet metal part.
-        Dim oFlatDef As FlatPattern = CType(oDoc.ComponentDefinition, SheetMetalComponentDefinition).FlatPattern
+        Dim oFlatDef As FlatPattern = CType(CType(oDoc, PartDocument).ComponentDefinition, SheetMetalComponentDefinition).FlatPattern
 
         ' The variable is declared outside the loop so that the face found survives Exit For.
         Dim oFace As Face = Nothing

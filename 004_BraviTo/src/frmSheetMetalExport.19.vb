@@ -7,12 +7,6 @@ Imports iTextSharp.text.pdf
 Partial Public Class frmSheetMetalExport
     Inherits Form
 
-    ''' <summary>
-    ''' With PreserveSig False, a failed HRESULT is raised as an exception rather than returned.
-    ''' </summary>
-    <DllImport("oleaut32.dll", EntryPoint:="OleSavePictureFile", ExactSpelling:=True, SetLastError:=True, PreserveSig:=False)>
-    Public Shared Sub OleSavePictureFile(ByVal Picture As stdole.IPictureDisp, <MarshalAs(UnmanagedType.BStr)> ByVal filename As String)
-    End Sub
 
     Public Sub ExportPartsListPDF(ByVal ExportMark As Integer, ByVal oAblaufFolder As String)
 

@@ -43,10 +43,10 @@ Partial Public Class frmSheetMetalExport
     Dim pdfQTYlist As ArrayList = New ArrayList
     Dim MultiBodylist As ArrayList = New ArrayList
 
-    ReadOnly imgCheck2 As Image = My.Resources.Yes
-    ReadOnly imgUncheck2 As Image = My.Resources._Nothing
+    ReadOnly imgCheck2 As Icon = My.Resources.Yes
+    ReadOnly imgUncheck2 As Icon = My.Resources._Nothing
     Private ReadOnly ImgDWG As System.Drawing.Icon = My.Resources.InventorDwg
-    Private ReadOnly ImgIDW As Image = My.Resources.InventorIDW
+    Private ReadOnly ImgIDW As Icon = My.Resources.InventorIDW
 
     Dim strAppName As String = My.Resources.AppName & " Lite"
     Dim bOverWriteFiles As Boolean = True

@@ -18,7 +18,7 @@ Partial Public Class frmSheetMetalExport
 
 #Region "Add dimension"
 
-    Public Function CreatePartsList(oDrawDoc As Document, PartsListItem As String)
+    Public Function CreatePartsList(oDrawDoc As DrawingDocument, PartsListItem As String)
 
         Dim oSheet As Sheet
         oSheet = oDrawDoc.ActiveSheet

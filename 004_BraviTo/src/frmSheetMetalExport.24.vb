@@ -8,7 +8,6 @@ Imports Microsoft.Win32
 Partial Public Class frmSheetMetalExport
     Inherits System.Windows.Forms.Form
 
-    Private invProperty As Inventor.Property
 
 #Region "Line Settings"
 

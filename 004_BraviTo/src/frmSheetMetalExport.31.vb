@@ -12,14 +12,6 @@ Partial Public Class frmSheetMetalExport
     ' Deze variabelen zijn op Form niveau gedeclareerd zodat ze
     ' toegankelijk zijn voor alle procedures binnen de form..
 
-    ''' <summary>
-    ''' PreserveSig False turns a failing HRESULT into an exception, which the thumbnail Try blocks
-    ''' catch so a part without a picture still gets its row.
-    ''' </summary>
-    <System.Runtime.InteropServices.DllImport("oleaut32.dll", EntryPoint:="OleSavePictureFile", ExactSpelling:=True, SetLastError:=True, PreserveSig:=False)>
-    Public Shared Sub OleSavePictureFile(ByVal [Picture] As stdole.IPictureDisp, <System.Runtime.InteropServices.MarshalAs(
-System.Runtime.InteropServices.UnmanagedType.BStr)> ByVal filename As String)
-    End Sub
 
 #End Region
 

@@ -257,7 +257,7 @@ Partial Public Class frmSheetMetalSettings
 
                 ' Columns become editable only when the project's style library is read-write.
                 ' Otherwise the grid stays read-only and the group title is left unchanged.
-                If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = DesignProjectStyleLibAccessEnum.kReadWriteStyleLib Then
+                If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = StylesLibraryAccessEnum.kReadWriteStylesLibraryAccess Then
                     dgvWorkCenters.Columns(1).ReadOnly = False
                     dgvWorkCenters.Columns(2).ReadOnly = False
                     dgvWorkCenters.Columns(3).ReadOnly = False
@@ -277,7 +277,7 @@ Partial Public Class frmSheetMetalSettings
         Else
             ' With no CSV file, only the built-in rows exist, but they are still unlocked for a
             ' read-write style library so entries can be added.
-            If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = DesignProjectStyleLibAccessEnum.kReadWriteStyleLib Then
+            If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = StylesLibraryAccessEnum.kReadWriteStylesLibraryAccess Then
                 dgvWorkCenters.Columns(1).ReadOnly = False
                 dgvWorkCenters.Columns(2).ReadOnly = False
                 dgvWorkCenters.Columns(3).ReadOnly = False

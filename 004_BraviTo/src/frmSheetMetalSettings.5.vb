@@ -195,7 +195,7 @@ Partial Public Class frmSheetMetalSettings
     Private Sub dgvWorkCenters_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvWorkCenters.CellClick
         ' With a read-only styles library every cell click only shows this message, so no
         ' work-center value can be changed.
-        If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = DesignProjectStylesLibraryAccessEnum.kReadOnlyStylesLibraryAccess Then
+        If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = StylesLibraryAccessEnum.kReadOnlyStylesLibraryAccess Then
             MessageBox.Show("Table Is read only." & vbCrLf & "Change styles library setting To 'Read-Write'", My.Resources.AppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             Select Case e.ColumnIndex
