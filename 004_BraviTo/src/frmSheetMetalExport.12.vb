@@ -429,14 +429,14 @@ Partial Public Class frmSheetMetalExport
         Select Case oSheetMetalCompDef.UnfoldMethod.UnfoldMethodType
             Case UnfoldMethodTypeEnum.kBendTableUnfoldMethod
                 strValue = oSheetMetalCompDef.UnfoldMethod.Name.ToString
-            Case UnfoldMethodTypeEnum.kConstantKFactorUnfoldMethod
+            Case UnfoldMethodTypeEnum.kLinearUnfoldMethod
                 ' Trims a unit suffix of three characters. Example: "0.44 ul" -> "0.44".
                 If oSheetMetalCompDef.UnfoldMethod.kFactor.ToString.EndsWith("ul") Then
                     strValue = oSheetMetalCompDef.UnfoldMethod.kFactor.Remove(oSheetMetalCompDef.UnfoldMethod.kFactor.Length - 3, 3)
                 Else
                     strValue = oSheetMetalCompDef.UnfoldMethod.kFactor.ToString
                 End If
-            Case UnfoldMethodTypeEnum.kEquationBasedUnfoldMethod
+            Case UnfoldMethodTypeEnum.kCustomEquationUnfoldMethod
                 strValue = "Equation"
         End Select
 

@@ -422,7 +422,7 @@ Partial Public Class frmSheetMetalExport
                     ' Only library or local styles of linear type are offered.
                     If UnfoldMethod.StyleLocation = StyleLocationEnum.kLibraryStyleLocation _
                     Or UnfoldMethod.StyleLocation = StyleLocationEnum.kLocalStyleLocation Then
-                        If UnfoldMethod.UnfoldMethodType = SheetMetalUnfoldMethodEnum.kLinearUnfolding Then
+                        If UnfoldMethod.UnfoldMethodType = UnfoldMethodTypeEnum.kLinearUnfoldMethod Then
                             Dim tsmitemLinearx As ToolStripMenuItem = New ToolStripMenuItem(UnfoldMethod.Name & " | " & "[" & UnfoldMethod.kFactor.ToString & "]", Nothing, AddressOf cMenu2_Click)
                             cMenu.Items.Add(tsmitemLinearx)
                         End If

@@ -47,7 +47,7 @@ Partial Public Class frmSheetMetalExport
             ' Only bend-table methods that are not in use are removed, and failures to delete are
             ' ignored.
             For Each oUM In oCompDef.UnfoldMethods
-                If oUM.UnfoldMethodType = UnfoldMethodTypeEnum.kBendTableUnfold Then
+                If oUM.UnfoldMethodType = UnfoldMethodTypeEnum.kBendTableUnfoldMethod Then
                     If oUM.InUse = False Then
                         Try
                             oUM.Delete()
@@ -119,9 +119,9 @@ exitSub:
             ' inch documents by 1/2.54; e.g. a thickness of 0.2 becomes 2 mm. Any other length
             ' unit leaves Factor at whatever the previous call set. The unit label comes from the
             ' thickness parameter, not from the document.
-            If oDocDimCell.UnitsOfMeasure.LengthUnits = LengthUnitsEnum.kMillimeterLengthUnits Then
+            If oDocDimCell.UnitsOfMeasure.LengthUnits = UnitsTypeEnum.kMillimeterLengthUnits Then
                 Factor = 10.0
-            ElseIf oDocDimCell.UnitsOfMeasure.LengthUnits = LengthUnitsEnum.kInchLengthUnits Then
+            ElseIf oDocDimCell.UnitsOfMeasure.LengthUnits = UnitsTypeEnum.kInchLengthUnits Then
                 Factor = 1 / 2.54
             End If
 
