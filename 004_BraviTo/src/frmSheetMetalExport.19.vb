@@ -114,11 +114,11 @@ Partial Public Class frmSheetMetalExport
         ' row both use it.
         Dim JobSize As Single = My.Settings.JobNumberSize
 
-        Dim font13pst As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 12, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim userfont As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, JobSize, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim userfontQ As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 32, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim fontheader As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 10, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim fontNormal As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 9, iTextSharp.text.Font.NORMAL, BaseColor.BLACK)
+        Dim font13pst As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 12, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim userfont As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, JobSize, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim userfontQ As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 32, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim fontheader As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 10, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim fontNormal As iTextSharp.text.Font = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 9, iTextSharp.text.Font.NORMAL, BaseColor.BLACK)
 
         ' Today is converted using the current culture, so the date format follows the machine's
         ' settings.
@@ -191,7 +191,7 @@ Partial Public Class frmSheetMetalExport
         cell = New PdfPCell(New Phrase(New Chunk(strQuantity, fontheader)))
         cell.HorizontalAlignment = 0
         cell.FixedHeight = 11.0F
-        cell.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
         cell = New PdfPCell(New Phrase(New Chunk(strJobnumber, fontheader)))
@@ -199,7 +199,7 @@ Partial Public Class frmSheetMetalExport
         ' + 7.
         cell.Colspan = cCount - 1
         cell.HorizontalAlignment = 0
-        cell.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
         ' Report number =              
@@ -218,13 +218,13 @@ Partial Public Class frmSheetMetalExport
         cell.Colspan = 2
         cell.HorizontalAlignment = 0
         cell.FixedHeight = 18.0F
-        cell.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
         cell = New PdfPCell(New Phrase(New Chunk(oReportHeader & "  " & oFilenameVB, font13pst)))
         cell.Colspan = cCount - 2
         cell.HorizontalAlignment = 1
-        cell.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
 

@@ -32,12 +32,12 @@ Partial Public Class frmSheetMetalExport
 
         Dim fontSizeJobNumber As Single = My.Settings.JobNumberSize
         Dim fontSizePartslist As Single = 12
-        Dim fontJobNumber = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, fontSizeJobNumber, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim fontPartslist = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, fontSizePartslist, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim fontJobNumberBottom = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 32, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim fontJobNumber = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, fontSizeJobNumber, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim fontPartslist = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, fontSizePartslist, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim fontJobNumberBottom = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 32, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
 
-        Dim fontColumnsHeaderTable = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 10, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
-        Dim fontContentHeaderTable = New iTextSharp.text.Font(iTextSharp.text.Font.FontFamily.TIMES_ROMAN, 9, iTextSharp.text.Font.NORMAL, BaseColor.BLACK)
+        Dim fontColumnsHeaderTable = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 10, iTextSharp.text.Font.BOLD, BaseColor.BLACK)
+        Dim fontContentHeaderTable = New iTextSharp.text.Font(iTextSharp.text.Font.TIMES_ROMAN, 9, iTextSharp.text.Font.NORMAL, BaseColor.BLACK)
 
         Dim oPageSize As iTextSharp.text.Rectangle = PageSize.A4
         ' If the XML has no node for this mark, SelectSingleNode returns Nothing and the next line
@@ -131,7 +131,7 @@ Partial Public Class frmSheetMetalExport
         cell2 = New PdfPCell(New Phrase(New Chunk(sQty, fontColumnsHeaderTable)))
         cell2.HorizontalAlignment = Element.ALIGN_LEFT
         cell2.FixedHeight = 11
-        cell2.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell2.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell2)
 
 
@@ -140,7 +140,7 @@ Partial Public Class frmSheetMetalExport
         cell2.Colspan = PartListLength - 1
         cell2.HorizontalAlignment = Element.ALIGN_LEFT
 
-        cell2.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell2.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell2)
 
 
@@ -162,7 +162,7 @@ Partial Public Class frmSheetMetalExport
         cell2.Colspan = 2
         cell2.HorizontalAlignment = Element.ALIGN_LEFT
         cell2.FixedHeight = 18
-        cell2.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell2.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell2)
 
 
@@ -170,7 +170,7 @@ Partial Public Class frmSheetMetalExport
         cell2.Colspan = PartListLength - 2
         cell2.HorizontalAlignment = Element.ALIGN_CENTER
 
-        cell2.BackgroundColor = BaseColor.LIGHT_GRAY
+        cell2.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell2)
 
         Dim Cell3 As String = Nothing
