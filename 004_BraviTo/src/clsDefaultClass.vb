@@ -23,7 +23,7 @@ Namespace Global.EldevoPublishTool
 
         Public Sub StartPublishTool()
             Dim frm As New BraviTo.frmSheetMetalExport(IV, strSheetMetalLic, bNoDocsOpen)
-            If GetModalForm(False) Then
+            If New MatPropDXF.Properties().GetModalForm(True, False) Then
                 frm.ShowDialog(New BraviTo.WindowWrapper(New IntPtr(IV.MainFrameHWND)))
             Else
                 frm.Show(New BraviTo.WindowWrapper(New IntPtr(IV.MainFrameHWND)))

@@ -296,26 +296,6 @@ Public Enum CommandBarTypeEnum
     kPopUpCommandBar = 19971
 End Enum
 
-Partial Public Class ObjectCollection
-    Implements IEnumerable
-
-    Private ReadOnly _items As New List(Of Object)
-
-    Public Sub Add(ByVal Object_ As Object)
-        _items.Add(Object_)
-    End Sub
-
-    Public ReadOnly Property Count As Integer
-        Get
-            Return _items.Count
-        End Get
-    End Property
-
-    Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-        Return _items.GetEnumerator()
-    End Function
-End Class
-
 Partial Public Class ObjectsEnumerator
     Implements IEnumerable
 
@@ -326,8 +306,3 @@ Partial Public Class ObjectsEnumerator
     End Function
 End Class
 
-Partial Public Class TransientObjects
-    Public Function CreateObjectCollection(Optional ByVal Collection As Object = Nothing) As ObjectCollection
-        Return New ObjectCollection()
-    End Function
-End Class
