@@ -92,8 +92,8 @@ Partial Public Class frmSheetMetalExport
     End Sub
 
     Private Sub tsmiAbout_Click(sender As Object, e As EventArgs) Handles tsmiAbout.Click
-        Dim strDllPath As String = My.Application.Info.DirectoryPath & "\" & "EldeVoActivation.dll"
-        Dim strTypeName As String = "EldeVoActivation.frmActivation"
+        Dim strDllPath As String = My.Application.Info.DirectoryPath & "\" & "MatPropActivation.dll"
+        Dim strTypeName As String = "MatPropActivation.frmActivation"
         Dim typeActivation As Type = System.Reflection.Assembly.LoadFrom(strDllPath).GetType(strTypeName)
         ' The activation form's constructor must take the Inventor application as its only
         ' argument.
