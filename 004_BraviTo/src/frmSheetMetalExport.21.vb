@@ -69,6 +69,7 @@ Partial Public Class frmSheetMetalExport
             If ddown.Selected = True Then
                 ddown.Checked = True
                 iProps.GetTaalBestand(ddown.Text, True)
+                lng.FromLanguageName(ddown.Text)
             Else
                 ddown.Checked = False
             End If

@@ -41,11 +41,11 @@ Partial Public Class frmSheetMetalExport
         ' for general drawings. It is cleared on every call, and filter 202 leaves it cleared.
         tsmiCreateDrawings.Tag = Nothing
         MultiBodylist.Clear()
-        ' The master drawing is looked up on every call because the checkbox state below depends
-        ' on it.
-        oMasterDrawing = FindDrawingFile(oDoc.FullFileName)
         Dim elapsed As TimeSpan
         If Not NoDocsOpen Then
+            ' The master drawing is looked up on every call because the checkbox state below depends
+            ' on it.
+            oMasterDrawing = FindDrawingFile(oDoc.FullFileName)
             Dim layoutNumbers As String
             Dim layoutType As Char
             ' Filters 7 to 199 are settings-defined layouts. All other values go to the Select

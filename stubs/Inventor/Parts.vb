@@ -213,8 +213,9 @@ Partial Public Class PartComponentDefinition
     ''' <summary>The Body elements; a part without any has one solid body.</summary>
     Public ReadOnly Property SurfaceBodies As SurfaceBodies
         Get
-            Dim bodies = Doc.Xml.Elements("Body").Select(Function(e) New SurfaceBody(CStr(e.Attribute("name")), Nothing)).ToList()
-            If bodies.Count = 0 Then bodies.Add(New SurfaceBody("Solid1", Nothing))
+            Dim flat As FlatPattern = If(TypeOf Me Is SheetMetalComponentDefinition, CType(Me, SheetMetalComponentDefinition).FlatPattern, Nothing)
+            Dim bodies = Doc.Xml.Elements("Body").Select(Function(e) New SurfaceBody(CStr(e.Attribute("name")), flat)).ToList()
+            If bodies.Count = 0 Then bodies.Add(New SurfaceBody("Solid1", flat))
             Return New SurfaceBodies(bodies)
         End Get
     End Property

@@ -229,7 +229,11 @@ Partial Public Class _Document
         End Get
     End Property
 
-    Public ReadOnly Property BrowserPanes As New BrowserPanes()
+    Public ReadOnly Property BrowserPanes As BrowserPanes
+        Get
+            Return New BrowserPanes(Xml.Element("FlatPattern"))
+        End Get
+    End Property
 End Class
 
 ''' <summary>From the root's lengthUnits attribute ("in" for inches, else millimetres).</summary>
@@ -338,11 +342,22 @@ Partial Public Class ReferencedOLEFileDescriptor
     End Sub
 End Class
 
-''' <summary>The model browser: one pane with an empty top node.</summary>
+''' <summary>The model browser: one pane whose top node holds "Flat Pattern" when the part has one
+''' (its state tool tip is the FlatPattern's error attribute).</summary>
 Partial Public Class BrowserPanes
+    Private ReadOnly _flat As XElement
+    Friend Sub New(ByVal flat As XElement)
+        _flat = flat
+    End Sub
     Default Public ReadOnly Property Item(ByVal Index As Object) As BrowserPane
         Get
-            Return New BrowserPane()
+            Dim pane As New BrowserPane()
+            If _flat IsNot Nothing Then
+                Dim node As New BrowserNode("Flat Pattern")
+                node.BrowserNodeDefinition.StateIconToolTipText = CStr(_flat.Attribute("error"))
+                pane.TopNode.BrowserNodes.List.Add(node)
+            End If
+            Return pane
         End Get
     End Property
 End Class
