@@ -10,7 +10,9 @@ if ! dotnet build EldeVo.sln -nologo -v q -clp:ErrorsOnly; then
   exit 1
 fi
 runner=$(dirname "$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)")
-rm -rf out/tests && mkdir -p out/tests
+rm -rf out/tests && mkdir -p out/tests/settings
+# Each run starts with no saved user settings (My.Settings), as on a new machine.
+export XDG_DATA_HOME="$PWD/out/tests/settings"
 xvfb-run -a bash -c '
 for dll in tests/*/bin/Debug/*.Tests.dll; do
   dir=$(dirname "$dll")
