@@ -445,7 +445,7 @@ Partial Public Class Parameter
             Set_("units", CStr(v))
         End Set
     End Property
-    ''' <summary>A number in the parameter's units (mm is 0.1 cm, in 2.54 cm); anything else is kept as text.</summary>
+    ''' <summary>A number in the parameter's units (mm is 0.1 cm, in 2.54 cm; by name or UnitsTypeEnum); anything else is kept as text.</summary>
     Public Property Expression As String
         Get
             Return If(CStr(Xml.Attribute("expression")), Convert.ToString(CDbl(Value) / UnitFactor(), Globalization.CultureInfo.InvariantCulture) & " " & CStr(Units))
@@ -458,9 +458,9 @@ Partial Public Class Parameter
     End Property
     Private Function UnitFactor() As Double
         Select Case CStr(Units)
-            Case "mm" : Return 0.1
-            Case "in" : Return 2.54
-            Case "m" : Return 100
+            Case "mm", "11269" : Return 0.1
+            Case "in", "11272" : Return 2.54
+            Case "m", "11270" : Return 100
             Case Else : Return 1
         End Select
     End Function
