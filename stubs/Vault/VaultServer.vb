@@ -126,8 +126,12 @@ Namespace Autodesk.Connectivity.WebServicesTools
     Public Class WebServiceManager
         Friend Sub New(ByVal conn As Global.Autodesk.DataManagement.Client.Framework.Vault.Currency.Connections.Connection)
             DocumentService = New Global.Autodesk.Connectivity.WebServices.DocumentService(conn)
+            PropertyService = New Global.Autodesk.Connectivity.WebServices.PropertyService()
+            NumberingService = New Global.Autodesk.Connectivity.WebServices.NumberingService(conn)
         End Sub
         Public ReadOnly Property DocumentService As Global.Autodesk.Connectivity.WebServices.DocumentService
+        Public ReadOnly Property PropertyService As Global.Autodesk.Connectivity.WebServices.PropertyService
+        Public ReadOnly Property NumberingService As Global.Autodesk.Connectivity.WebServices.NumberingService
     End Class
 End Namespace
 
