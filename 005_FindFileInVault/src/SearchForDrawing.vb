@@ -19,7 +19,7 @@ Public Module SearchForDrawing
     ''' actions 2 to 5 return whatever an earlier call left here.
     ''' </summary>
     Private oResult As String
-    Private LogFile As String
+    Private LogFile As String = Path.Combine(Path.GetTempPath, "FindFileInVault.log")
     Private WelkeHandler As Boolean
     Private userEldevoFolder As String = System.Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
 
