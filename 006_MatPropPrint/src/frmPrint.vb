@@ -254,8 +254,7 @@ Public Class frmPrint
 
 
     ''' <summary>
-    ''' A printerID of 1 stores the A4 and A3 choices, and 3 stores the PDF choices. Any other value
-    ''' does nothing.
+    ''' A printerID of 1 stores the A4 and A3 choices, and 3 stores the PDF choices; both are saved.
     ''' </summary>
     Sub SavePrinters(ByVal printerID As Integer)
         Select Case printerID
@@ -328,6 +327,8 @@ Public Class frmPrint
                 My.Settings.PDFResolution2 = System.Convert.ToInt32(cbVectorResolutionPDF.Text.Substring(0, cbVectorResolutionPDF.Text.Length - 4))
 
         End Select
+        ' The check boxes and PDF options are kept for the next session too.
+        My.Settings.Save()
 
     End Sub
 
