@@ -61,7 +61,8 @@ Public Class frmCSVlist
         If ListBox1.SelectedIndex > 0 Then
             Dim i As Integer = ListBox1.SelectedIndex - 1
             ListBox1.Items.Insert(i, ListBox1.SelectedItem)
-            ListBox1.Items.RemoveAt(ListBox1.SelectedIndex)
+            ' The moved item now stands at i + 2 (Mono's list box leaves the selection where it was).
+            ListBox1.Items.RemoveAt(i + 2)
             ListBox1.SelectedIndex = i
         End If
         ' Set even when nothing moved, so OK rewrites the file unchanged.

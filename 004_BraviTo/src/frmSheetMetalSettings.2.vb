@@ -319,6 +319,7 @@ Partial Public Class frmSheetMetalSettings
                 cboCustomSTEPname.Items.Add(strProperties(i3))
                 cboPropertyField.Items.Add(strProperties(i3))
                 cboQtyPropertyField.Items.Add(strProperties(i3))
+                cboPropertyScale.Items.Add(strProperties(i3))
                 cboPropertyFieldPDF1.Items.Add(strProperties(i3))
                 cboPropertyField2.Items.Add(strProperties(i3))
                 cboJobNumber.Items.Add(strProperties(i3))
@@ -343,6 +344,8 @@ Partial Public Class frmSheetMetalSettings
         cboCustomSTEPname.Text = My.Settings.CustomSTEPname
         cboPropertyField.Text = My.Settings.PlaatuitslagField
         cboQtyPropertyField.Text = My.Settings.QtyPropertyField
+        chkSetScale.Checked = My.Settings.SetScale
+        cboPropertyScale.Text = My.Settings.ScalePropertyField
         cboPropertyField2.Text = My.Settings.DXFPropertyField
 
         cboJobNumber.Text = My.Settings.DXFJobNumberField
@@ -585,6 +588,8 @@ Partial Public Class frmSheetMetalSettings
         btnSmFileNamingMoveUp.Image = My.Resources.Up.ToBitmap
         btnSmFileNamingMoveDown.Image = My.Resources.Down.ToBitmap
 
+
+        Tab4Select()
 
         'setup the event handlers
         SetHandlers()

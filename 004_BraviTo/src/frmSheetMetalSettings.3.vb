@@ -165,6 +165,8 @@ Partial Public Class frmSheetMetalSettings
 		My.Settings.TopFolder = cboTopFolder.SelectedItem 'Top folder
 		My.Settings.SubFolder = cboSubFolder.SelectedItem 'Subfolder
 		My.Settings.FindDrawings = chkFindDrawings.Checked ' Find other drawings in current folder
+		My.Settings.SetScale = chkSetScale.Checked ' Scale on save
+		My.Settings.ScalePropertyField = cboPropertyScale.Text
 		'FileNaming
 		If String.IsNullOrWhiteSpace(txtSeparator.Text) Then
 			If txtSeparator.Text.StartsWith(" ") Then

@@ -210,11 +210,11 @@ Partial Public Class frmSheetMetalSettings
                     ' row i+8.
                     dgvWorkCenters.Rows.Add()
 
-                    ' A "{Or}" prefix is cut off the shown name and kept in the cell Tag instead,
+                    ' An "{OR}" prefix (any case) is cut off the shown name and kept in the cell Tag instead,
                     ' so the name cell holds only the text after the four prefix characters.
-                    If words(0).StartsWith("{Or}") Then
+                    If words(0).ToUpper.StartsWith("{OR}") Then
                         dgvWorkCenters.Rows(i + 8).Cells(1).Value = words(0).Substring(4)
-                        dgvWorkCenters.Rows(i + 8).Cells(1).Tag = "{Or}"
+                        dgvWorkCenters.Rows(i + 8).Cells(1).Tag = "{OR}"
                     Else
                         dgvWorkCenters.Rows(i + 8).Cells(1).Value = words(0)
                         dgvWorkCenters.Rows(i + 8).Cells(1).Tag = Nothing

@@ -351,11 +351,12 @@ Partial Public Class frmSheetMetalSettings
     Sub SetButtons8()
 
         ' Column 0 works like a single choice: checking it in one row clears it in every other
-        ' row. Each cleared cell can raise CellValueChanged and run this method again.
+        ' row. Only ticked cells are cleared: each cleared cell raises CellValueChanged and runs this
+        ' method again.
         If dgvWorkCenters.CurrentCell.ColumnIndex = 0 Then
             Dim mrRowCheck As DataGridViewRow
             For Each mrRowCheck In dgvWorkCenters.Rows
-                If mrRowCheck.Index <> dgvWorkCenters.CurrentCell.RowIndex Then
+                If mrRowCheck.Index <> dgvWorkCenters.CurrentCell.RowIndex And mrRowCheck.Cells(0).Value = True Then
                     mrRowCheck.Cells(0).Value = False
                 End If
             Next

@@ -1948,10 +1948,10 @@ Partial Class frmSheetMetalSettings
         '
         'cboExtendsDisplay
         '
-        Me.cboExtendsDisplay.AutoCompleteCustomSource.AddRange(New String() {"0", "1,1", "2,12"})
+        Me.cboExtendsDisplay.AutoCompleteCustomSource.AddRange(New String() {"0", "1, 1", "2, 12"})
         Me.cboExtendsDisplay.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboExtendsDisplay.FormattingEnabled = true
-        Me.cboExtendsDisplay.Items.AddRange(New Object() {"0", "1,1", "2,12"})
+        Me.cboExtendsDisplay.Items.AddRange(New Object() {"0", "1, 1", "2, 12"})
         Me.cboExtendsDisplay.Location = New System.Drawing.Point(18, 46)
         Me.cboExtendsDisplay.Name = "cboExtendsDisplay"
         Me.cboExtendsDisplay.Size = New System.Drawing.Size(121, 21)

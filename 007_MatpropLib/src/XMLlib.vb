@@ -34,14 +34,12 @@ Namespace MatpropLib
         End Function
 
         ''' <summary>
-        ''' Attribute of the first &lt;element&gt; under the configuration, e.g. Text/@Font, or Nothing.
+        ''' Attribute of the first &lt;element&gt; under the configuration, e.g. Text/@Font. A missing
+        ''' file or attribute throws: the settings form then takes its default font.
         ''' </summary>
         Public Function SettingsStringWithAttributes(ByVal xmlFile As String, ByVal oConfig As String, ByVal oElement As String, ByVal oAttribute As String) As String
             Dim xmlDoc As XmlDocument = LeesXML(xmlFile)
-            If xmlDoc Is Nothing Then Return Nothing
-            Dim node As XmlNode = xmlDoc.SelectSingleNode("/Configurations/" & oConfig & "/" & oElement & "/@" & oAttribute)
-            If node Is Nothing Then Return Nothing
-            Return node.Value
+            Return xmlDoc.SelectSingleNode("/Configurations/" & oConfig & "/" & oElement & "/@" & oAttribute).Value
         End Function
 
         ''' <summary>
