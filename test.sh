@@ -9,6 +9,7 @@ if ! dotnet build EldeVo.sln -nologo -v q -clp:ErrorsOnly; then
   echo "0 passed, 1 failed"
   exit 1
 fi
+bash stubs/PublishToolBatch/install.sh
 runner=$(dirname "$(ls "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)")
 rm -rf out/tests && mkdir -p out/tests/settings
 # Each run starts with no saved user settings (My.Settings), as on a new machine.
@@ -17,7 +18,8 @@ xvfb-run -a bash -c '
 for dll in tests/*/bin/Debug/*.Tests.dll; do
   dir=$(dirname "$dll")
   cp "$0"/* "$dir"/
-  mono "$dir/xunit.console.exe" "$dll" -noappdomain -noshadow -parallel none -xml "out/tests/$(basename "$dll").xml"
+  # Its own home: the file dialogs of one test project do not start in the folder another left.
+  HOME="$PWD/out/tests/home/$(basename "$dll")" mono "$dir/xunit.console.exe" "$dll" -noappdomain -noshadow -parallel none -xml "out/tests/$(basename "$dll").xml"
 done' "$runner"
 python3 - <<'PY'
 import glob, sys, xml.etree.ElementTree as ET

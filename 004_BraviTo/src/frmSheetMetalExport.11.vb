@@ -220,9 +220,9 @@ Partial Public Class frmSheetMetalExport
         Dim myprocess As System.Diagnostics.Process = New System.Diagnostics.Process()
         myprocess.StartInfo.FileName = AssembliesFolder & "\PublishToolBatch.exe"
         ' The arguments are joined with ";" in a fixed order, and that order is the contract with
-        ' PublishToolBatch.exe.
-        myprocess.StartInfo.Arguments = oJobFolder2 & ";" & My.Settings.ApprenticePrinter & ";" & My.Settings.ApprenticeFolder &
-                                        ";" & oOutputPath & ";" & oMerge.ToString & ";" & oJobname & ";" & oMasterdwg.ToString & ";" & oLog & ";" & TimerStartZenvelin
+        ' PublishToolBatch.exe. Quoted, they reach it as one argument with every "\" and space.
+        myprocess.StartInfo.Arguments = Chr(34) & oJobFolder2 & ";" & My.Settings.ApprenticePrinter & ";" & My.Settings.ApprenticeFolder &
+                                        ";" & oOutputPath & ";" & oMerge.ToString & ";" & oJobname & ";" & oMasterdwg.ToString & ";" & oLog & ";" & TimerStartZenvelin & Chr(34)
         myprocess.Start()
         myprocess.EnableRaisingEvents = True
 
@@ -486,9 +486,7 @@ Partial Public Class frmSheetMetalExport
                                             End If
                                         End If
 
-                                        FileCount = PDFlist.Count
-
-                                        TSFileStatusExport.Text = FileCount & "/" & DataGridView1.RowCount & " " & lng("Files")
+                                        TSFileStatusExport.Text = PDFlist.Count & "/" & DataGridView1.RowCount & " " & lng("Files")
                                     End If
                                 End If
                             End If
@@ -503,6 +501,11 @@ Partial Public Class frmSheetMetalExport
         Next
         MergeResult = String.Empty
         If itextExist = True Then
+            ' Each listed PDF gets its quantity ("path;quantity") before any merge.
+            For Each sQtyFile As String In pdfQTYlist
+                AddQtyText(sQtyFile)
+            Next
+            pdfQTYlist.Clear()
             If oMerge = True Then
 
                 ' Add Front Sheet

@@ -477,7 +477,9 @@ Partial Public Class frmSheetMetalExport
 
         Try
             pdfReader = New PdfReader(sourceFile)
-            pdfStamper = New PdfStamper(pdfReader, New FileStream(outputFile, FileMode.Create))
+            ' iTextSharp.LGPLv2.Core's stamper leaves its stream open: it is closed below.
+            Dim pdfStream As New FileStream(outputFile, FileMode.Create)
+            pdfStamper = New PdfStamper(pdfReader, pdfStream)
 
             If watermarkFont Is Nothing Then
                 watermarkFont = BaseFont.CreateFont(BaseFont.HELVETICA, BaseFont.CP1252, BaseFont.NOT_EMBEDDED)
@@ -512,6 +514,7 @@ Partial Public Class frmSheetMetalExport
                 pdfContentByte.RestoreState()
             Next
             pdfStamper.Close()
+            pdfStream.Close()
             pdfReader.Close()
             result = True
         Catch ex As Exception

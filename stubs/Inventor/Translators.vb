@@ -9,6 +9,7 @@ Partial Public Class ApplicationAddIns
 
     Friend Sub New()
         Add(New TranslatorAddIn("{0AC6FD96-2F4D-42CE-8BE0-8AEA580399E4}", "Translator: PDF", AddressOf PdfFile.WriteDocument))
+        AddDrawingTranslators()
     End Sub
 
     ''' <summary>The host registers each add-in it loads here.</summary>

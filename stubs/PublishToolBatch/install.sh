@@ -1,0 +1,11 @@
+#!/usr/bin/env bash
+# Lays the batch program stand-in out where the publish tool (004) looks for it, as the installer
+# would: %ProgramData%\GalroroMD\Assemblies\ (Mono's common application data folder is /usr/share),
+# the program with its libraries, and iTextSharp under the name 004 checks for (itextsharp.dll).
+# The add-in's (002) copy in out/addin/Lib/ is made by the build.
+set -e
+lib="$(dirname "$0")/../../out/addin/Lib"
+dest="${COMMON_APPDATA:-/usr/share}/GalroroMD/Assemblies"
+mkdir -p "$dest"
+cp "$lib"/PublishToolBatch.exe* "$lib"/*.dll "$dest"/
+cp "$lib"/iTextSharp.LGPLv2.Core.dll "$dest"/itextsharp.dll
