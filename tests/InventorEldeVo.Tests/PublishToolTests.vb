@@ -141,9 +141,10 @@ Public Class PublishToolTests
                 End Sub)
         Finally
             reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\MatProp\2012")
-            reg.SetValue("Version", version)
+            If version IsNot Nothing Then reg.SetValue("Version", version)
             If renewed Is Nothing Then reg.DeleteValue("GLUYWI", False) Else reg.SetValue("GLUYWI", renewed)
             reg.Close()
+            If version Is Nothing Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\MatProp\2012", False)
         End Try
     End Sub
 
@@ -203,8 +204,10 @@ Public Class PublishToolTests
                 End Sub))
         Finally
             reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\MatProp\2012")
-            If version Is Nothing Then reg.DeleteValue("Version", False) Else reg.SetValue("Version", version)
+            If version IsNot Nothing Then reg.SetValue("Version", version)
             reg.Close()
+            ' Without a trial before, the key goes again, as on a new machine.
+            If version Is Nothing Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\MatProp\2012", False)
         End Try
     End Sub
 End Class

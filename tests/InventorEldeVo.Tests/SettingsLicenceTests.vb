@@ -37,8 +37,10 @@ Public Class SettingsLicenceTests
                           End Sub)
         Finally
             reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("SOFTWARE\MatProp\2012")
-            If version Is Nothing Then reg.DeleteValue("Version", False) Else reg.SetValue("Version", version)
+            If version IsNot Nothing Then reg.SetValue("Version", version)
             reg.Close()
+            ' Without a trial before, the key goes again, as on a new machine.
+            If version Is Nothing Then Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("SOFTWARE\MatProp\2012", False)
             For Each p As String In files()
                 If old.ContainsKey(p) Then IO.File.WriteAllBytes(p, old(p)) Else IO.File.Delete(p)
             Next
