@@ -572,7 +572,7 @@ Partial Public Class frmSheetMetalExport
                                 Next
 
                                 Dim oFileDesc2 As ReferencedOLEFileDescriptor
-                                oFileDesc2 = oDoc.ReferencedOLEFileDescriptors.Add(strFilename, CType(3331, OLEDocumentTypeEnum))
+                                oFileDesc2 = oDoc.ReferencedOLEFileDescriptors.Add(oStr & strFilename, CType(3331, OLEDocumentTypeEnum))
                                 oDoc.Save()
                             End If
 

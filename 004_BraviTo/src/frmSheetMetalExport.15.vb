@@ -226,6 +226,8 @@ Partial Public Class frmSheetMetalExport
                     Select Case ColorLine
                         Case "  8"
                             layerLineText = i
+                        Case " 62"
+                            colrLineText = i
                         Case " 10"
                             xStr = lines.Item((i + 1))
                         Case " 20"

@@ -38,7 +38,7 @@ Partial Public Class frmSheetMetalExport
         TSProgressBar1.Value = 0
         lblProgressExport.Visible = False
     End Sub
-    Private Sub tsmImportDrawings_Click(sender As Object, e As EventArgs)
+    Private Sub tsmImportDrawings_Click(sender As Object, e As EventArgs) Handles tsmImportDrawings.Click
         With fdbFlatPatternExport
             .Description = "Select folder with drawings"
             .ShowNewFolderButton = False
@@ -52,7 +52,7 @@ Partial Public Class frmSheetMetalExport
             End If
         End With
     End Sub
-    Private Sub tsmImportParts_Click(sender As Object, e As EventArgs)
+    Private Sub tsmImportParts_Click(sender As Object, e As EventArgs) Handles tsmImportParts.Click
         With fdbFlatPatternExport
             .Description = "Select folder with parts"
             .ShowNewFolderButton = False

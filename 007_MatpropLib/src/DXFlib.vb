@@ -222,7 +222,10 @@ Namespace EldevoLib
             For Each line As Object In lines
                 strLines.Add(CStr(line))
             Next
-            IO.File.WriteAllLines(strFile, strLines, System.Text.Encoding.Default)
+            ' Mono's default encoding is UTF-8, whose mark would stand before the first group code.
+            Dim enc As System.Text.Encoding = System.Text.Encoding.Default
+            If enc.CodePage = 65001 Then enc = New System.Text.UTF8Encoding(False)
+            IO.File.WriteAllLines(strFile, strLines, enc)
         End Sub
 
         ''' <summary>

@@ -115,15 +115,15 @@ Namespace MatPropDXF
         End Property
 
         ''' <summary>
-        ''' An AutoCAD colour index as text (the Color attribute of a layer); iColorIndexRGB gives
-        ''' its "R;G;B".
+        ''' An AutoCAD colour index as text (the Color attribute of a layer, empty for a layer that
+        ''' is off, which reads as 0); iColorIndexRGB gives its "R;G;B".
         ''' </summary>
         Public Property iColorRGB As String
             Get
                 Return m_ColorIndex.ToString
             End Get
             Set(value As String)
-                m_ColorIndex = CInt(value)
+                m_ColorIndex = CInt(Val(value))
             End Set
         End Property
 

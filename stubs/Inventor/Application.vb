@@ -27,6 +27,7 @@ Partial Public Class Application
         SoftwareVersion = New SoftwareVersion()
         TransientObjects = New TransientObjects()
         ApplicationAddIns = New ApplicationAddIns()
+        AddExportTranslators()
     End Sub
 
     Public ReadOnly Property Documents As Documents

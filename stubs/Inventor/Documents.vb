@@ -429,7 +429,7 @@ Partial Public Class PropertySet
 
     Public ReadOnly Property ItemByPropId(ByVal PropId As Integer) As [Property]
         Get
-            Return Item(PropId)
+            Return Item(PropIdName(PropId))
         End Get
     End Property
 
@@ -490,6 +490,8 @@ Partial Public Class [Property]
             If e Is Nothing Then
                 ' Inventor's default part number is the file name.
                 If Name = "Part Number" AndAlso _set.Document.FullFileName <> "" Then Return IO.Path.GetFileNameWithoutExtension(_set.Document.FullFileName)
+                ' A document without a picture has no thumbnail.
+                If Name = "Thumbnail" Then Return Nothing
                 Return ""
             End If
             Dim v As String = CStr(e.Attribute("value"))

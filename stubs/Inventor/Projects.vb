@@ -422,8 +422,8 @@ Partial Public Class ControlDefinition
 End Class
 
 Partial Public Class TranslatorAddIn
-    ''' <summary>The stand-in imports no foreign files: TargetObject stays Nothing.</summary>
+    ''' <summary>Only a translator with an Opener (Exports.vb) imports its files; else TargetObject stays Nothing.</summary>
     Public Sub Open(ByVal SourceData As DataMedium, ByVal Context As TranslationContext, ByVal Options As NameValueMap, ByRef TargetObject As Object)
-        TargetObject = Nothing
+        TargetObject = If(Opener Is Nothing, Nothing, Opener(SourceData.FileName))
     End Sub
 End Class

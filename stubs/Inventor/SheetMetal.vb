@@ -342,7 +342,11 @@ Partial Public Class SurfaceBody
             Return If(_flat Is Nothing, New Box(New Point(0, 0, 0), New Point(0, 0, 0)), _flat.RangeBox)
         End Get
     End Property
-    Public ReadOnly Property DataIO As New DataIO(Nothing)
+    Public ReadOnly Property DataIO As DataIO
+        Get
+            Return New DataIO(If(_flat Is Nothing, Nothing, CType(_flat.Document, Document)))
+        End Get
+    End Property
 End Class
 
 Partial Public Class SurfaceBodies
@@ -667,6 +671,8 @@ Partial Public Class DataIO
         Dim path As String = Document.NormalPath(FileName)
         Dim dir As String = IO.Path.GetDirectoryName(path)
         If dir <> "" Then IO.Directory.CreateDirectory(dir)
+        If Format.StartsWith("FLAT PATTERN D") Then ModelExport.WriteFlatPattern(_doc, Format, path) : Return
+        If Format = "ACIS SAT" AndAlso _doc IsNot Nothing Then ModelExport.WriteSatBody(_doc, path) : Return
         IO.File.WriteAllText(path, Format.Split("|"c)(0) & vbLf & If(_doc Is Nothing, "", _doc.DisplayName) & vbLf)
     End Sub
 End Class

@@ -1,0 +1,189 @@
+Imports System.Windows.Forms
+
+''' <summary>The publish tool's Export, Apply and Cancel buttons, the model exports and the folder imports.</summary>
+Public Class ExportTests
+
+    Private Shared Function Pairs(ByVal lines As String()) As List(Of String)
+        Return Enumerable.Range(0, lines.Length \ 2).Select(Function(i) lines(2 * i).Trim() & " " & lines(2 * i + 1)).ToList()
+    End Function
+
+    ''' <summary>The entities of the DXF, each as its "code value" pairs.</summary>
+    Private Shared Function Entities(ByVal lines As String()) As List(Of List(Of String))
+        Dim p As List(Of String) = Pairs(lines)
+        Dim list As New List(Of List(Of String))
+        For Each x As String In p.Skip(p.IndexOf("2 ENTITIES") + 1).TakeWhile(Function(y) y <> "0 ENDSEC")
+            If x.StartsWith("0 ") Then list.Add(New List(Of String))
+            list.Last().Add(x)
+        Next
+        Return list
+    End Function
+
+    <Fact>
+    Public Sub FlatPatternsToDxfGetTheLayersTextsBendInfoAndHoleMarkersOfTheSettings()
+        Using d As New ExportData()
+            d.SetSetting("InsertFileName", True)
+            d.SetSetting("InsertBendInfo", True)
+            d.SetSetting("BendAngle", True)
+            d.SetSetting("HolesCreateMarker", True)
+            d.SetSetting("HolesMarkerCross", True)
+            d.SetSetting("HolesPercentage", 100)
+            Using f = d.Tool("asm.iam")
+                ExportData.TickAll(f)
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+            End Using
+            Dim plate As String() = d.Dxf("plate_3mm.dxf")
+            Assert.Equal("0", plate(0).Trim())
+            Dim layers = Pairs(plate).Where(Function(x) x.StartsWith("2 ")).Select(Function(x) x.Substring(2)).ToList()
+            Assert.Subset(layers.ToHashSet(), {"CUT", "INNER", "BEND_UP", "MARK", "TEXT"}.ToHashSet())
+            Assert.DoesNotContain("BEND_DOWN", layers)
+            Dim ents = Entities(plate)
+            Dim texts = ents.Where(Function(e) e(0) = "0 TEXT").Select(Function(e) e.First(Function(x) x.StartsWith("1 ")).Substring(2)).ToList()
+            Assert.Equal({"Part: plate", "Material: Steel", "t = 3", "Qty: 2", "120"}, texts)
+            Assert.All(ents.Where(Function(e) e(0) = "0 TEXT"), Sub(e) Assert.Contains("8 TEXT", e))
+            ' the 2 mm hole (under the 3 mm sheet) became a cross on the hole layer, the 10 mm one stays
+            Dim circles = ents.Where(Function(e) e(0) = "0 CIRCLE").ToList()
+            Assert.Single(circles)
+            Assert.Contains("40 5", circles(0))
+            Assert.Equal(2, ents.Where(Function(e) e.Contains("8 MARK")).Count())
+            Assert.Contains(ents, Function(e) e.Contains("8 BEND_UP") AndAlso e.Contains("10 100") AndAlso e.Contains("21 100"))
+            ' the link to the DXF (InsertDXFlink)
+            Assert.Contains("plate_3mm.dxf""", IO.File.ReadAllText(IO.Path.Combine(d.Dir, "plate.ipt")))
+            Assert.DoesNotContain("BEND_UP", IO.File.ReadAllText(IO.Path.Combine(d.Output, "cover_2mm.dxf")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SmallHolesAreReducedToTheMarkerSizeOnTheHoleLayerWithoutCrosses()
+        Using d As New ExportData()
+            d.SetSetting("HolesCreateMarker", True)
+            d.SetSetting("HolesMarkerCross", False)
+            d.SetSetting("HolesPercentage", 100)
+            Using f = d.Tool("asm.iam")
+                ExportData.TickAll(f)
+                ExportData.Export(f)
+            End Using
+            Dim circles = Entities(d.Dxf("plate_3mm.dxf")).Where(Function(e) e(0) = "0 CIRCLE").ToList()
+            Assert.Equal(2, circles.Count)
+            Assert.Contains(circles, Function(e) e.Contains("8 MARK") AndAlso e.Contains("40 0.025") AndAlso e.Contains("10 30"))
+            Assert.Contains(circles, Function(e) e.Contains("8 INNER") AndAlso e.Contains("40 5"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BendLinesOfCompositePartsTakeTheLayerAndColourOfTheirAngle()
+        Using d As New ExportData("Carbon Composite")
+            Using f = d.Tool("asm.iam")
+                ExportData.TickAll(f)
+                ExportData.Export(f)
+            End Using
+            Dim plate As String() = d.Dxf("plate_3mm.dxf")
+            Assert.Equal("SECTION", plate(1))
+            Dim bend = Entities(plate).Single(Function(e) e.Contains("10 100") AndAlso e.Contains("11 100"))
+            Assert.Contains("8 BEND_120", bend)
+            Assert.Contains("62 1", bend)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatPatternsToDwgTakeTheDwgVersionOfTheSettings()
+        Using d As New ExportData()
+            Using f = d.Tool("asm.iam")
+                ExportData.TickAll(f)
+                Field(Of RadioButton)(f, "rbnExportOptionsDWG").Checked = True
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+            End Using
+            Assert.Contains("AC1015", d.Dxf("plate_3mm.dwg"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StepOfTheCheckedPartsNamesThePartAndIsLinkedToIt()
+        Using d As New ExportData()
+            Using f = d.Tool("asm.iam")
+                f.SelectFilter(200, False)
+                ExportData.TickAll(f)
+                Assert.True(Field(Of RadioButton)(f, "rbnExportOptionsSTEP").Checked)
+                Field(Of Button)(f, "btnExportFlatPattern").PerformClick()
+            End Using
+            Dim stp As String = IO.Path.Combine(d.Output, "plate.stp")
+            Assert.Contains("#1=PRODUCT('PLATE-01','PLATE-01','plate of the box'", IO.File.ReadAllText(stp))
+            Assert.Contains("file=""" & d.Output & "\plate.stp""", IO.File.ReadAllText(IO.Path.Combine(d.Dir, "plate.ipt")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatStepGoesThroughSatAndNamesThePart()
+        Using d As New ExportData()
+            Using f = d.Tool("asm.iam")
+                ExportData.TickAll(f)
+                Field(Of RadioButton)(f, "rbnExportOptionsSTEPflat").Checked = True
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+            End Using
+            Assert.Equal({"cover_2mm.stp", "plate_3mm.stp"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+            Assert.Contains("PRODUCT('PLATE-01'", IO.File.ReadAllText(IO.Path.Combine(d.Output, "plate_3mm.stp")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LiteStopsAtMoreThanFiveItems()
+        Using d As New ExportData(extra:=4)
+            Using f = d.Tool("asm.iam", "0000")
+                ExportData.TickAll(f)
+                Assert.Contains("limited to export 5 items", ExportData.Export(f))
+            End Using
+            Assert.Empty(IO.Directory.GetFiles(d.Output))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEmptySubFolderNameOrNoFolderGiveTheCodesMessage()
+        Using d As New ExportData()
+            Using f = d.Tool("asm.iam")
+                ExportData.TickAll(f)
+                Field(Of ComboBox)(f, "cboFlatPatternMap").Text = ""
+                Assert.Contains("Folder does not exist", ExportData.Export(f))
+                Field(Of RadioButton)(f, "rbnFlatPatternLocation").Checked = True
+                Field(Of CheckBox)(f, "chkFlatPatternSubFolders").Checked = True
+                Field(Of TextBox)(f, "txtFlatPatternSubFolder").Text = ""
+                Assert.Equal("No export folder!", ExportData.Export(f))
+            End Using
+            Assert.Empty(IO.Directory.GetFiles(d.Dir, "*.dxf"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ApplyWritesTheLineChoicesToThePartAndCancelCloses()
+        Using d As New ExportData()
+            Using f = d.Tool("plate.ipt")
+                Field(Of CheckBox)(f, "chkEnableBendLines").Checked = True
+                Field(Of CheckBox)(f, "chkExceptFromExport").Checked = True
+                Field(Of Button)(f, "btnApply").Enabled = True
+                Field(Of Button)(f, "btnApply").PerformClick()
+                Dim part As String = IO.File.ReadAllText(IO.Path.Combine(d.Dir, "plate.ipt"))
+                Assert.Contains("name=""Bendlines"" value=""True""", part)
+                Assert.Contains("name=""Tangentlines"" value=""False""", part)
+                Assert.Contains("name=""ExceptFromExport"" value=""True""", part)
+                Field(Of Button)(f, "btnCancel").PerformClick()
+                Assert.False(f.Visible)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportPartsAndImportDrawingsFillTheGridFromAFolder()
+        Using d As New ExportData()
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
+            Using f = d.Tool("asm.iam")
+                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
+                Dim grid = Field(Of DataGridView)(f, "DataGridView1")
+                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                   End Sub)
+                Assert.Equal({"cover", "plate"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                      End Sub)
+                Assert.Equal({"plate.idw"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+            End Using
+        End Using
+    End Sub
+End Class
