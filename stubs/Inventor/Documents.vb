@@ -429,7 +429,7 @@ Partial Public Class PropertySet
 
     Public ReadOnly Property ItemByPropId(ByVal PropId As Integer) As [Property]
         Get
-            Return Item(PropIdKey(PropId))
+            Return Item(PropIdName(PropId))
         End Get
     End Property
 

@@ -1,22 +1,19 @@
-' Stand-in for Inventor's API (not Inventor): the property ids of the standard property sets, by
-' which PropertySet.ItemByPropId finds a property. Summary and document summary use the ids of
-' the OLE property sets; an id not listed here is taken as the property's 1-based index.
+' Stand-in for Autodesk Inventor's API: the property ids of the standard iProperties, as
+' PropertySet.ItemByPropId reads them.
 
 Partial Public Class PropertySet
-    Private Shared ReadOnly PropIds As New Dictionary(Of String, String) From {
-        {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|2", "Title"}, {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|3", "Subject"},
-        {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|4", "Author"}, {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|5", "Keywords"},
-        {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|6", "Comments"}, {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|8", "Last Saved By"},
-        {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|9", "Revision Number"}, {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}|17", "Thumbnail"},
-        {"{D5CDD502-2E9C-101B-9397-08002B2CF9AE}|2", "Category"}, {"{D5CDD502-2E9C-101B-9397-08002B2CF9AE}|14", "Manager"},
-        {"{D5CDD502-2E9C-101B-9397-08002B2CF9AE}|15", "Company"},
-        {"{32853F0F-3444-11D1-9E93-0060B03C1CA6}|5", "Part Number"}, {"{32853F0F-3444-11D1-9E93-0060B03C1CA6}|7", "Project"},
-        {"{32853F0F-3444-11D1-9E93-0060B03C1CA6}|29", "Description"}, {"{32853F0F-3444-11D1-9E93-0060B03C1CA6}|30", "Vendor"},
-        {"{32853F0F-3444-11D1-9E93-0060B03C1CA6}|55", "Stock Number"}}
+    Private Shared ReadOnly PropIds As New Dictionary(Of String, String()) From {
+        {"{F29F85E0-4FF9-1068-AB91-08002B27B3D9}", {"2|Title", "3|Subject", "4|Author", "5|Keywords", "6|Comments", "8|Last Saved By", "9|Revision Number", "17|Thumbnail"}},
+        {"{D5CDD502-2E9C-101B-9397-08002B2CF9AE}", {"2|Category", "14|Manager", "15|Company"}},
+        {"{32853F0F-3444-11D1-9E93-0060B03C1CA6}", {"4|Creation Time", "5|Part Number", "7|Project", "9|Cost Center", "10|Checked By", "11|Date Checked",
+            "12|Engr Approved By", "13|Engr Date Approved", "17|User Status", "20|Material", "23|Catalog Web Link", "29|Description", "30|Vendor",
+            "31|Document SubType", "32|Document SubType Name", "35|Mfg Approved By", "36|Mfg Date Approved", "37|Cost", "38|Standard", "40|Design Status",
+            "41|Designer", "42|Engineer", "43|Authority", "55|Stock Number", "58|Mass", "59|SurfaceArea", "60|Volume", "61|Density"}}}
 
-    Private Function PropIdKey(ByVal PropId As Integer) As Object
-        Dim name As String = Nothing
-        If PropIds.TryGetValue(InternalName & "|" & PropId, name) Then Return name
-        Return PropId
+    ''' <summary>The name of a standard property by its id in this set, else the id itself (an index).</summary>
+    Private Function PropIdName(ByVal PropId As Integer) As Object
+        If Not PropIds.ContainsKey(InternalName) Then Return PropId
+        Dim p As String = PropIds(InternalName).FirstOrDefault(Function(x) x.StartsWith(PropId & "|"))
+        Return If(p Is Nothing, CObj(PropId), p.Substring(p.IndexOf("|"c) + 1))
     End Function
 End Class
