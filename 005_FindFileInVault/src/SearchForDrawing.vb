@@ -15,8 +15,8 @@ Imports FindFileInVault.LoginByCode
 Public Module SearchForDrawing
 
     ''' <summary>
-    ''' Module-level and shared by every call. Only download (0) and checkout (1) assign it, so
-    ''' actions 2 to 5 return whatever an earlier call left here.
+    ''' Module-level; each call starts it empty. Download (0) and checkout (1) assign it, and an
+    ''' upload (4) through its download of the added file; the other actions return Nothing.
     ''' </summary>
     Private oResult As String
     Private LogFile As String = Path.Combine(Path.GetTempPath, "FindFileInVault.log")
@@ -38,6 +38,7 @@ Public Module SearchForDrawing
     End Function
 
     Public Function CheckIfFileExistInVault(VaultFileName As String, oAction As Integer, oDialogSupress As Boolean, WelkeHandler As Boolean, Optional ByVal CodeLogin As Boolean = False) As String
+        oResult = Nothing
         Dim mConn As Object
         If CodeLogin Then
             mConn = clsLoginByCode.VaultConnection
@@ -97,6 +98,7 @@ Public Module SearchForDrawing
     End Function
 
     Public Function CheckFileLifeCycleState(VaultFileName As String, oAction As Integer, WelkeHandler As Boolean, Optional ByVal CodeLogin As Boolean = False) As String
+        oResult = Nothing
         Dim mConn As Object
         If CodeLogin Then
             mConn = clsLoginByCode.VaultConnection
@@ -206,7 +208,7 @@ Public Module SearchForDrawing
         Dim VaultWorkingFolder As String = mConn.WebServiceManager.DocumentService.GetRequiredWorkingFolderLocation
 
         Dim tempVaultFolderName As String = nameOfFolder
-        tempVaultFolderName = tempVaultFolderName.Replace(VaultWorkingFolder, "$/")
+        tempVaultFolderName = tempVaultFolderName.Replace(VaultWorkingFolder.TrimEnd("\"c, "/"c), "$")
         tempVaultFolderName = tempVaultFolderName.Replace("\", "/")
         Dim vaultFolder As Autodesk.Connectivity.WebServices.Folder = Nothing
         Try
@@ -290,7 +292,7 @@ Public Module SearchForDrawing
                 ' still run. The counter starts at 0 and rises on success and failure, so log
                 ' numbers follow folder order.
                 Try
-                    PrintFilesInFolder(Folder.Id, connection, nameOfFolder)
+                    PrintFilesInFolder(Folder.Id, connection, nameOfFolder & Folder.FullName.Substring(vaultFolder.FullName.Length))
 
                     CreateLogFile(i & ")" & " SUCCES  " & Folder.FullName, LogFile)
                 Catch ex As Exception
@@ -385,7 +387,7 @@ Public Module SearchForDrawing
         Dim VaultWorkingFolder As String = connection.WebServiceManager.DocumentService.GetRequiredWorkingFolderLocation
         Dim tempVaultFolderName As String = filePath
         tempVaultFolderName = System.IO.Path.GetDirectoryName(tempVaultFolderName)
-        tempVaultFolderName = tempVaultFolderName.Replace(VaultWorkingFolder, "$/")
+        tempVaultFolderName = tempVaultFolderName.Replace(VaultWorkingFolder.TrimEnd("\"c, "/"c), "$")
         tempVaultFolderName = tempVaultFolderName.Replace("\", "/")
         Dim vaultFolder As Autodesk.Connectivity.WebServices.Folder = Nothing
         Try

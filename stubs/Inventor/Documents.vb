@@ -87,7 +87,11 @@ Partial Public Class Documents
 
     Friend Sub Remove(ByVal d As Document)
         _open.Remove(d)
-        If Active Is d Then Active = _open.LastOrDefault(Function(x) x.Visible)
+        If Active Is d Then
+            ' The next document (or none) is shown: its environment comes, as in Inventor.
+            Active = _open.LastOrDefault(Function(x) x.Visible)
+            _app.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange(_app.UserInterfaceManager.ActiveEnvironment)
+        End If
     End Sub
 
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator

@@ -1,7 +1,8 @@
 ' The host example (stand-in for the Inventor program): one window that does the host's part and no
 ' more. It creates the stand-in application, opens the document named on the command line or through
 ' File > Open, loads each add-in of its folder and calls Activate, and shows the active ribbon's tabs,
-' panels, buttons and slide-outs: a click runs the button, F1 on it asks the add-in for help.
+' panels, buttons and slide-outs and the application menu: a click runs the button, F1 on it asks the
+' add-in for help.
 
 Imports System.Reflection
 Imports System.Runtime.InteropServices
@@ -23,6 +24,7 @@ Public Class HostForm
     Private _tabs As New TabControl With {.Dock = DockStyle.Top, .Height = 130}
     Private ReadOnly _status As New Label With {.Dock = DockStyle.Bottom, .Height = 40}
     Private ReadOnly _menu As New MenuStrip()
+    Private ReadOnly _appMenu As New ToolStripMenuItem("Application Menu")
 
     Public Sub New()
         Text = "Inventor host (stand-in)"
@@ -30,12 +32,14 @@ Public Class HostForm
         Height = 400
         Dim file As New ToolStripMenuItem("File")
         file.DropDownItems.Add("Open...", Nothing, AddressOf OpenClick)
-        file.DropDownItems.Add("Save", Nothing, Sub() RunSafe(Sub() DirectCast(InventorApp.ActiveDocument, Inventor.Document).Save()))
-        file.DropDownItems.Add("Close", Nothing, Sub() RunSafe(Sub() DirectCast(InventorApp.ActiveDocument, Inventor.Document).Close()))
+        file.DropDownItems.Add("Save", Nothing, Sub() RunSafe(Sub() DirectCast(InventorApp.ActiveDocument, Inventor.Document)?.Save()))
+        file.DropDownItems.Add("Close", Nothing, Sub() RunSafe(Sub() DirectCast(InventorApp.ActiveDocument, Inventor.Document)?.Close()))
         file.DropDownItems.Add("Exit", Nothing, Sub() Close())
         Dim ribbon As New ToolStripMenuItem("Ribbon")
         ribbon.DropDownItems.Add("Reset", Nothing, Sub() RunSafe(Sub() InventorApp.UserInterfaceManager.ResetRibbonInterface()))
+        AddHandler _appMenu.DropDownOpening, Sub() ShowMenu(_appMenu.DropDownItems, InventorApp.UserInterfaceManager.FileBrowserControls)
         _menu.Items.Add(file)
+        _menu.Items.Add(_appMenu)
         _menu.Items.Add(ribbon)
         Controls.Add(_status)
         Controls.Add(_menu)
@@ -45,6 +49,7 @@ Public Class HostForm
         AddHandler InventorApp.ApplicationEvents.OnCloseDocument, Sub(d, n, t, c, ByRef h) ShowRibbon()
         LoadAddIns()
         InventorApp.ApplicationEvents.RaiseReady()
+        ShowMenu(_appMenu.DropDownItems, InventorApp.UserInterfaceManager.FileBrowserControls)
         ShowRibbon()
     End Sub
 
@@ -90,11 +95,11 @@ Public Class HostForm
         For Each tab As Inventor.RibbonTab In ribbon.RibbonTabs
             If Not tab.Visible Then Continue For
             Dim page As New TabPage(tab.DisplayName) With {.Name = tab.InternalName}
-            Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill}
+            Dim flow As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .WrapContents = False, .AutoScroll = True}
             For Each panel As Inventor.RibbonPanel In tab.RibbonPanels
                 If Not panel.Visible Then Continue For
-                Dim box As New GroupBox With {.Text = panel.DisplayName, .Name = panel.InternalName, .AutoSize = True}
-                Dim row As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoSize = True}
+                Dim box As New GroupBox With {.Text = panel.DisplayName, .Name = panel.InternalName}
+                Dim row As New FlowLayoutPanel With {.Location = New Point(3, 16), .AutoSize = True, .WrapContents = False}
                 For Each c As Inventor.CommandControl In panel.CommandControls
                     Dim def As Inventor.ControlDefinition = c.ControlDefinition
                     Dim b As New Button With {.Text = def.DisplayName, .AutoSize = True, .Enabled = def.Enabled}
@@ -116,6 +121,7 @@ Public Class HostForm
                     row.Controls.Add(slide)
                 End If
                 box.Controls.Add(row)
+                box.Size = row.PreferredSize + New Size(6, 22)
                 flow.Controls.Add(box)
             Next
             page.Controls.Add(flow)
@@ -129,6 +135,17 @@ Public Class HostForm
         old.Dispose()
         Dim doc As Inventor.Document = CType(InventorApp.ActiveDocument, Inventor.Document)
         _status.Text = If(doc Is Nothing, "No document open", doc.FullFileName) & "   (ribbon: " & ribbon.InternalName & ")"
+    End Sub
+
+    ''' <summary>Lists a menu's controls (the application menu's); a popup's children form a sub-menu.</summary>
+    Private Sub ShowMenu(ByVal items As ToolStripItemCollection, ByVal controls As Inventor.CommandControls)
+        items.Clear()
+        For Each c As Inventor.CommandControl In controls
+            Dim def As Inventor.ControlDefinition = c.ControlDefinition
+            Dim item As New ToolStripMenuItem(def.DisplayName) With {.Enabled = def.Enabled}
+            If c.ChildControls IsNot Nothing Then ShowMenu(item.DropDownItems, c.ChildControls) Else AddHandler item.Click, Sub() RunDefinition(def)
+            items.Add(item)
+        Next
     End Sub
 
     Private Sub RunDefinition(ByVal def As Inventor.ControlDefinition)

@@ -171,6 +171,7 @@ public class VaultAddinTests
 
         App.UserInterfaceManager.ResetRibbonInterface();
         part.Close(true);
+        Assert.False(Tab("ZeroDoc", "id_TabVault_Upgrade").Visible);
         foreach (string ribbon in new[] { "ZeroDoc", "Part", "Drawing" })
         {
             Assert.Equal(2, Tab(ribbon, "id_TabVault").RibbonPanels.Count);

@@ -28,9 +28,9 @@ Public Class VaultFileTests
         Return Path.Combine(Work, "Parts", name)
     End Function
 
-    ''' <summary>Puts a file into $/Parts through the replacement, as version 1.</summary>
-    Private Shared Sub Seed(name As String, content As String)
-        Dim parts As WS.Folder = Conn.WebServiceManager.DocumentService.GetFolderByPath("$/Parts")
+    ''' <summary>Puts a file into $/Parts (or the folder given) through the replacement, as version 1.</summary>
+    Private Shared Sub Seed(name As String, content As String, Optional folder As String = "$/Parts")
+        Dim parts As WS.Folder = Conn.WebServiceManager.DocumentService.GetFolderByPath(folder)
         Using s As New MemoryStream(Text.Encoding.UTF8.GetBytes(content))
             Conn.FileManager.AddFile(New Autodesk.DataManagement.Client.Framework.Vault.Currency.Entities.Folder(Conn, parts), name, "seed", DateTime.Now,
                                      Nothing, Nothing, WS.FileClassification.None, False, s)
@@ -153,6 +153,42 @@ Public Class VaultFileTests
         AnswerMessageBoxes(Sub() SearchForDrawing.CheckIfFolderExistInVault(libLocal, 1, False))
         Assert.Equal("vault", IO.File.ReadAllText(Path.Combine(libLocal, "Sub", "Deep.ipt")))
         Assert.Equal("1" & vbCrLf & "0) SUCCES  $/Lib/Sub", IO.File.ReadAllText(logFile))
+    End Sub
+
+    <Fact>
+    Public Sub ACheckInThatDoesNothingReturnsNotTheEarlierDownload()
+        Seed("Own.ipt", "v1")
+        SearchForDrawing.CheckIfFileExistInVault(Local("Own.ipt"), 0, True, False, True)
+        Assert.Null(SearchForDrawing.CheckIfFileExistInVault(Local("Own.ipt"), 2, True, False, True))
+    End Sub
+
+    <Fact>
+    Public Sub UploadOfAFileDirectlyInTheWorkingFolderGoesIntoTheVaultRoot()
+        Directory.CreateDirectory(Work)
+        IO.File.WriteAllText(Path.Combine(Work, "Root.ipt"), "root")
+        Assert.Equal(Path.Combine(Work, "Root.ipt"), SearchForDrawing.CheckIfFileExistInVault(Path.Combine(Work, "Root.ipt"), 4, True, False, True))
+        Assert.Equal(1, Conn.WebServiceManager.DocumentService.FindLatestFilesByPaths({"$/Root.ipt"})(0).VerNum)
+    End Sub
+
+    <Fact>
+    Public Sub GetLatestOfTheWorkingFolderWithoutTrailingSeparatorFetchesItsFiles()
+        Seed("Top.ipt", "top", "$")
+        SearchForDrawing.CheckIfFolderExistInVault(Work, 0, False)
+        Assert.Equal("top", IO.File.ReadAllText(Path.Combine(Work, "Top.ipt")))
+    End Sub
+
+    <Fact>
+    Public Sub GetLatestWithSubFoldersLeavesTheTopFolderFileOfTheSameName()
+        Dim top As WS.Folder = Conn.WebServiceManager.DocumentService.AddFolder("Own", 1, False)
+        Conn.WebServiceManager.DocumentService.AddFolder("Sub", top.Id, False)
+        Seed("Same.ipt", "vault", "$/Own/Sub")
+        Dim deep As String = Path.Combine(Work, "Own", "Sub", "Same.ipt")
+        SearchForDrawing.CheckIfFileExistInVault(deep, 0, True, False, True)
+        IO.File.SetAttributes(deep, FileAttributes.Normal)
+        IO.File.WriteAllText(deep, "local edit")
+        IO.File.WriteAllText(Path.Combine(Work, "Own", "Same.ipt"), "not in the vault")
+        AnswerMessageBoxes(Sub() SearchForDrawing.CheckIfFolderExistInVault(Path.Combine(Work, "Own"), 1, False))
+        Assert.Equal("not in the vault", IO.File.ReadAllText(Path.Combine(Work, "Own", "Same.ipt")))
     End Sub
 
     ''' <summary>Closes each message box the work shows (the sub-folder walk shows three).</summary>
