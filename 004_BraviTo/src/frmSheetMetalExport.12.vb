@@ -290,7 +290,8 @@ Partial Public Class frmSheetMetalExport
                     Dim oPicDisp As IPictureDisp = CType(oDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value, IPictureDisp)
                     oStr = My.Computer.FileSystem.SpecialDirectories.Temp & "\PartThumbnail.wmf"
                     OleSavePictureFile(oPicDisp, oStr)
-                    picPreview.Image = System.Drawing.Image.FromFile(oStr, True)
+                    ' GDI+ opens the file by name itself, past MONO_IOMAP: each \ becomes the system's separator.
+                    picPreview.Image = System.Drawing.Image.FromFile(oStr.Replace("\"c, IO.Path.DirectorySeparatorChar), True)
                     sDescription = CType(oDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value, String)
                     ' In VB an empty string also equals Nothing, so both show the placeholder.
                     If sDescription = Nothing Then
@@ -409,13 +410,14 @@ Partial Public Class frmSheetMetalExport
         Dim ofrm As ImageFormat = ImageFormat.Jpeg
         Try
             'load the Bmp to be converted
-            Dim bmpImage As New Bitmap(BMPFullPath)
+            ' GDI+ opens the file by name itself, past MONO_IOMAP: each \ becomes the system's separator.
+            Dim bmpImage As New Bitmap(BMPFullPath.Replace("\"c, IO.Path.DirectorySeparatorChar))
             'Save it to new Format 
             'get the filname from the path
             Dim ConvertedImage As String = System.IO.Path.GetDirectoryName(BMPFullPath) & "\"
             ConvertedImage += System.IO.Path.GetFileNameWithoutExtension(BMPFullPath)
             ConvertedImage += "." & ofrm.ToString
-            bmpImage.Save(ConvertedImage, ofrm)
+            bmpImage.Save(ConvertedImage.Replace("\"c, IO.Path.DirectorySeparatorChar), ofrm)
             Return True
         Catch
             Return False

@@ -1073,7 +1073,8 @@ Partial Public Class frmSheetMetalExport
             Dim ThumbnailFilename As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\PartThumbnail.wmf"
             If Not PicDisp Is Nothing Then
                 OleSavePictureFile(PicDisp, ThumbnailFilename)
-                picPreview.Image = Image.FromFile(ThumbnailFilename, True)
+                ' GDI+ opens the file by name itself, past MONO_IOMAP: each \ becomes the system's separator.
+                picPreview.Image = Image.FromFile(ThumbnailFilename.Replace("\"c, IO.Path.DirectorySeparatorChar), True)
             Else
                 picPreview.Image = My.Resources.NoThumbnail.ToBitmap
             End If

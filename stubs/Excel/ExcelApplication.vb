@@ -1,8 +1,8 @@
 ' Stand-in for Microsoft Excel ("Excel.Application"), as 004's parts lists drive it late-bound: it
-' opens a workbook, saves it under another name, and fills cells and rows of its sheets. It is not
-' Excel: workbooks are .xlsx files read and written with ClosedXML, there is no window (Visible
-' is only kept), and every change is written through to the workbook's file at once, as an
-' autosave would, so that a filled list can be read from disk.
+' opens a workbook, saves it under another name, fills cells and rows of its sheets and places
+' pictures on them. It is not Excel: workbooks are .xlsx files read and written with ClosedXML,
+' there is no window (Visible is only kept), and every change is written through to the
+' workbook's file at once, as an autosave would, so that a filled list can be read from disk.
 
 Imports System.Runtime.InteropServices
 Imports ClosedXML.Excel
@@ -94,6 +94,22 @@ Public Class Worksheet
             Return New Range(Me, Sheet.Range(Cell1))
         End Get
     End Property
+
+    Public ReadOnly Property Shapes As New Shapes(Me)
+End Class
+
+Public Class Shapes
+    Private ReadOnly _sheet As Worksheet
+
+    Friend Sub New(sheet As Worksheet)
+        _sheet = sheet
+    End Sub
+
+    ''' <summary>Places the picture file on the sheet (always embedded), position and size in points.</summary>
+    Public Sub AddPicture(Filename As String, LinkToFile As Object, SaveWithDocument As Object, Left As Single, Top As Single, Width As Single, Height As Single)
+        _sheet.Sheet.AddPicture(Filename).MoveTo(CInt(Left * 4 / 3), CInt(Top * 4 / 3)).WithSize(CInt(Width * 4 / 3), CInt(Height * 4 / 3))
+        _sheet.Owner.Save()
+    End Sub
 End Class
 
 Public Class Range
@@ -122,6 +138,20 @@ Public Class Range
             _sheet.Sheet.Row(_range.RangeAddress.FirstAddress.RowNumber).Height = value
             _sheet.Owner.Save()
         End Set
+    End Property
+
+    ''' <summary>Distance from the sheet's left edge in points: a column is 7 pixels a character of its width plus 5.</summary>
+    Public ReadOnly Property Left As Double
+        Get
+            Return Enumerable.Range(1, _range.RangeAddress.FirstAddress.ColumnNumber - 1).Sum(Function(c) (Math.Truncate(_sheet.Sheet.Column(c).Width * 7 + 0.5) + 5) * 0.75)
+        End Get
+    End Property
+
+    ''' <summary>Distance from the sheet's top edge in points.</summary>
+    Public ReadOnly Property Top As Double
+        Get
+            Return Enumerable.Range(1, _range.RangeAddress.FirstAddress.RowNumber - 1).Sum(Function(r) _sheet.Sheet.Row(r).Height)
+        End Get
     End Property
 
     Public WriteOnly Property ColumnWidth As Double

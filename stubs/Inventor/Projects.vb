@@ -187,9 +187,28 @@ Partial Public Class ObjectCollection
     End Sub
 End Class
 
-''' <summary>Marks the picture objects of the API (thumbnails); the stand-in keeps no pictures.</summary>
+''' <summary>Marks the picture objects of the API (thumbnails).</summary>
 Public Interface IPictureDisp
 End Interface
+
+''' <summary>
+''' A document's thumbnail: a blank placeholder picture (nothing is rendered), 120 by 120 pixels,
+''' which oleaut32's stand-in (stubs/oleaut32) saves as a blank bitmap.
+''' </summary>
+Public Class BlankThumbnail
+    Implements IPictureDisp, stdole.IPictureDisp
+
+    Public ReadOnly Property Handle As Integer Implements stdole.IPictureDisp.Handle
+    Public Property hPal As Integer Implements stdole.IPictureDisp.hPal
+    ''' <summary>PICTYPE_BITMAP.</summary>
+    Public ReadOnly Property Type As Short = 1 Implements stdole.IPictureDisp.Type
+    ''' <summary>Width and height in HIMETRIC (120 pixels at 96 dpi).</summary>
+    Public ReadOnly Property Width As Integer = 3175 Implements stdole.IPictureDisp.Width
+    Public ReadOnly Property Height As Integer = 3175 Implements stdole.IPictureDisp.Height
+
+    Public Sub Render(hdc As Integer, x As Integer, y As Integer, cx As Integer, cy As Integer, xSrc As Integer, ySrc As Integer, cxSrc As Integer, cySrc As Integer, prcWBounds As IntPtr) Implements stdole.IPictureDisp.Render
+    End Sub
+End Class
 
 Partial Public Class _Document
     Public ReadOnly Property UnitsOfMeasure As UnitsOfMeasure
@@ -198,10 +217,10 @@ Partial Public Class _Document
         End Get
     End Property
 
-    ''' <summary>No thumbnails are stored: Nothing.</summary>
+    ''' <summary>No thumbnail is stored: a blank placeholder.</summary>
     Public ReadOnly Property Thumbnail As IPictureDisp
         Get
-            Return Nothing
+            Return New BlankThumbnail()
         End Get
     End Property
 

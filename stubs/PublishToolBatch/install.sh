@@ -3,9 +3,12 @@
 # would: %ProgramData%\GalroroMD\Assemblies\ (Mono's common application data folder is /usr/share),
 # the program with its libraries, and iTextSharp under the name 004 checks for (itextsharp.dll).
 # The add-in's (002) copy in out/addin/Lib/ is made by the build.
+# oleaut32's stand-in (stubs/oleaut32) goes where the system's libraries are, as oleaut32.dll is
+# Windows' own: /usr/lib, where Mono finds it also for the add-in that 002 loads from bytes.
 set -e
 lib="$(dirname "$0")/../../out/addin/Lib"
 dest="${COMMON_APPDATA:-/usr/share}/GalroroMD/Assemblies"
 mkdir -p "$dest"
 cp "$lib"/PublishToolBatch.exe* "$lib"/*.dll "$dest"/
 cp "$lib"/iTextSharp.LGPLv2.Core.dll "$dest"/itextsharp.dll
+install -m 755 "$lib"/../liboleaut32.so /usr/lib/liboleaut32.so

@@ -46,18 +46,29 @@ Public Class PartsListTests
         Return Text.Encoding.ASCII.GetString(reader.GetPageContent(reader.NumberOfPages))
     End Function
 
-    ''' <summary>No part is ticked: a thumbnail needs oleaut32's OleSavePictureFile, which Mono lacks.</summary>
     <Fact>
-    Public Sub PdfListIsTheCuttingListOfTheAssembly()
+    Public Sub PdfListIsTheCuttingListOfTheTickedPartsWithTheirThumbnails()
         Using run As PublishToolRun = TwoPlates()
             run.Open()
-            run.TickAll(False)
+            run.TickAll(True)
             Dim texts As List(Of String) = run.Handle("tsmPartsListPDF", PublishToolRun.Press("btnOK"), PublishToolRun.Close)
             Assert.StartsWith("Finished!", texts(1))
             Dim pdf As String = PdfText(Path.Combine(run.Folder, "out", "Parts List -asm - Frame.pdf"))
             Assert.Contains("Cutting list  asm - Frame", pdf)
             Assert.Contains("(Thickn)", pdf)
-            Assert.Contains("(Dimensions)", pdf)
+            Assert.Contains("(Cover)", pdf)
+            Assert.Contains("(plate2)", pdf)
+            Assert.Equal(2, Text.RegularExpressions.Regex.Matches(pdf, " Do\b").Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ClickingARowShowsThePartsThumbnailAndDescription()
+        Using run As PublishToolRun = TwoPlates()
+            run.Open()
+            run.Grid.CurrentCell = run.Grid.Rows(0).Cells(2)
+            Assert.Equal("Cover", run.Control(Of TextBox)("lblDescription").Text)
+            Assert.Equal(New Drawing.Size(120, 120), run.Control(Of PictureBox)("picPreview").Image.Size)
         End Using
     End Sub
 
