@@ -28,6 +28,7 @@ Partial Public Class Application
         TransientObjects = New TransientObjects()
         ApplicationAddIns = New ApplicationAddIns()
         AddExportTranslators()
+        RunningObjects.Register("Inventor.Application", Me)
     End Sub
 
     Public ReadOnly Property Documents As Documents
@@ -63,6 +64,23 @@ Partial Public Class Application
             Return Documents.Active.DocumentType
         End Get
     End Property
+End Class
+
+''' <summary>The stand-in's running-object registry, as Windows' running object table: a running
+''' application registers itself under its ProgId; the last one registered is found.</summary>
+Public NotInheritable Class RunningObjects
+    Private Shared ReadOnly _objects As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+
+    Public Shared Sub Register(ByVal ProgId As String, ByVal obj As Object)
+        _objects(ProgId) = obj
+    End Sub
+
+    ''' <summary>The object running under ProgId, Nothing when none is.</summary>
+    Public Shared Function Find(ByVal ProgId As String) As Object
+        Dim obj As Object = Nothing
+        _objects.TryGetValue(ProgId, obj)
+        Return obj
+    End Function
 End Class
 
 Partial Public Class SoftwareVersion

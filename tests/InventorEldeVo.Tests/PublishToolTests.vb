@@ -180,13 +180,23 @@ Public Class PublishToolTests
         Assert.Equal("=<G_L>x<XB>mm / t=<Thickness>mm", CStr(part.Descendants("Property").Single(Function(p) CStr(p.Attribute("name")) = "Dimensions").Attribute("value")))
     End Sub
 
-    ''' <summary>DrawingScale reaches Inventor through Marshal.GetActiveObject, which Mono lacks: the save stops there.</summary>
+    ''' <summary>DrawingScale finds the host's application as the running one and writes the first view's scale.</summary>
     <Fact>
-    Public Sub SavingADrawingGoesThroughDrawingScale()
-        Dim app As Inventor.Application = StartAddIn(Folder(), "plateA.idw")
-        Dim ex As Exception = Assert.ThrowsAny(Of Exception)(Sub() DirectCast(app.ActiveDocument, Inventor.Document).Save())
-        Assert.IsType(Of NotImplementedException)(ex.InnerException)
-        Assert.Contains("BraviTo.DrawingScale..ctor", ex.InnerException.StackTrace)
+    Public Sub SavingADrawingWritesItsScaleProperty()
+        Dim dir As String = Folder()
+        Dim app As Inventor.Application = StartAddIn(dir, "plateA.idw")
+        Dim settings As Configuration.ApplicationSettingsBase = CType(Reflection.Assembly.LoadFrom(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BraviTo.dll")).
+            GetType("BraviTo.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        Dim was As Object() = {settings("SetScale"), settings("ScalePropertyField")}
+        settings("SetScale") = True
+        settings("ScalePropertyField") = "Scale"
+        Try
+            DirectCast(app.ActiveDocument, Inventor.Document).Save()
+        Finally
+            settings("SetScale") = was(0)
+            settings("ScalePropertyField") = was(1)
+        End Try
+        Assert.Equal("1:4", CStr(Xml.Linq.XElement.Load(IO.Path.Combine(dir, "plateA.idw")).Descendants("Property").Single(Function(p) CStr(p.Attribute("name")) = "Scale").Attribute("value")))
     End Sub
 
     <Fact>
