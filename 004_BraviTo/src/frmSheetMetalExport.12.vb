@@ -190,13 +190,13 @@ Partial Public Class frmSheetMetalExport
         End If
     End Sub
     ''' <summary>
-    ''' Each checked drawing is exported as a DWG using the configured ini file. If that file is
-    ''' missing, the user is asked once for it.
+    ''' Each checked drawing is exported as a DWG (or with the translator and extension given, a
+    ''' DXF) using the configured ini file. If that file is missing, the user is asked once for it.
     ''' </summary>
-    Public Sub GenerateDWGfromFolder()
+    Public Sub GenerateDWGfromFolder(Optional ByVal sAddInId As String = "{C24E3AC2-122E-11D5-8E91-0010B541CD80}", Optional ByVal sExtensie As String = ".dwg")
 
         Dim PDFAddIn As Inventor.TranslatorAddIn
-        PDFAddIn = IV.ApplicationAddIns.ItemById("{C24E3AC2-122E-11D5-8E91-0010B541CD80}")
+        PDFAddIn = IV.ApplicationAddIns.ItemById(sAddInId)
         Dim oFullfilename As String = String.Empty
         Dim oFolder As String = ""
 
@@ -253,7 +253,7 @@ Partial Public Class frmSheetMetalExport
                     oOptions.Value("Export_Acad_IniFile") = oAcadIniFile
                 End If
 
-                oDataMedium.FileName = oFolder & System.IO.Path.GetFileNameWithoutExtension(oFullfilename) & ".dwg"
+                oDataMedium.FileName = oFolder & System.IO.Path.GetFileNameWithoutExtension(oFullfilename) & sExtensie
 
                 PDFAddIn.SaveCopyAs(oDoc, oContext, oOptions, oDataMedium)
 

@@ -582,7 +582,7 @@ Partial Public Class frmSheetMetalExport
         Dim f As New frmParameterStatus(oStrList, stCaption, stButtonText)
         If f.ShowDialog() = DialogResult.OK Then
             bFlg = True
-            oStrList = UpdatePartNumber(bFlg)
+            UpdatePartNumber(bFlg)
             TSProgressBar1.Minimum = 0
             TSProgressBar1.Maximum = oStrList.Length
             TSProgressBar1.Step = 1
@@ -623,7 +623,7 @@ Partial Public Class frmSheetMetalExport
         Dim f As New frmParameterStatus(oStrList, stCaption, stButtonText)
         If f.ShowDialog() = DialogResult.OK Then
             bFlg = True
-            oStrList = UpdateUnits(bFlg, oUnitsType)
+            UpdateUnits(bFlg, oUnitsType)
             TSProgressBar1.Minimum = 0
             TSProgressBar1.Maximum = oStrList.Length
             TSProgressBar1.Step = 1
@@ -642,7 +642,7 @@ Partial Public Class frmSheetMetalExport
         Dim f As New frmParameterStatus(oStrList, stCaption, stButtonText)
         If f.ShowDialog() = DialogResult.OK Then
             bFlg = True
-            oStrList = UpdateUnits(bFlg, oUnitsType)
+            UpdateUnits(bFlg, oUnitsType)
             TSProgressBar1.Minimum = 0
             TSProgressBar1.Maximum = oStrList.Length
             TSProgressBar1.Step = 1

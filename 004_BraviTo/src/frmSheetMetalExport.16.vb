@@ -23,9 +23,9 @@ Partial Public Class frmSheetMetalExport
             ' runs with changeVault False, so it only collects file names.
             changeVault = True
             If IV.Documents.Count > 0 Then
-                vList = AddToVault(changeVault)
+                AddToVault(changeVault)
             Else
-                vList = AddToVaultFromFolder(changeVault)
+                AddToVaultFromFolder(changeVault)
             End If
             With TSProgressBar1
                 .Minimum = 0

@@ -61,7 +61,7 @@ Partial Public Class frmSheetMetalExport
         Dim frmApp As New frmParameterStatus(strList, sLabel, sApply)
         If frmApp.ShowDialog = DialogResult.OK Then
             bApply = True
-            strList = UpdateQtyField(bApply)
+            UpdateQtyField(bApply)
             TSProgressBar1.Minimum = 0
             TSProgressBar1.Maximum = strList.Length
             TSProgressBar1.Step = 1

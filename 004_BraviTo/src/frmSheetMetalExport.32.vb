@@ -250,7 +250,7 @@ Partial Public Class frmSheetMetalExport
         frmTableSortDialog.ShowDialog()
     End Sub
 
-    Private Sub frmSheetMetalExport_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmSheetMetalExport_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         My.Settings.FormPositionMain = New System.Drawing.Point(Me.Location.X, Me.Location.Y)
         My.Settings.Save()
     End Sub

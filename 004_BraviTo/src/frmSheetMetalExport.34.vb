@@ -90,7 +90,11 @@ Partial Public Class frmSheetMetalExport
                             End If
                         End If
                     Case rbnExportDrawingDXF.Checked
-                        iCount = GenerateDXFfromDrawing(IV.ApplicationAddIns.ItemById("{C24E3AC4-122E-11D5-8E91-0010B541CD80}"), iCell, String.Empty, ".dxf")
+                        If pdfFlag Then
+                            GenerateDWGfromFolder("{C24E3AC4-122E-11D5-8E91-0010B541CD80}", ".dxf")
+                        Else
+                            iCount = GenerateDXFfromDrawing(IV.ApplicationAddIns.ItemById("{C24E3AC4-122E-11D5-8E91-0010B541CD80}"), iCell, String.Empty, ".dxf")
+                        End If
                     Case rbnExportDrawingDWG.Checked
                         If pdfFlag Then
                             GenerateDWGfromFolder()
@@ -127,6 +131,10 @@ Partial Public Class frmSheetMetalExport
         SaveLineSettings(oDocLines, chkPolyLine.Checked, "Polylines")
         SaveLineSettings(oDocLines, chkExceptFromExport.Checked, "ExceptFromExport")
         oDocLines.Save()
+        ' The part's row (columns 11 to 13) is what the next Export reads: filled as on opening.
+        If Not My.Settings.ExportBendLayersByDefault Then DataGridView1.Rows(0).Cells(11).Value = chkEnableBendLines.Checked
+        If Not My.Settings.ExportFeatureLayersByDefault Then DataGridView1.Rows(0).Cells(12).Value = chkEnableFeatureLines.Checked
+        DataGridView1.Rows(0).Cells(13).Value = chkPolyLine.Checked
         btnApply.Enabled = False
     End Sub
 

@@ -53,7 +53,8 @@ End Class
 Partial Public Class DesignProject
     Private Shared ReadOnly Root As String = IO.Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "Inventor")
     Public Property Name As String = "Default"
-    Public Property ProjectType As DesignProjectTypeEnum = DesignProjectTypeEnum.kSingleUserMode
+    ''' <summary>A Vault project when the Vault replacement is configured (VAULT_SERVER set), as a project made for a vault is.</summary>
+    Public Property ProjectType As DesignProjectTypeEnum = If(System.Environment.GetEnvironmentVariable("VAULT_SERVER") Is Nothing, DesignProjectTypeEnum.kSingleUserMode, DesignProjectTypeEnum.kVaultMode)
     Public Property WorkspacePath As String = Root & "\Workspace"
     Public Property DesignDataPath As String = Root & "\Design Data\"
     Public Property TemplatesPath As String = Root & "\Templates\"

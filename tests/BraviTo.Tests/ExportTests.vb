@@ -170,6 +170,54 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub AfterApplyTheNextExportWritesTheBendLines()
+        Using d As New ExportData()
+            Using f = d.Tool("plate.ipt")
+                Field(Of DataGridView)(f, "DataGridView1").Rows(0).Cells(1).Value = True
+                Field(Of CheckBox)(f, "chkEnableBendLines").Checked = True
+                Field(Of Button)(f, "btnApply").Enabled = True
+                Field(Of Button)(f, "btnApply").PerformClick()
+                ExportData.Export(f)
+            End Using
+            Assert.Contains("BEND_UP", String.Join(vbLf, d.Dxf("plate_3mm.dxf")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheWindowReopensWhereItWasClosed()
+        Using d As New ExportData()
+            d.SetSetting("FormPositionMain", New Drawing.Point(0, 0))
+            Using f = d.Tool("plate.ipt")
+                f.Location = New Drawing.Point(120, 80)
+                Field(Of Button)(f, "btnCancel").PerformClick()
+            End Using
+            Using f = d.Tool("plate.ipt")
+                Assert.Equal(New Drawing.Point(120, 80), f.Location)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportedDrawingsExportToDxf()
+        Using d As New ExportData()
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "acad.ini"), "")
+            d.SetSetting("AcadIniFile", IO.Path.Combine(d.Dir, "acad.ini"))
+            Using f = d.Tool("asm.iam")
+                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
+                WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                      End Sub)
+                ExportData.TickAll(f)
+                Field(Of TabControl)(f, "TabControlExport").SelectedIndex = 1
+                Field(Of RadioButton)(f, "rbnExportDrawingDXF").Checked = True
+                Assert.Contains("1 file(s) successful exported", ExportData.Export(f))
+            End Using
+            Assert.True(IO.File.Exists(IO.Path.Combine(d.Output, "plate.dxf")))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportPartsAndImportDrawingsFillTheGridFromAFolder()
         Using d As New ExportData()
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")

@@ -76,6 +76,18 @@ Public Class ToolsTests
         End Using
     End Sub
 
+    ''' <summary>After the limit message the tool stays open (the job's second list is Nothing there).</summary>
+    <Fact>
+    Public Sub WithoutLicenceSynchronizePartNumbersStopsAtTheLimitAndStaysOpen()
+        Using run As PublishToolRun = Plates(6)
+            run.Open("0000")
+            run.TickAll(True)
+            Dim texts As List(Of String) = run.Click("tsmResetDisplayName", PublishToolRun.Press("btnUpdateParameters"), PublishToolRun.Close)
+            Assert.StartsWith("This free copy of MatProp Is limited to export 5 items max.", texts(1))
+            Assert.True(run.Form.Visible)
+        End Using
+    End Sub
+
     Private Shared Sub DrawingTemplates(run As PublishToolRun)
         Directory.CreateDirectory(Path.Combine(run.Folder, "Templates"))
         File.WriteAllText(Path.Combine(run.Folder, "Templates", "Plaatwerk.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
