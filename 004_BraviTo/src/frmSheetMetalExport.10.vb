@@ -357,6 +357,11 @@ MatchNotFound:
             If tsCB0.ComboBox.SelectedValue = 2 Then
                 drawCol.Visible = False
             End If
+            ' Mono's Fill sizing leaves header-sized columns out of the width it shares, which pushed the
+            ' last columns past the right edge: each gets its header's width as a fixed one.
+            For Each col As DataGridViewColumn In DataGridView1.Columns
+                If col.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then col.Width = TextRenderer.MeasureText(col.HeaderText, DataGridView1.ColumnHeadersDefaultCellStyle.Font).Width + 12 : col.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+            Next
 
             If My.Settings.SetDrawing = False Then
                 drawCol.Visible = False
@@ -384,7 +389,7 @@ MatchNotFound:
 
                         Dim drawingFile As String = FindDrawingFile(pPath)
                         If System.IO.Path.GetExtension(drawingFile) = ".idw" Then
-                            DataGridView1.Rows(iCounter).Cells(8).Value = ImgIDW
+                            DataGridView1.Rows(iCounter).Cells(8).Value = ImgIDW.ToBitmap
                             ' The export box is ticked only for rows with an .idw or .dwg drawing,
                             ' so the export count below equals the rows with drawings.
                             DataGridView1.Rows(iCounter).Cells(1).Value = True

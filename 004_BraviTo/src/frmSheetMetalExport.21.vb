@@ -354,7 +354,7 @@ Partial Public Class frmSheetMetalExport
 
         ' The comparison is case-sensitive; ".DWG" gets the IDW icon.
         If StrDetailExt = ".dwg" Then
-            Me.DataGridView1.Rows(i).Cells(10).Value = Me.ImgDWG
+            Me.DataGridView1.Rows(i).Cells(10).Value = Me.ImgDWG.ToBitmap
         Else
             Me.DataGridView1.Rows(i).Cells(10).Value = Me.ImgIDW.ToBitmap
         End If
@@ -577,7 +577,7 @@ Partial Public Class frmSheetMetalExport
         oDoc.Close(True)
 
         If StrDetailExt = ".dwg" Then
-            Me.DataGridView1.Rows(iDrawing).Cells(8).Value = Me.ImgDWG
+            Me.DataGridView1.Rows(iDrawing).Cells(8).Value = Me.ImgDWG.ToBitmap
         Else
             Me.DataGridView1.Rows(iDrawing).Cells(8).Value = Me.ImgIDW.ToBitmap
         End If

@@ -41,6 +41,9 @@ Partial Public Class frmSheetMetalExport
         ' for general drawings. It is cleared on every call, and filter 202 leaves it cleared.
         tsmiCreateDrawings.Tag = Nothing
         MultiBodylist.Clear()
+        ' The current cell is left first: Mono's grid fails to leave it once ColumnCount = 0 below
+        ' has removed its column.
+        DataGridView1.CurrentCell = Nothing
         Dim elapsed As TimeSpan
         If Not NoDocsOpen Then
             ' The master drawing is looked up on every call because the checkbox state below depends

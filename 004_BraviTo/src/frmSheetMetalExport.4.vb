@@ -212,16 +212,20 @@ Partial Public Class frmSheetMetalExport
                                     End If
                                 Next
 
+                                ' Mono's column sort leaves the numbers unordered: the project's
+                                ' comparer sorts them, as numbers while the column is typed Double.
+                                DataGridView1.Columns(5).ValueType = GetType(Double)
                                 ' Only an Ascending glyph leads to a descending sort. None or
                                 ' Descending gives ascending, so the first click on a fresh column
                                 ' sorts ascending.
                                 If DataGridView1.Columns(5).HeaderCell.SortGlyphDirection = SortOrder.Ascending Then
-                                    DataGridView1.Sort(DataGridView1.Columns(5), System.ComponentModel.ListSortDirection.Descending)
+                                    DataGridView1.Sort(New DataGridViewMultiSort.GridRowComparer(New List(Of KeyValuePair(Of DataGridViewColumn, Boolean)) From {New KeyValuePair(Of DataGridViewColumn, Boolean)(DataGridView1.Columns(5), False)}))
                                     DataGridView1.Columns(5).HeaderCell.SortGlyphDirection = SortOrder.Descending
                                 Else
-                                    DataGridView1.Sort(DataGridView1.Columns(5), System.ComponentModel.ListSortDirection.Ascending)
+                                    DataGridView1.Sort(New DataGridViewMultiSort.GridRowComparer(New List(Of KeyValuePair(Of DataGridViewColumn, Boolean)) From {New KeyValuePair(Of DataGridViewColumn, Boolean)(DataGridView1.Columns(5), True)}))
                                     DataGridView1.Columns(5).HeaderCell.SortGlyphDirection = SortOrder.Ascending
                                 End If
+                                DataGridView1.Columns(5).ValueType = GetType(String)
 
                                 ' Runs over every row after the sort, putting the display text
                                 ' back into Value and keeping the number in Tag.

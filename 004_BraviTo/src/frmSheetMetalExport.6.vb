@@ -467,6 +467,11 @@ Partial Public Class frmSheetMetalExport
                 ChkBox.Visible = False
             End If
 
+            ' Mono's Fill sizing leaves header-sized columns out of the width it shares, which pushed the
+            ' last columns past the right edge: each gets its header's width as a fixed one.
+            For Each col As DataGridViewColumn In DataGridView1.Columns
+                If col.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then col.Width = TextRenderer.MeasureText(col.HeaderText, DataGridView1.ColumnHeadersDefaultCellStyle.Font).Width + 12 : col.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+            Next
 
             ' Nothing here is Color.Empty, so plain rows keep the grid's default background while
             ' alternate rows are grey.
@@ -527,7 +532,7 @@ Partial Public Class frmSheetMetalExport
                     End Try
                 Else
                     DataGridView1.Rows(x).Cells(1).Value = False
-                    DataGridView1.Rows(x).Cells(9).Value = imgUncheck2
+                    DataGridView1.Rows(x).Cells(9).Value = imgUncheck2.ToBitmap
 
                     If oPartCompdef.HasMultipleSolidBodies Then
                         ' Multibody parts without a flat pattern get the multibody icon only when
@@ -563,7 +568,7 @@ Partial Public Class frmSheetMetalExport
                 ' Case-sensitive: only lowercase ".idw" and ".dwg" are recognised. Rows without a
                 ' drawing store the text "Nothing" in the Tag.
                 If System.IO.Path.GetExtension(drawing) = ".idw" Then
-                    DataGridView1.Rows(x).Cells(10).Value = ImgIDW
+                    DataGridView1.Rows(x).Cells(10).Value = ImgIDW.ToBitmap
                     DataGridView1.Rows(x).Cells(10).Tag = drawing
                     CountDrawingsList.Add(drawing)
                 Else
@@ -725,6 +730,8 @@ Partial Public Class frmSheetMetalExport
                     DataGridView1.Sort(DataGridView1.Columns(CInt(sortingList(0))), listdirection)
 
                     If CInt(sortingList(0)) = 5 Then
+                        ' Mono's column sort leaves the numbers unordered: the project's comparer sorts them.
+                        DataGridView1.Sort(New DataGridViewMultiSort.GridRowComparer(New List(Of KeyValuePair(Of DataGridViewColumn, Boolean)) From {New KeyValuePair(Of DataGridViewColumn, Boolean)(DataGridView1.Columns(5), sortingList(1))}))
                         DataGridView1.Columns(5).HeaderCell.SortGlyphDirection = sortOrderGlyph
                     End If
 
@@ -1014,7 +1021,7 @@ Partial Public Class frmSheetMetalExport
                 Else
                     If System.IO.Path.GetExtension(drawing) = ".dwg" Then
                         DataGridView1.Rows(0).Cells(10).Tag = drawing
-                        DataGridView1.Rows(0).Cells(10).Value = ImgDWG
+                        DataGridView1.Rows(0).Cells(10).Value = ImgDWG.ToBitmap
                         CountDrawingsList.Add(drawing)
                     Else
                         DataGridView1.Rows(0).Cells(10).Value = imgUncheck2.ToBitmap

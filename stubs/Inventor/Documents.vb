@@ -491,6 +491,8 @@ Partial Public Class [Property]
                 ' Inventor's default part number is the file name.
                 If Name = "Part Number" AndAlso _set.Document.FullFileName <> "" Then Return IO.Path.GetFileNameWithoutExtension(_set.Document.FullFileName)
                 If Name = "Thumbnail" Then Return _set.Document.Thumbnail
+                ' A part's Material is its material.
+                If Name = "Material" AndAlso TypeOf _set.Document Is PartDocument Then Return CType(_set.Document, PartDocument).ActiveMaterial.DisplayName
                 Return ""
             End If
             Dim v As String = CStr(e.Attribute("value"))
