@@ -310,7 +310,7 @@ Partial Public Class frmSheetMetalExport
     End Sub
 
     Private Sub cmsiOpenFile_Click(sender As Object, e As EventArgs) Handles cmsiOpenFile.Click
-        Process.Start("Notepad.Exe", oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\MatpropFileLocations.txt")
+        Process.Start("Notepad.Exe", ControlChars.Quote & oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\MatpropFileLocations.txt" & ControlChars.Quote)
     End Sub
 
     Private Sub cmsCustomLocations_Opening(sender As Object, e As CancelEventArgs) Handles cmsCustomLocations.Opening

@@ -54,7 +54,7 @@ Partial Public Class frmSheetMetalSettings
         End Try
 
         'Check if license file is present checks for No license and Trial
-        Dim strFolder As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData).ToString & "\ValreRia\Assemblies"
+        Dim strFolder As String = System.Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData).ToString & "\GalroroMD\Assemblies"
 
         ' Or does not short-circuit, so the licence string needs at least two characters. A third
         ' is read when this branch runs.
@@ -434,6 +434,8 @@ Partial Public Class frmSheetMetalSettings
                 ' library access value.
                 If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = 54018 Then
                     DataGridView2.ReadOnly = False
+                    kfactorName.ReadOnly = False
+                    kfactorValue.ReadOnly = False
                     grpUnfoldCheck.Enabled = True
                     grpKfactor.Text = lng("Linear k-factor")
                 End If
@@ -447,6 +449,8 @@ Partial Public Class frmSheetMetalSettings
             ' be edited.
             If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = 54018 Then
                 DataGridView2.ReadOnly = False
+                kfactorName.ReadOnly = False
+                kfactorValue.ReadOnly = False
                 grpUnfoldCheck.Enabled = True
                 grpKfactor.Text = lng("Linear k-factor")
             End If

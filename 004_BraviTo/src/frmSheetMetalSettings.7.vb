@@ -74,13 +74,13 @@ Partial Public Class frmSheetMetalSettings
         '------------------------------------------------------------------
         Try
             ' False overwrites the file, so the CSV holds only the rows written in this call.
-            Dim objWriter As New System.IO.StreamWriter(CSVfileWorkCenters, False, utf8WithoutBom)
+            Using objWriter As New System.IO.StreamWriter(CSVfileWorkCenters, False, utf8WithoutBom)
             For row As Integer = 8 To dgvWorkCenters.RowCount - 2
                 ' Columns 2 and 3 each hold a ";"-separated list. The separator list must have at
                 ' least as many entries as the code list, otherwise the index goes out of range
                 ' and the catch below shows the read-only message.
-                Dim strArrayCodeTemp() As String = dgvWorkCenters.Rows(row).Cells(2).Value.Split(";")
-                Dim strArraySepTemp() As String = dgvWorkCenters.Rows(row).Cells(3).Value.Split(";")
+                Dim strArrayCodeTemp() As String = Convert.ToString(dgvWorkCenters.Rows(row).Cells(2).Value).Split(";")
+                Dim strArraySepTemp() As String = Convert.ToString(dgvWorkCenters.Rows(row).Cells(3).Value).Split(";")
 
                 Dim strListTempFromImage As New List(Of String)
                 strListTempFromImage.Add(dgvWorkCenters.Rows(row).Cells(1).Tag & dgvWorkCenters.Rows(row).Cells(1).Value)
@@ -93,7 +93,7 @@ Partial Public Class frmSheetMetalSettings
                 Dim strLineTempFromImage As String = String.Join(";", strListTempFromImage)
                 objWriter.WriteLine(strLineTempFromImage)
             Next
-            objWriter.Close()
+            End Using
         Catch ex As Exception
             MessageBox.Show("Unable update work center list" & vbCrLf & "File is read only or in use.", My.Resources.AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -125,7 +125,7 @@ Partial Public Class frmSheetMetalSettings
             End If
         Next
         If Not bFoundFolder Then
-            System.Diagnostics.Process.Start("explorer.exe", sCheck)
+            System.Diagnostics.Process.Start("explorer.exe", ControlChars.Quote & sCheck & ControlChars.Quote)
         End If
         ' The form closes whether an existing window was restored or a new one was started.
         Me.Close()
@@ -149,8 +149,8 @@ Partial Public Class frmSheetMetalSettings
                     If OneSetting.Property.PropertyType.ToString = "System.Drawing.Color" Then
                         objWriter.WriteLine(OneSetting.Property.PropertyType.ToString & Seperating & OneSetting.Name & Seperating & OneSetting.PropertyValue.toargb.ToString)
                     Else
-                        ' Fields are separated by ";" and the import reads only the third field,
-                        ' so a value that contains ";" comes back cut at the first one.
+                        ' Fields are separated by ";"; the import takes all after the second ";"
+                        ' as the value, so a value that contains ";" comes back whole.
                         objWriter.WriteLine(OneSetting.Property.PropertyType.ToString & Seperating & OneSetting.Name & Seperating & OneSetting.SerializedValue)
                     End If
                 Next
@@ -173,7 +173,7 @@ Partial Public Class frmSheetMetalSettings
                 ' Peek returns -1 at end of file, so the loop ends there. It also stops early at a
                 ' character with code 0.
                 While sr.Peek() > 0
-                    Dim Regel() As String = sr.ReadLine.Split(";")
+                    Dim Regel() As String = sr.ReadLine.Split(";".ToCharArray, 3)
                     ' Lines whose type is not one of the five below are skipped, and that setting
                     ' keeps its default.
                     Select Case Regel(0)

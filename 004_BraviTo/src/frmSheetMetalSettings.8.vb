@@ -211,7 +211,7 @@ Partial Public Class frmSheetMetalSettings
             End If
         Next
 
-        If AlreadyOpen = False Then Process.Start("explorer.exe", matPropFolder)
+        If AlreadyOpen = False Then Process.Start("explorer.exe", ControlChars.Quote & matPropFolder & ControlChars.Quote)
 
         ' The form closes whether or not the folder could be created, and FormClosing then saves
         ' its position.

@@ -49,7 +49,8 @@ Partial Public Class DesignProjectManager
     Public Property ActiveDesignProject As New DesignProject()
 End Class
 
-''' <summary>The active project. Its folders default to "Inventor" under the common application data folder; each path ends with "\".</summary>
+''' <summary>The active project. Its folders default to "Inventor" under the common application data folder; each path ends with "\".
+''' Like a real project, it has its workspace and design data folders (with "Bend Tables"): they are made where missing.</summary>
 Partial Public Class DesignProject
     Private Shared ReadOnly Root As String = IO.Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "Inventor")
     Public Property Name As String = "Default"
@@ -60,6 +61,11 @@ Partial Public Class DesignProject
     Public Property TemplatesPathOverridden As Boolean
     Public Property StylesLibraryAccess As StylesLibraryAccessEnum = StylesLibraryAccessEnum.kReadWriteStylesLibraryAccess
     Public ReadOnly Property ActiveMaterialLibrary As New AssetLibraryInfo()
+
+    Public Sub New()
+        IO.Directory.CreateDirectory(Document.NormalPath(WorkspacePath))
+        IO.Directory.CreateDirectory(Document.NormalPath(DesignDataPath & "Bend Tables"))
+    End Sub
 End Class
 
 Partial Public Class AssetLibraryInfo

@@ -2,10 +2,12 @@
 # Lays the batch program stand-in out where the publish tool (004) looks for it, as the installer
 # would: %ProgramData%\GalroroMD\Assemblies\ (Mono's common application data folder is /usr/share),
 # the program with its libraries, and iTextSharp under the name 004 checks for (itextsharp.dll).
-# The add-in's (002) copy in out/addin/Lib/ is made by the build.
+# The add-in's (002) copy in out/addin/Lib/ is made by the build. The stand-ins of the Windows programs
+# that 004 starts by name (stubs/Windows: explorer.exe, Notepad.Exe) go on the PATH, in /usr/local/bin.
 set -e
 lib="$(dirname "$0")/../../out/addin/Lib"
 dest="${COMMON_APPDATA:-/usr/share}/GalroroMD/Assemblies"
 mkdir -p "$dest"
 cp "$lib"/PublishToolBatch.exe* "$lib"/*.dll "$dest"/
 cp "$lib"/iTextSharp.LGPLv2.Core.dll "$dest"/itextsharp.dll
+install -m 755 "$(dirname "$0")"/../Windows/explorer.exe "$(dirname "$0")"/../Windows/Notepad.Exe "${BINDIR:-/usr/local/bin}"/

@@ -254,15 +254,13 @@ Public Class GridMenuTests
     End Sub
 
     <Fact>
-    Public Sub OnlineHelpAndOpenFolderEndInProcessStart()
-        ' No browser and no Windows Explorer here: Mono's Process.Start finds no program for the address or explorer.exe.
+    Public Sub OnlineHelpEndsInProcessStart()
+        ' No browser here: Mono's Process.Start finds no program for the address.
         Using ws As New GridWorkspace(), f = ws.Open()
-            For Each handler In {"tsmiHelp_Click", "btnOpenFlatPatternFolder_Click"}
-                Dim m As Reflection.MethodInfo = f.GetType().GetMethod(handler, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-                Dim e = Assert.Throws(Of Reflection.TargetInvocationException)(Sub() m.Invoke(f, If(m.GetParameters().Length = 0, Nothing, {Nothing, EventArgs.Empty})))
-                Assert.IsType(Of ComponentModel.Win32Exception)(e.InnerException)
-                Assert.Contains("Process.Start", e.InnerException.StackTrace)
-            Next
+            Dim m As Reflection.MethodInfo = f.GetType().GetMethod("tsmiHelp_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            Dim e = Assert.Throws(Of Reflection.TargetInvocationException)(Sub() m.Invoke(f, {Nothing, EventArgs.Empty}))
+            Assert.IsType(Of ComponentModel.Win32Exception)(e.InnerException)
+            Assert.Contains("Process.Start", e.InnerException.StackTrace)
         End Using
     End Sub
 End Class

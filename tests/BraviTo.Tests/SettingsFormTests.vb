@@ -127,7 +127,9 @@ Public Class SettingsFormTests
             Cbo(f, "cboDXFFont").SelectedItem = "RomanS"
             Dialogs.Field(Of NumericUpDown)(f, "txtDXFsize").Value = 5
             Txt(f, "txtTextPosX").Text = "12.5"
-            Dialogs.WhenShown(Sub() Invoke(f, "btnPrintQtySettings_Click", Nothing, EventArgs.Empty),
+            ' The Qty-on-PDF group shows where itextsharp is laid out (install.sh).
+            Dialogs.Field(Of TabControl)(f, "TabControl1").SelectTab("TabPage2")
+            Dialogs.WhenShown(AddressOf Dialogs.Field(Of Button)(f, "btnPrintQtySettings").PerformClick,
                 Sub(q)
                     Dialogs.Field(Of NumericUpDown)(q, "txtQTYsize").Value = 20
                     Txt(q, "txtTextPosX").Text = "30"
@@ -220,6 +222,8 @@ Public Class SettingsFormTests
             Dim f As Form = run.Open(5)
             Dim grid As DataGridView = Dialogs.Field(Of DataGridView)(f, "DataGridView2")
             Assert.Equal({"Steel", "0.44"}, {grid.Rows(0).Cells(0).Value, grid.Rows(0).Cells(1).Value})
+            grid.CurrentCell = grid.Rows(0).Cells(1)
+            Assert.True(grid.BeginEdit(False))
             grid.Rows(0).Cells(1).Value = "0.40"
             grid.Rows.Add("Alu", "0.35")
             Chk(f, "chkCorrectUnfold").Checked = True
@@ -276,6 +280,19 @@ Public Class SettingsFormTests
             grid = Dialogs.Field(Of DataGridView)(f, "dgvWorkCenters")
             Assert.Equal({"Laser", "{OR}", True}, {grid.Rows(8).Cells(1).Value, grid.Rows(8).Cells(1).Tag, grid.Rows(2).Cells(0).Value})
             f.Close()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AWorkCentreWithoutFilterIsSavedBesideTheOthers()
+        Using run As New SettingsFormRun()
+            Directory.CreateDirectory(run.DesignData("Matprop"))
+            File.WriteAllText(run.DesignData("Matprop\Workcenters.csv"), "Laser;Material;Steel" & vbCrLf)
+            Dim f As Form = run.Open(8)
+            Dim grid As DataGridView = Dialogs.Field(Of DataGridView)(f, "dgvWorkCenters")
+            grid.Rows(grid.Rows.Add()).Cells(1).Value = "Bender"
+            Assert.Empty(PublishToolRun.Answer(Sub() SettingsFormRun.Ok(f)))
+            Assert.Equal({"Laser;Material;Steel", "Bender;;"}, File.ReadAllLines(run.DesignData("Matprop\Workcenters.csv")))
         End Using
     End Sub
 
@@ -367,6 +384,7 @@ Public Class SettingsFormTests
             SettingsFormRun.Settings("HolesPercentage") = 60
             SettingsFormRun.Settings("DXFtextHeight") = 4.5
             SettingsFormRun.Settings("PDFSheetRange") = False
+            SettingsFormRun.Settings("Plaatuitslag") = "=<G_L>x<XB>mm; t=<Thickness>mm"
             Dim f As Form = run.Open()
             Dim texts = PublishToolRun.Answer(Sub() Dialogs.Field(Of Button)(f, "btnExportSettings").PerformClick(), FileName(file, "Save"))
             Assert.Equal("Settings has been saved to the specified file", texts(1))
@@ -381,7 +399,7 @@ Public Class SettingsFormTests
             texts = PublishToolRun.Answer(Sub() Dialogs.Field(Of Button)(f, "btnImportSettings").PerformClick(), FileName(file, "Open"))
             Assert.Equal("Import of settings successfull", texts(1))
             SettingsFormRun.Settings.Reload()
-            Assert.Equal({"Thickness", 60, 4.5, False, "111222"}, {S("TopFolder"), S("HolesPercentage"), S("DXFtextHeight"), S("PDFSheetRange"), S("LayoutNumbers")})
+            Assert.Equal({"Thickness", 60, 4.5, False, "111222", "=<G_L>x<XB>mm; t=<Thickness>mm"}, {S("TopFolder"), S("HolesPercentage"), S("DXFtextHeight"), S("PDFSheetRange"), S("LayoutNumbers"), S("Plaatuitslag")})
         End Using
     End Sub
 End Class
