@@ -5,7 +5,8 @@
 # The add-in's (002) copy in out/addin/Lib/ is made by the build.
 # oleaut32's stand-in (stubs/oleaut32) goes where the system's libraries are, as oleaut32.dll is
 # Windows' own: /usr/lib, where Mono finds it also for the add-in that 002 loads from bytes.
-# The stand-ins of the Windows programs that 004 starts by name (stubs/Windows: explorer.exe, Notepad.Exe) go on the PATH, in /usr/local/bin.
+# The stand-ins of the Windows programs that 004 starts by name (stubs/Windows: explorer.exe,
+# Notepad.Exe) go on the PATH, in /usr/local/bin.
 set -e
 lib="$(dirname "$0")/../../out/addin/Lib"
 dest="${COMMON_APPDATA:-/usr/share}/GalroroMD/Assemblies"
