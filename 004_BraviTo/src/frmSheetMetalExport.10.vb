@@ -357,11 +357,7 @@ MatchNotFound:
             If tsCB0.ComboBox.SelectedValue = 2 Then
                 drawCol.Visible = False
             End If
-            ' Mono's Fill sizing leaves header-sized columns out of the width it shares, which pushed the
-            ' last columns past the right edge: each gets its header's width as a fixed one.
-            For Each col As DataGridViewColumn In DataGridView1.Columns
-                If col.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then col.Width = TextRenderer.MeasureText(col.HeaderText, DataGridView1.ColumnHeadersDefaultCellStyle.Font).Width + 12 : col.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            Next
+            FixHeaderColumnWidths()
 
             If My.Settings.SetDrawing = False Then
                 drawCol.Visible = False

@@ -467,11 +467,7 @@ Partial Public Class frmSheetMetalExport
                 ChkBox.Visible = False
             End If
 
-            ' Mono's Fill sizing leaves header-sized columns out of the width it shares, which pushed the
-            ' last columns past the right edge: each gets its header's width as a fixed one.
-            For Each col As DataGridViewColumn In DataGridView1.Columns
-                If col.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then col.Width = TextRenderer.MeasureText(col.HeaderText, DataGridView1.ColumnHeadersDefaultCellStyle.Font).Width + 12 : col.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
-            Next
+            FixHeaderColumnWidths()
 
             ' Nothing here is Color.Empty, so plain rows keep the grid's default background while
             ' alternate rows are grey.
@@ -1089,6 +1085,16 @@ Partial Public Class frmSheetMetalExport
             ReadProperties(oDoc)
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Mono's Fill sizing leaves header-sized columns out of the width it shares, which pushed the
+    ''' last columns past the right edge: each gets its header's width as a fixed one.
+    ''' </summary>
+    Private Sub FixHeaderColumnWidths()
+        For Each col As DataGridViewColumn In DataGridView1.Columns
+            If col.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then col.Width = TextRenderer.MeasureText(col.HeaderText, DataGridView1.ColumnHeadersDefaultCellStyle.Font).Width + 12 : col.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+        Next
     End Sub
 
 End Class
