@@ -21,6 +21,8 @@ Public Class DrawingScale
     ''' </summary>
     Sub New()
         IV = Marshal.GetActiveObject("Inventor.Application")
+        ' The settings form saves from another loaded copy of this library: read what it saved.
+        My.Settings.Reload()
         If My.Settings.SetScale = True Then
             Dim oDrgDoc As Inventor.DrawingDocument = IV.ActiveDocument
             Dim oDrgPropSets As Inventor.PropertySets = oDrgDoc.PropertySets()

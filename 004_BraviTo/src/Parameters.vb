@@ -47,6 +47,8 @@ Public Class Parameters
     Private invProperty As Inventor.Property
     Private iP1 As New Properties
     Public Sub CreateParams(oDoc23 As Document, Optional CE As Boolean = False, Optional Change As Boolean = False)
+        ' The settings form saves from another loaded copy of this library: read what it saved.
+        My.Settings.Reload()
         ' Runs when the CreateExtends setting is on, or when the caller forces it with CE.
         If My.MySettings.Default.CreateExtends = False And CE = False Then Exit Sub
 

@@ -267,7 +267,6 @@ Partial Public Class frmSheetMetalExport
                         strAppName,
                         MessageBoxButtons.OK,
                         MessageBoxIcon.Information)
-        pdfFlag = False
 
     End Sub
     Public Sub PublishTo3DPDF(o3DPDFAddIn As ApplicationAddIn)

@@ -45,7 +45,9 @@ Partial Public Class frmSheetMetalExport
             .RootFolder = System.Environment.SpecialFolder.Desktop
             .ShowDialog()
             If .SelectedPath <> Nothing Then
-                ' Clearing the columns also clears all rows before a new import fills the grid.
+                ' Clearing the columns also clears all rows before a new import fills the grid. The
+                ' current cell is left first, as the filter rebuild does.
+                DataGridView1.CurrentCell = Nothing
                 DataGridView1.ColumnCount = 0
                 Dim sFolder As String = .SelectedPath
                 ImportDrawings(sFolder)
@@ -59,6 +61,7 @@ Partial Public Class frmSheetMetalExport
             .RootFolder = System.Environment.SpecialFolder.Desktop
             .ShowDialog()
             If .SelectedPath <> Nothing Then
+                DataGridView1.CurrentCell = Nothing
                 DataGridView1.ColumnCount = 0
                 Dim sFolder As String = .SelectedPath
                 ImportParts(sFolder)

@@ -50,7 +50,12 @@ Partial Public Class frmSheetMetalExport
                     Case rbnExportOptionsDXF.Checked
                         SheetMetalWrite("FLAT PATTERN DXF?AcadVersion=", ".dxf", STEPAddIn, FolderPartsFlag, String.Empty)
                     Case rbnExportOptionsDWG.Checked
-                        SheetMetalWrite("FLAT PATTERN DWG?AcadVersion=", ".dwg", STEPAddIn, FolderPartsFlag, String.Empty)
+                        ' pdfFlag: the grid lists the drawings of a folder, as on the Drawings tab.
+                        If pdfFlag Then
+                            GenerateDWGfromFolder()
+                        Else
+                            SheetMetalWrite("FLAT PATTERN DWG?AcadVersion=", ".dwg", STEPAddIn, FolderPartsFlag, String.Empty)
+                        End If
                     Case rbnExportOptionsSTEP.Checked
                         STEPAddIn = IV.ApplicationAddIns.ItemById("{90AF7F40-0C01-11D5-8E83-0010B541CD80}")
                         ' The sheet-metal table exports the folded parts ("STEP folded"), the

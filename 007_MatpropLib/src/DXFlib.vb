@@ -206,9 +206,10 @@ Namespace EldevoLib
         End Function
 
         ''' <summary>
-        ''' Adds a layer with colour index strColor to the LAYER table, unless it is there.
+        ''' Adds a layer with colour index strColor (empty: 7) to the LAYER table, unless it is there.
         ''' </summary>
         Public Function NewLayer(ByVal lines As ArrayList, ByVal strLayer As String, ByVal strColor As String) As ArrayList
+            If strColor.Trim = "" Then strColor = "7"
             MatpropLib.DXFlib.NewRecord(lines, "LAYER", strLayer, "AcDbLayerTableRecord", {" 62", strColor.Trim.PadLeft(6), "  6", "CONTINUOUS"})
             Return lines
         End Function

@@ -197,8 +197,9 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ''' <summary>Every export of an imported list writes the ticked drawings, also DWG from the Models tab.</summary>
     <Fact>
-    Public Sub ImportedDrawingsExportToDxf()
+    Public Sub ImportedDrawingsExportToDxfAgainAndToDwg()
         Using d As New ExportData()
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "acad.ini"), "")
@@ -212,8 +213,14 @@ Public Class ExportTests
                 Field(Of TabControl)(f, "TabControlExport").SelectedIndex = 1
                 Field(Of RadioButton)(f, "rbnExportDrawingDXF").Checked = True
                 Assert.Contains("1 file(s) successful exported", ExportData.Export(f))
+                IO.File.Delete(IO.Path.Combine(d.Output, "plate.dxf"))
+                Assert.Contains("1 file(s) successful exported", ExportData.Export(f))
+                Assert.True(IO.File.Exists(IO.Path.Combine(d.Output, "plate.dxf")))
+                Field(Of TabControl)(f, "TabControlExport").SelectedIndex = 0
+                Field(Of RadioButton)(f, "rbnExportOptionsDWG").Checked = True
+                Assert.Contains("1 file(s) successful exported", ExportData.Export(f))
             End Using
-            Assert.True(IO.File.Exists(IO.Path.Combine(d.Output, "plate.dxf")))
+            Assert.True(IO.File.Exists(IO.Path.Combine(d.Output, "plate.dwg")))
         End Using
     End Sub
 
@@ -225,9 +232,12 @@ Public Class ExportTests
                 Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
                 CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
                 Dim grid = Field(Of DataGridView)(f, "DataGridView1")
+                ' whatever cell was current (Mono's grid failed to leave one past the first column)
+                grid.CurrentCell = grid(5, 0)
                 WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
                                                                                                    End Sub)
                 Assert.Equal({"cover", "plate"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
+                grid.CurrentCell = grid(2, 0)
                 WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
                                                                                                       End Sub)
                 Assert.Equal({"plate.idw"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))

@@ -159,20 +159,28 @@ Public Class PublishToolTests
             End Sub)
     End Sub
 
+    ''' <summary>Saves the publish tool's settings as its settings form does, from the library loaded from bytes.</summary>
+    Private Shared Sub SaveSettings(ParamArray values As Object())
+        Dim settings As Configuration.ApplicationSettingsBase = CType(Reflection.Assembly.Load(IO.File.ReadAllBytes(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BraviTo.dll"))).
+            GetType("BraviTo.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
+        For i As Integer = 0 To values.Length - 1 Step 2
+            settings(CStr(values(i))) = values(i + 1)
+        Next
+        settings.Save()
+    End Sub
+
+    ''' <summary>A setting saved in the settings form holds for the next save of the session.</summary>
     <Fact>
     Public Sub SavingASheetMetalPartWritesItsFlatPatternExtents()
         Dim dir As String = Folder()
         Dim app As Inventor.Application = StartAddIn(dir, "plateA.ipt")
-        ' The publish tool's settings, as the add-in loads the library for its on-save hook.
-        Dim settings As Configuration.ApplicationSettingsBase = CType(Reflection.Assembly.LoadFrom(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BraviTo.dll")).
-            GetType("BraviTo.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
-        Dim was As Object = settings("CreateExtends")
-        settings("CreateExtends") = True
-        Try
-            DirectCast(app.ActiveDocument, Inventor.Document).Save()
-        Finally
-            settings("CreateExtends") = was
-        End Try
+        KeepingSettings(Sub()
+                            SaveSettings("CreateExtends", False)
+                            DirectCast(app.ActiveDocument, Inventor.Document).Save()
+                            Assert.DoesNotContain("G_L", IO.File.ReadAllText(IO.Path.Combine(dir, "plateA.ipt")))
+                            SaveSettings("CreateExtends", True)
+                            DirectCast(app.ActiveDocument, Inventor.Document).Save()
+                        End Sub)
         Dim part As Xml.Linq.XElement = Xml.Linq.XElement.Load(IO.Path.Combine(dir, "plateA.ipt"))
         Dim param As Func(Of String, Xml.Linq.XElement) = Function(n) part.Elements("Parameter").Single(Function(p) CStr(p.Attribute("name")) = n)
         Assert.Equal({"12.5", "125", "true"}, {CStr(param("G_L").Attribute("value")), CStr(param("G_L").Attribute("expression")), CStr(param("G_L").Attribute("exposed"))})
@@ -185,17 +193,13 @@ Public Class PublishToolTests
     Public Sub SavingADrawingWritesItsScaleProperty()
         Dim dir As String = Folder()
         Dim app As Inventor.Application = StartAddIn(dir, "plateA.idw")
-        Dim settings As Configuration.ApplicationSettingsBase = CType(Reflection.Assembly.LoadFrom(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BraviTo.dll")).
-            GetType("BraviTo.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
-        Dim was As Object() = {settings("SetScale"), settings("ScalePropertyField")}
-        settings("SetScale") = True
-        settings("ScalePropertyField") = "Scale"
-        Try
-            DirectCast(app.ActiveDocument, Inventor.Document).Save()
-        Finally
-            settings("SetScale") = was(0)
-            settings("ScalePropertyField") = was(1)
-        End Try
+        KeepingSettings(Sub()
+                            SaveSettings("SetScale", False)
+                            DirectCast(app.ActiveDocument, Inventor.Document).Save()
+                            Assert.DoesNotContain("""Scale""", IO.File.ReadAllText(IO.Path.Combine(dir, "plateA.idw")))
+                            SaveSettings("SetScale", True, "ScalePropertyField", "Scale")
+                            DirectCast(app.ActiveDocument, Inventor.Document).Save()
+                        End Sub)
         Assert.Equal("1:4", CStr(Xml.Linq.XElement.Load(IO.Path.Combine(dir, "plateA.idw")).Descendants("Property").Single(Function(p) CStr(p.Attribute("name")) = "Scale").Attribute("value")))
     End Sub
 
