@@ -459,6 +459,9 @@ exitSub:
         Else
             DataGridView1.Columns(8).Visible = False
         End If
+        ' Mono reshares the Fill columns only on a layout, not when a column is shown or hidden, so
+        ' each toggle here lays the grid out again (else new columns end past the right edge).
+        DataGridView1.PerformLayout()
 
         My.Settings.SetKfactorColumn = tsmiKfactorColumn.Checked
         My.Settings.Save()
@@ -470,6 +473,7 @@ exitSub:
         Else
             DataGridView1.Columns(3).Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetItemColumn = tsmiItemColumn.Checked
         My.Settings.Save()
@@ -481,6 +485,7 @@ exitSub:
         Else
             DataGridView1.Columns(4).Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetItemColumn2 = tsmiItemColumn2.Checked
         My.Settings.Save()
@@ -492,6 +497,7 @@ exitSub:
         Else
             DataGridView1.Columns(11).Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetBendColumn = tsmiBendColumn.Checked
         My.Settings.Save()
@@ -503,6 +509,7 @@ exitSub:
         Else
             DataGridView1.Columns(12).Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetFeatColumn = tsmiFeatColumn.Checked
         My.Settings.Save()
@@ -515,6 +522,7 @@ exitSub:
         Else
             DataGridView1.Columns(13).Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetPolyline = tsmiPolyLineColumn.Checked
         My.Settings.Save()
@@ -528,6 +536,7 @@ exitSub:
             DataGridView1.Columns(10).Visible = False
             rbnExportOptionsPDF.Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetDrawing = tsmiDrawingColumn.Checked
         My.Settings.Save()
@@ -544,6 +553,7 @@ exitSub:
             DataGridView1.Columns(8).Visible = False
             rbnExportOptionsPDF.Visible = False
         End If
+        DataGridView1.PerformLayout()
 
         My.Settings.SetDrawing = tsmiDrawingColumn2.Checked
         My.Settings.Save()
