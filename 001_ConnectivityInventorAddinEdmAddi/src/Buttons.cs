@@ -94,11 +94,12 @@ namespace Connectivity.InventorAddin.EdmAddin
 
         protected override void Execute()
         {
-            using (Form form = new Form { Text = "Status", AutoSize = true, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterScreen })
+            using (Form form = new Form { Text = "Status", AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterScreen })
             {
-                Button ok = new Button { Text = "OK", DialogResult = DialogResult.OK, Dock = DockStyle.Bottom };
-                form.Controls.Add(new Label { Name = "lblStatus", Text = StatusText(), AutoSize = true, Dock = DockStyle.Top, Padding = new Padding(8) });
-                form.Controls.Add(ok);
+                Button ok = new Button { Text = "OK", DialogResult = DialogResult.OK };
+                FlowLayoutPanel panel = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, AutoSize = true };
+                panel.Controls.AddRange(new Control[] { new Label { Name = "lblStatus", Text = StatusText(), AutoSize = true, Padding = new Padding(8) }, ok });
+                form.Controls.Add(panel);
                 form.AcceptButton = ok;
                 form.ShowDialog();
             }
@@ -112,13 +113,13 @@ namespace Connectivity.InventorAddin.EdmAddin
 
         protected override void Execute()
         {
-            using (Form form = new Form { Text = "Connection Options", AutoSize = true, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterScreen })
+            using (Form form = new Form { Text = "Connection Options", AutoSize = true, AutoSizeMode = AutoSizeMode.GrowAndShrink, FormBorderStyle = FormBorderStyle.FixedDialog, StartPosition = FormStartPosition.CenterScreen })
             {
                 CheckBox separate = new CheckBox { Name = "chkSeparateLogin", Text = "Separate Vault and content log in", AutoSize = true, Checked = ConnectionOptionsUtil.IsSeparateLogin() };
                 CheckBox auto = new CheckBox { Name = "chkAutoSignIn", Text = "Log in automatically at start", AutoSize = true, Checked = ConnectionOptionsUtil.IsAutoSignIn() };
                 Button ok = new Button { Text = "OK", DialogResult = DialogResult.OK };
                 Button cancel = new Button { Text = "Cancel", DialogResult = DialogResult.Cancel };
-                FlowLayoutPanel panel = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, AutoSize = true, Dock = DockStyle.Fill };
+                FlowLayoutPanel panel = new FlowLayoutPanel { FlowDirection = FlowDirection.TopDown, AutoSize = true };
                 panel.Controls.AddRange(new Control[] { separate, auto, ok, cancel });
                 form.Controls.Add(panel);
                 form.AcceptButton = ok;
