@@ -20,6 +20,7 @@ Partial Public Class frmSheetMetalExport
 
     Public Sub ImportParts(oPartFolder As String)
         FolderPartsFlag = True
+        pdfFlag = False
         Dim e As Integer = 0
         rbnExportOptionsDXF.Enabled = True
         rbnExportOptionsDWG.Enabled = True

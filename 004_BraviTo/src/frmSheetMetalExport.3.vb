@@ -35,6 +35,7 @@ Partial Public Class frmSheetMetalExport
         ' filter does not leak into this load.
         partFlag = False
         pdfFlag = False
+        FolderPartsFlag = False
         oOperator = False
         tsmiQtyField.Enabled = True
         ' Tag marks which drawing kind the menu item creates: "0" for sheet-metal drawings and "1"

@@ -206,7 +206,20 @@ Partial Public Class frmSheetMetalExport
                             ' recolours the marked faces.
                             aStatus = False
 
-                            strStockNumber = DataGridView1.Rows(jRow).Cells(6).Value
+                            ' The Import Parts list holds only File Name, Export, Folder and Flat. For
+                            ' its rows, the thickness, material and dimensions of the sheet-metal
+                            ' table are read from the opened part, as SheetMetalRead reads them, and
+                            ' the table's other columns count as empty or unticked.
+                            Dim oImportRow(13) As Object
+                            If FolderPartsFlag Then
+                                Dim aPartDimensions() As String = UpdateDimensions(Part, oDrDoc, oSMdef)
+                                oImportRow(5) = aPartDimensions(1)
+                                oImportRow(6) = CType(oDrDoc, PartDocument).ActiveMaterial.DisplayName
+                                oImportRow(7) = aPartDimensions(0)
+                            End If
+                            Dim RowCell = Function(iCell As Integer) If(FolderPartsFlag, oImportRow(iCell), DataGridView1.Rows(jRow).Cells(iCell).Value)
+
+                            strStockNumber = RowCell(6)
                             strStockNumber = findIllegalChars(strStockNumber)
                             oThickNode = oFactoryNode
                             ' Stock numbers ending in Composite use the second configuration node
@@ -235,7 +248,7 @@ Partial Public Class frmSheetMetalExport
                                 If oRamCheck1.Contains(oRamDescription) Then
                                     oTypeSpecificColorDescription = "CalnerexPlasma"
                                     If oThicknessName1 = "Plasma10mm" Then
-                                        Dim StockThickness As String = DataGridView1.Rows(jRow).Cells(5).Value
+                                        Dim StockThickness As String = RowCell(5)
                                         ' Thickness text such as "12 mm" is cut at its last space,
                                         ' giving 12. Only thicknesses above 10 switch to the
                                         ' second node.
@@ -355,7 +368,7 @@ Partial Public Class frmSheetMetalExport
                             End If
 
                             'Check if Feauture lines are enabled --> Message
-                            If CheckIfFeatureLinesAreEnabled(aFactoryArray(2, 3), aFactoryArray(2, 4), jRow) = False Then
+                            If Not FolderPartsFlag AndAlso CheckIfFeatureLinesAreEnabled(aFactoryArray(2, 3), aFactoryArray(2, 4), jRow) = False Then
                                 Select Case MessageBox.Show("Feature lines disabled in Settings!" & vbCrLf & "Press OK to open Settings.", strAppName, MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation)
                                     Case DialogResult.OK
                                         Dim FEST As New frmSheetMetalSettings(IV, strSheetMetalLic, 0)
@@ -420,8 +433,8 @@ Partial Public Class frmSheetMetalExport
 
                                 strDocsiPart = strDocsiPart & vbCrLf & fPartFile & Extensie & " [iPart]"
                             Else
-                                Dim strDescription As String = DataGridView1.Rows(jRow).Cells(2).Value
-                                strThickness = DataGridView1.Rows(jRow).Cells(5).Value
+                                Dim strDescription As String = RowCell(2)
+                                strThickness = RowCell(5)
 
                                 ' With fractions, "1/4 in" becomes "1-4 in" because a slash cannot
                                 ' appear in a file or folder name.
@@ -441,15 +454,15 @@ Partial Public Class frmSheetMetalExport
                                     ExportFolder = CreateFolderStructure(strStockNumber, Replace(strThickness, " ", ""), oCustomDescription, oDocStock, ExportFolder, My.Settings.TopFolder, My.Settings.SubFolder) & "\"
                                 End If
 
-                                strProductGroup = DataGridView1.Rows(jRow).Cells(3).Value
+                                strProductGroup = RowCell(3)
                                 ' From here on, strThickness holds only the number, so "12 mm"
                                 ' becomes "12" for the file name.
                                 strThickness = strThickness.Substring(0, strThickness.LastIndexOf(" "))
-                                strStockFormat = DataGridView1.Rows(jRow).Cells(4).Value
+                                strStockFormat = RowCell(4)
                                 ' A material of "N/A" leaves strStockMaterial unset, so it adds
                                 ' nothing to the file name.
-                                If DataGridView1.Rows(jRow).Cells(7).Value <> "N/A" Then
-                                    strStockMaterial = DataGridView1.Rows(jRow).Cells(7).Value
+                                If RowCell(7) <> "N/A" Then
+                                    strStockMaterial = RowCell(7)
                                 End If
 
                                 ' Index 0 is unused. FileName2 reads the name parts from slots 1
@@ -464,15 +477,15 @@ Partial Public Class frmSheetMetalExport
                                 aStringArray(7) = strStockMaterial
 
                                 ' Parts without a flat pattern are handled here for every format
-                                ' except STEP. Multi-body parts, and runs without either licence
-                                ' flag, are unchecked and skipped. Otherwise the flat pattern is
-                                ' created and the part is saved, and closed as well when working
-                                ' inside an assembly.
+                                ' except STEP. Multi-body parts, rows of the Import Parts list, and
+                                ' runs without either licence flag, are unchecked and skipped.
+                                ' Otherwise the flat pattern is created and the part is saved, and
+                                ' closed as well when working inside an assembly.
                                 If Not oSMdef.HasFlatPattern And Extensie <> ".stp" Then
                                     If oSMdef.HasMultipleSolidBodies = True Then
                                         DataGridView1.Rows(jRow).Cells(1).Value = False
                                         Continue For
-                                    ElseIf bSheetMetalLic = True Or bPartOnlyForm = True Then
+                                    ElseIf (bSheetMetalLic = True Or bPartOnlyForm = True) And Not FolderPartsFlag Then
                                         Try
                                             oSMdef.Unfold()
                                             oDrDoc.Update2(True)
@@ -546,7 +559,7 @@ Partial Public Class frmSheetMetalExport
                                 If bSheetMetalLic = True Or bPartOnlyForm = True Then
                                     ' Column 11 asks for bend lines, column 12 for feature lines
                                     ' and column 13 for a polyline merge.
-                                    If DataGridView1.Rows(jRow).Cells(11).Value = True Then
+                                    If RowCell(11) = True Then
                                         bBendUp = True
                                         If aFactoryArray(2, 1) = "1" Then
                                             strOptionsDXF = strOptionsDXF + "&BendUpLayer=" + aFactoryArray(0, 1) + "&BendUpLayerColor=" + aFactoryArray(1, 1)
@@ -583,7 +596,7 @@ Partial Public Class frmSheetMetalExport
                                     ' Feature layers are exported when column 12 is ticked or when
                                     ' the default setting is on, and each layer also needs status
                                     ' "1".
-                                    If (DataGridView1.Rows(jRow).Cells(12).Value = True) Or (My.Settings.ExportFeatureLayersByDefault) Then
+                                    If (RowCell(12) = True) Or (My.Settings.ExportFeatureLayersByDefault) Then
                                         If aFactoryArray(2, 3) = "1" Then
                                             strOptionsDXF = strOptionsDXF + "&FeatureProfilesUpLayer=" + aFactoryArray(0, 3) + "&FeatureProfilesUpLayerColor=" + aFactoryArray(1, 3)
                                         Else
@@ -613,7 +626,7 @@ Partial Public Class frmSheetMetalExport
                                     ' A polyline merge needs both the global setting and the row's
                                     ' column 13.
                                     If My.Settings.SetPolyline Then
-                                        If DataGridView1.Rows(jRow).Cells(13).Value = True Then
+                                        If RowCell(13) = True Then
                                             strOptionsDXF = strOptionsDXF + "&MergeProfilesIntoPolyline=True"
                                         End If
                                     End If

@@ -224,6 +224,56 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ''' <summary>The ticked parts of an imported folder get their flat patterns, named with the part's own thickness, also after a drawings import.</summary>
+    <Fact>
+    Public Sub ImportedPartsExportTheirTickedFlatPatterns()
+        Using d As New ExportData(extra:=1)
+            d.SetSetting("InsertFileName", True)
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
+            Using f = d.Tool("asm.iam")
+                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
+                WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                      End Sub)
+                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                   End Sub)
+                Dim grid = Field(Of DataGridView)(f, "DataGridView1")
+                grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "strip1").Cells(1).Value = False
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+                Field(Of RadioButton)(f, "rbnExportOptionsDWG").Checked = True
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+                Assert.Equal({"cover_2mm.dwg", "cover_2mm.dxf", "plate_3mm.dwg", "plate_3mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+                ' back on the assembly's list, its rows are read again
+                f.SelectFilter(1, False)
+                ExportData.TickAll(f)
+                Field(Of RadioButton)(f, "rbnExportOptionsDXF").Checked = True
+                IO.File.Delete(IO.Path.Combine(d.Output, "plate_3mm.dxf"))
+                ExportData.Export(f)
+                Assert.Contains("Qty: 2", d.Dxf("plate_3mm.dxf"))
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>On the tool of a part, which makes flat patterns, an imported part without one is unticked and gets no file.</summary>
+    <Fact>
+    Public Sub AnImportedPartWithoutFlatPatternIsUntickedOnThePartsTool()
+        Using d As New ExportData()
+            Dim folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(d.Dir, "import")).FullName
+            IO.File.WriteAllText(IO.Path.Combine(folder, "bare.ipt"), "<Part subType=""SheetMetal"" lengthUnits=""mm""><Parameter name=""Thickness"" value=""0.1"" units=""mm""/></Part>")
+            IO.File.Copy(IO.Path.Combine(d.Dir, "cover.ipt"), IO.Path.Combine(folder, "cover.ipt"))
+            Using f = d.Tool("plate.ipt")
+                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = folder
+                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                   End Sub)
+                ExportData.TickAll(f)
+                Assert.Contains("1 file(s) successful generated", ExportData.Export(f))
+                Assert.False(CBool(Field(Of DataGridView)(f, "DataGridView1").Rows(0).Cells(1).Value))
+            End Using
+            Assert.Equal({"cover_2mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportPartsAndImportDrawingsFillTheGridFromAFolder()
         Using d As New ExportData()
