@@ -169,7 +169,8 @@ Partial Public Class frmSheetMetalExport
             'Menge schreiben
             tsmUpdateQty.Text = sFileQty
 
-            If FilterNumber <> 202 Then
+            ' The Import Parts list holds no quantities to scale.
+            If FilterNumber <> 202 And Not FolderPartsFlag Then
                 FindJobQuantity(sFileQty, False, FilterLoop)
             End If
 

@@ -254,6 +254,25 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ''' <summary>A batch step of flat patterns with the filter shown exports the imported list into its job folder.</summary>
+    <Fact>
+    Public Sub ABatchStepOfFlatPatternsRunsOnAnImportedList()
+        Using d As New ExportData()
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "Design Data", "Matprop", "Batch Configuration.xml"),
+                "<Workflow><Flat><S Name=""Filter"" Value=""1""/><S Name=""Subfolder"" Value=""DXF""/><S Name=""Export"" Value=""DXF""/></Flat></Workflow>")
+            Using f = d.Tool("asm.iam")
+                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
+                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
+                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
+                                                                                                   End Sub)
+                CType(member("tsmJobNumber"), ToolStripTextBox).Text = "J1"
+                WhenShown(Sub() f.AblaufZenvelin(Nothing, Nothing), Sub(box)
+                                                                    End Sub)
+            End Using
+            Assert.Equal({"cover_2mm.dxf", "plate_3mm.dxf"}, IO.Directory.GetFiles(IO.Path.Combine(d.Output, "J1", "DXF")).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+        End Using
+    End Sub
+
     ''' <summary>On the tool of a part, which makes flat patterns, an imported part without one is unticked and gets no file.</summary>
     <Fact>
     Public Sub AnImportedPartWithoutFlatPatternIsUntickedOnThePartsTool()
