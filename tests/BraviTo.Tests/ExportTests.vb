@@ -273,7 +273,7 @@ Public Class ExportTests
         End Using
     End Sub
 
-    ''' <summary>On the tool of a part, which makes flat patterns, an imported part without one is unticked and gets no file.</summary>
+    ''' <summary>Where the tool makes a listed part's missing flat pattern, an imported part without one is unticked and gets no file.</summary>
     <Fact>
     Public Sub AnImportedPartWithoutFlatPatternIsUntickedOnThePartsTool()
         Using d As New ExportData()
