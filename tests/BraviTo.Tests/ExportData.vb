@@ -103,6 +103,13 @@ Friend Class ExportData
         Return text
     End Function
 
+    ''' <summary>Clicks Tools ▸ Import Parts or Import Drawings (menu "tsmImportParts" or "tsmImportDrawings") with the folder chosen.</summary>
+    Friend Shared Sub Import(ByVal f As Form, ByVal menu As String, ByVal folder As String)
+        GridWorkspace.Part(Of FolderBrowserDialog)(f, "fdbFlatPatternExport").SelectedPath = folder
+        WhenShown(Sub() GridWorkspace.Part(Of ToolStripMenuItem)(f, menu).PerformClick(), Sub(box)
+                                                                                         End Sub)
+    End Sub
+
     Friend Function Dxf(ByVal name As String) As String()
         Return IO.File.ReadAllLines(IO.Path.Combine(Output, name))
     End Function

@@ -205,10 +205,7 @@ Public Class ExportTests
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "acad.ini"), "")
             d.SetSetting("AcadIniFile", IO.Path.Combine(d.Dir, "acad.ini"))
             Using f = d.Tool("asm.iam")
-                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
-                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
-                WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                      End Sub)
+                ExportData.Import(f, "tsmImportDrawings", d.Dir)
                 ExportData.TickAll(f)
                 Field(Of TabControl)(f, "TabControlExport").SelectedIndex = 1
                 Field(Of RadioButton)(f, "rbnExportDrawingDXF").Checked = True
@@ -231,12 +228,8 @@ Public Class ExportTests
             d.SetSetting("InsertFileName", True)
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
             Using f = d.Tool("asm.iam")
-                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
-                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
-                WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                      End Sub)
-                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                   End Sub)
+                ExportData.Import(f, "tsmImportDrawings", d.Dir)
+                ExportData.Import(f, "tsmImportParts", d.Dir)
                 Dim grid = Field(Of DataGridView)(f, "DataGridView1")
                 grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CStr(r.Cells(0).Value) = "strip1").Cells(1).Value = False
                 Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
@@ -261,11 +254,8 @@ Public Class ExportTests
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "Design Data", "Matprop", "Batch Configuration.xml"),
                 "<Workflow><Flat><S Name=""Filter"" Value=""1""/><S Name=""Subfolder"" Value=""DXF""/><S Name=""Export"" Value=""DXF""/></Flat></Workflow>")
             Using f = d.Tool("asm.iam")
-                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
-                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
-                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                   End Sub)
-                CType(member("tsmJobNumber"), ToolStripTextBox).Text = "J1"
+                ExportData.Import(f, "tsmImportParts", d.Dir)
+                GridWorkspace.Part(Of ToolStripTextBox)(f, "tsmJobNumber").Text = "J1"
                 WhenShown(Sub() f.AblaufZenvelin(Nothing, Nothing), Sub(box)
                                                                     End Sub)
             End Using
@@ -281,10 +271,7 @@ Public Class ExportTests
             IO.File.WriteAllText(IO.Path.Combine(folder, "bare.ipt"), "<Part subType=""SheetMetal"" lengthUnits=""mm""><Parameter name=""Thickness"" value=""0.1"" units=""mm""/></Part>")
             IO.File.Copy(IO.Path.Combine(d.Dir, "cover.ipt"), IO.Path.Combine(folder, "cover.ipt"))
             Using f = d.Tool("plate.ipt")
-                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
-                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = folder
-                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                   End Sub)
+                ExportData.Import(f, "tsmImportParts", folder)
                 ExportData.TickAll(f)
                 Assert.Contains("1 file(s) successful generated", ExportData.Export(f))
                 Assert.False(CBool(Field(Of DataGridView)(f, "DataGridView1").Rows(0).Cells(1).Value))
@@ -298,17 +285,13 @@ Public Class ExportTests
         Using d As New ExportData()
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
             Using f = d.Tool("asm.iam")
-                Dim member = Function(name As String) f.GetType().GetField("_" & name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(f)
-                CType(member("fdbFlatPatternExport"), FolderBrowserDialog).SelectedPath = d.Dir
                 Dim grid = Field(Of DataGridView)(f, "DataGridView1")
                 ' whatever cell was current (Mono's grid failed to leave one past the first column)
                 grid.CurrentCell = grid(5, 0)
-                WhenShown(Sub() CType(member("tsmImportParts"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                   End Sub)
+                ExportData.Import(f, "tsmImportParts", d.Dir)
                 Assert.Equal({"cover", "plate"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
                 grid.CurrentCell = grid(2, 0)
-                WhenShown(Sub() CType(member("tsmImportDrawings"), ToolStripMenuItem).PerformClick(), Sub(box)
-                                                                                                      End Sub)
+                ExportData.Import(f, "tsmImportDrawings", d.Dir)
                 Assert.Equal({"plate.idw"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)))
             End Using
         End Using
