@@ -59,7 +59,8 @@ Partial Public Class frmSheetMetalExport
                     ' Not ... <> is an equality test. Every list entry whose file name without
                     ' extension equals the name in column 0 is exported, so duplicate base names
                     ' in different folders each produce a DXF.
-                    If Not System.IO.Path.GetFileNameWithoutExtension(item) <> DataGridView1.Rows(x).Cells(0).Value Then 'Selecteer alleen de juiste Drawing in de lijst.
+                    ' A checked row whose drawing file does not exist is skipped, as in GeneratePDF.
+                    If Not System.IO.Path.GetFileNameWithoutExtension(item) <> DataGridView1.Rows(x).Cells(0).Value And System.IO.File.Exists(DataGridView1.Rows(x).Cells(iCell).Tag) Then 'Selecteer alleen de juiste Drawing in de lijst.
                         strDrawingProp = findDrawingProp(item, My.Settings.PDFPropertyField1)
                         i = CreateDXF(DXFAddIn, strparameters, item, strDrawingProp, i, oAblaufFolder, oExtensie, DataGridView1.Rows(x).Cells(iCell).Tag)
                     End If

@@ -187,7 +187,7 @@ Public Class DrawingExportTests
     End Sub
 
     <Fact>
-    Public Sub RowWithoutDrawingIsLeftOutAndOneFileIsNoMerge()
+    Public Sub RowWithoutDrawingIsLeftOutOfPdfAndDwgAndOneFileIsNoMerge()
         Using run As PublishToolRun = Plates()
             File.Delete(Path.Combine(run.Folder, "plate1.idw"))
             run.Open()
@@ -195,7 +195,9 @@ Public Class DrawingExportTests
             run.TickAll(True)
             Dim result As Tuple(Of String, Integer) = run.Form.GeneratePDF(CType(run.App.ApplicationAddIns.ItemById(PdfId), Inventor.TranslatorAddIn), 10, String.Empty, True)
             Assert.Equal(("Files did not merged successfully", 2), (result.Item1, result.Item2))
-            Assert.Equal({"asm.pdf", "plate2.pdf"}, Directory.GetFiles(Path.Combine(run.Folder, "out")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Settings().AcadIniFile = Path.Combine(run.Folder, "asm.iam")
+            Assert.Equal(2, run.Form.GenerateDXFfromDrawing(CType(run.App.ApplicationAddIns.ItemById("{C24E3AC4-122E-11D5-8E91-0010B541CD80}"), Inventor.TranslatorAddIn), 10, String.Empty, ".dwg"))
+            Assert.Equal({"asm.dwg", "asm.pdf", "plate2.dwg", "plate2.pdf"}, Directory.GetFiles(Path.Combine(run.Folder, "out")).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
             Assert.False(run.Form.MergePdfFiles({}, Path.Combine(run.Folder, "none.pdf")))
         End Using
     End Sub
