@@ -541,15 +541,14 @@ Partial Public Class frmSheetMetalExport
                                 End If
 
                                 ' A leading or trailing separator is trimmed by its length. For
-                                ' example, "_A_B" with "_" has length 4 and becomes the last 3
-                                ' characters, "A_B".
+                                ' example, "_A_B_" with "_" becomes "A_B".
                                 Dim iFileNameDXFLength As Long = Len(strFileNamePart) - FNameSeparator.Length
 
                                 If strFileNamePart.StartsWith(FNameSeparator) = True Then
                                     strFileNamePart = Microsoft.VisualBasic.Right(strFileNamePart, iFileNameDXFLength)
                                 End If
                                 If strFileNamePart.EndsWith(FNameSeparator) = True Then
-                                    strFileNamePart = Microsoft.VisualBasic.Left(strFileNamePart, iFileNameDXFLength)
+                                    strFileNamePart = Microsoft.VisualBasic.Left(strFileNamePart, Len(strFileNamePart) - FNameSeparator.Length)
                                 End If
 
                                 ' The name is appended to ExportFolder directly, so ExportFolder

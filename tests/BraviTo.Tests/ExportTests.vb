@@ -280,6 +280,20 @@ Public Class ExportTests
         End Using
     End Sub
 
+    ''' <summary>An empty last part of the file naming, the Item of an imported part, leaves no separator at the end of the name.</summary>
+    <Fact>
+    Public Sub AnEmptyLastNamingPartLeavesNoSeparator()
+        Using d As New ExportData()
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "Design Data", "Matprop", "DXFlayers.xml"), ExportData.Layers.Replace("Suffix=""mm""/>", "Suffix=""mm""/><SheetMetalFileNaming ID="""" Value=""Item"" Suffix=""""/>"))
+            Using f = d.Tool("asm.iam")
+                ExportData.Import(f, "tsmImportParts", d.Dir)
+                ExportData.TickAll(f)
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+            End Using
+            Assert.Equal({"cover_2mm.dxf", "plate_3mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImportPartsAndImportDrawingsFillTheGridFromAFolder()
         Using d As New ExportData()
