@@ -426,6 +426,9 @@ Partial Public Class frmSheetMetalExport
         End If
 
 
+        ' Mono sizes the box to its text, so an empty job number would leave it no width to type
+        ' in; it keeps at least its designer width.
+        tsmJobNumber.TextBox.MinimumSize = New System.Drawing.Size(82, 0)
         Try
             iProps.iProp = My.Settings.DXFJobNumberField
             Dim InvGrouPropDef As String = iProps.iProp2
