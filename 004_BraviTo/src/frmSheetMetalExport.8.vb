@@ -528,7 +528,8 @@ Partial Public Class frmSheetMetalExport
                                     End If
                                 End If
 
-                                Dim FNameSeparator = My.Settings.FileNameSeparator
+                                ' An empty Delimiter is stored as Nothing; it joins the parts with nothing.
+                                Dim FNameSeparator = If(My.Settings.FileNameSeparator, "")
                                 ' The setting word WhiteSpace stands for a single space separator.
                                 If FNameSeparator = "WhiteSpace" Then
                                     FNameSeparator = " "

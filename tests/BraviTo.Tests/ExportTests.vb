@@ -295,6 +295,24 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub AnEmptyDelimiterFromTheSettingsJoinsTheNamingPartsWithNothing()
+        Using d As New ExportData()
+            ' Dispose puts the separator back.
+            d.SetSetting("FileNameSeparator", "_")
+            Using f = d.Tool("asm.iam")
+                WhenShown(Sub() GridWorkspace.Part(Of ToolStripItem)(f, "tsmiSettings").PerformClick(),
+                          Sub(s)
+                              Field(Of TextBox)(s, "txtSeparator").Text = ""
+                              Field(Of Button)(s, "btnOkSettings").PerformClick()
+                          End Sub)
+                ExportData.TickAll(f)
+                Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
+            End Using
+            Assert.Equal({"cover2mm.dxf", "plate3mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportPartsAndImportDrawingsFillTheGridFromAFolder()
         Using d As New ExportData()
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
