@@ -110,6 +110,11 @@ Friend Class ExportData
                                                                                          End Sub)
     End Sub
 
+    ''' <summary>The names of the files exported into Output, or into its sub folder, in order.</summary>
+    Friend Function OutputFiles(Optional ByVal folder As String = "") As IEnumerable(Of String)
+        Return IO.Directory.GetFiles(IO.Path.Combine(Output, folder)).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x)
+    End Function
+
     Friend Function Dxf(ByVal name As String) As String()
         Return IO.File.ReadAllLines(IO.Path.Combine(Output, name))
     End Function

@@ -119,7 +119,7 @@ Public Class ExportTests
                 Field(Of RadioButton)(f, "rbnExportOptionsSTEPflat").Checked = True
                 Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
             End Using
-            Assert.Equal({"cover_2mm.stp", "plate_3mm.stp"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+            Assert.Equal({"cover_2mm.stp", "plate_3mm.stp"}, d.OutputFiles())
             Assert.Contains("PRODUCT('PLATE-01'", IO.File.ReadAllText(IO.Path.Combine(d.Output, "plate_3mm.stp")))
         End Using
     End Sub
@@ -235,7 +235,7 @@ Public Class ExportTests
                 Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
                 Field(Of RadioButton)(f, "rbnExportOptionsDWG").Checked = True
                 Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
-                Assert.Equal({"cover_2mm.dwg", "cover_2mm.dxf", "plate_3mm.dwg", "plate_3mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+                Assert.Equal({"cover_2mm.dwg", "cover_2mm.dxf", "plate_3mm.dwg", "plate_3mm.dxf"}, d.OutputFiles())
                 ' back on the assembly's list, its rows are read again
                 f.SelectFilter(1, False)
                 ExportData.TickAll(f)
@@ -259,7 +259,7 @@ Public Class ExportTests
                 WhenShown(Sub() f.AblaufZenvelin(Nothing, Nothing), Sub(box)
                                                                     End Sub)
             End Using
-            Assert.Equal({"cover_2mm.dxf", "plate_3mm.dxf"}, IO.Directory.GetFiles(IO.Path.Combine(d.Output, "J1", "DXF")).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+            Assert.Equal({"cover_2mm.dxf", "plate_3mm.dxf"}, d.OutputFiles(IO.Path.Combine("J1", "DXF")))
         End Using
     End Sub
 
@@ -276,7 +276,7 @@ Public Class ExportTests
                 Assert.Contains("1 file(s) successful generated", ExportData.Export(f))
                 Assert.False(CBool(Field(Of DataGridView)(f, "DataGridView1").Rows(0).Cells(1).Value))
             End Using
-            Assert.Equal({"cover_2mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)))
+            Assert.Equal({"cover_2mm.dxf"}, d.OutputFiles())
         End Using
     End Sub
 
@@ -290,7 +290,7 @@ Public Class ExportTests
                 ExportData.TickAll(f)
                 Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
             End Using
-            Assert.Equal({"cover_2mm.dxf", "plate_3mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+            Assert.Equal({"cover_2mm.dxf", "plate_3mm.dxf"}, d.OutputFiles())
         End Using
     End Sub
 
@@ -308,7 +308,7 @@ Public Class ExportTests
                 ExportData.TickAll(f)
                 Assert.Contains("2 file(s) successful generated", ExportData.Export(f))
             End Using
-            Assert.Equal({"cover2mm.dxf", "plate3mm.dxf"}, IO.Directory.GetFiles(d.Output).Select(Function(x) IO.Path.GetFileName(x)).OrderBy(Function(x) x))
+            Assert.Equal({"cover2mm.dxf", "plate3mm.dxf"}, d.OutputFiles())
         End Using
     End Sub
 
