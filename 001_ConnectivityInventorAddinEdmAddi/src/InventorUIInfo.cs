@@ -173,6 +173,8 @@ namespace Connectivity.InventorAddin.EdmAddin
             // Children are always appended in Items order with ElementLocation.Ignore, so each
             // child goes directly into the popup's ChildControls.
             CommandControl vaultTopLevelMenu = BuildAppMenuItem(parentControls, elementContainer, elementContainerLocation);
+            if (vaultTopLevelMenu == null)
+                return null;
             IEnumerable<UIElement> elements = elementContainer.Items;
             foreach (var uiElem in elements)
                 BuildAppMenuItem(vaultTopLevelMenu.ChildControls, uiElem, ElementLocation.Ignore);
