@@ -74,9 +74,8 @@ namespace Connectivity.InventorAddin.EdmAddin.UI
 
                 if (_idToVariants.ContainsKey(id))
                 {
-                    IEnumerable<ElementId> ret = _idToVariants[id].AsEnumerable();
-                    foreach (ElementId romans in ret)
-                        _excludedElementIds.Add(romans);
+                    foreach (ElementId variantId in _idToVariants[id])
+                        _excludedElementIds.Add(variantId);
                 }
             }
         }
