@@ -223,7 +223,7 @@ namespace Connectivity.InventorAddin.EdmAddin
         /// </summary>
         internal void UpdateMenus()
         {
-            if (m_InventorApplication == null) return; ;
+            if (m_InventorApplication == null) return;
 
             if (m_environmentsFileMenu.Count < 1) return;
 

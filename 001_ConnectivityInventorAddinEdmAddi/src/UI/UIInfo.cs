@@ -130,7 +130,6 @@ namespace Connectivity.InventorAddin.EdmAddin.UI
             _idToShortcutKey[ElementId.RefreshRevisionTop] = "R";
             _idToShortcutKey[ElementId.VaultDataMapping] = "MD";
             _idToShortcutKey[ElementId.VaultDataCardTop] = "S";
-            _idToShortcutKey[ElementId.VaultOption] = "V";
             _idToShortcutKey[ElementId.VaultPropertyWriteBack] = "D";
             _idToShortcutKey[ElementId.VaultChangeCategoryTop] = "CC";
             _idToShortcutKey[ElementId.VaultChangeStateTop] = "NG";
