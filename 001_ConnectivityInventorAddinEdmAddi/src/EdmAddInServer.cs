@@ -333,7 +333,7 @@ namespace Connectivity.InventorAddin.EdmAddin
                         Inventor.CommandCategory cmdCategory = (Inventor.CommandCategory)it.Current;
                         if (cmdCategory.InternalName == "DMServerConnections")
                         {
-                            m_dmCmdCategory = (Inventor.CommandCategory)it.Current;
+                            m_dmCmdCategory = cmdCategory;
                             break;
                         }
                     }
@@ -481,7 +481,7 @@ namespace Connectivity.InventorAddin.EdmAddin
         private void OnAddinUnregistered(object sender, EdmSecurity.AddinRegistryationEventArgs e)
         {
             if (IsAddinFullRibbonConsumer(e.AddinName))
-                m_ribbonConsumers &= ((TypesOfRibbonConsumer)(~TypesOfRibbonConsumer.Full));
+                m_ribbonConsumers &= ~TypesOfRibbonConsumer.Full;
             UIHelper.Instance.OnEnvironmentChange(
                 null, Inventor.EventTimingEnum.kBefore, m_ribbonConsumers);
             UpdateMenus();

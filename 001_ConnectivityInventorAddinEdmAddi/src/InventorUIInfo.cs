@@ -35,7 +35,7 @@ namespace Connectivity.InventorAddin.EdmAddin
         protected override void BuildAppMenus()
         {
             Inventor.UserInterfaceManager uiManager = _inventorApp.UserInterfaceManager;
-            CommandControls fileBrowserControls = uiManager.FileBrowserControls as CommandControls;
+            CommandControls fileBrowserControls = uiManager.FileBrowserControls;
 
             // A snapshot of AppMenuItems is taken, and null entries are skipped.
             var itemsToAdd = new List<System.Tuple<ElementLocation, UIElement>>(AppMenuItems);
@@ -55,7 +55,7 @@ namespace Connectivity.InventorAddin.EdmAddin
 
         private static stdole.IPictureDisp IconToPicture(System.Drawing.Icon icon)
         {
-            return Support.IconToIPicture(icon) as stdole.IPictureDisp;
+            return Support.IconToIPicture(icon);
         }
 
         /// <summary>
@@ -84,7 +84,7 @@ namespace Connectivity.InventorAddin.EdmAddin
                                                         "",
                                                         iconSmall,
                                                         iconLarge,
-                                                        ButtonDisplayEnum.kDisplayTextInLearningMode) as ButtonDefinition;
+                                                        ButtonDisplayEnum.kDisplayTextInLearningMode);
 
             if (btnDef != null)
             {
@@ -175,8 +175,7 @@ namespace Connectivity.InventorAddin.EdmAddin
             CommandControl vaultTopLevelMenu = BuildAppMenuItem(parentControls, elementContainer, elementContainerLocation);
             if (vaultTopLevelMenu == null)
                 return null;
-            IEnumerable<UIElement> elements = elementContainer.Items;
-            foreach (var uiElem in elements)
+            foreach (var uiElem in elementContainer.Items)
                 BuildAppMenuItem(vaultTopLevelMenu.ChildControls, uiElem, ElementLocation.Ignore);
             return vaultTopLevelMenu;
         }
@@ -338,7 +337,7 @@ namespace Connectivity.InventorAddin.EdmAddin
                             else //add the button to the panel page based on path[3]
                             {
                                 commandControl = indexableCommandControls.AddButton(btnDef,
-                                                                                    (element is UI.RibbonButton) ? (element as UI.RibbonButton).Size == UI.Size.Large : true,
+                                                                                    buttonElement != null ? buttonElement.Size == UI.Size.Large : true,
                                                                                     true,
                                                                                     ribbonPath[3],
                                                                                     false);
@@ -346,7 +345,7 @@ namespace Connectivity.InventorAddin.EdmAddin
                         }
                         else
                             commandControl = targetCommandControlPointedByPath3.ChildControls.AddButton(btnDef,
-                                                                                                        (element is UI.RibbonButton) ? (element as UI.RibbonButton).Size == UI.Size.Large : true,
+                                                                                                        buttonElement != null ? buttonElement.Size == UI.Size.Large : true,
                                                                                                         true,
                                                                                                         ribbonPath[4],
                                                                                                         insertBefore);
@@ -362,7 +361,7 @@ namespace Connectivity.InventorAddin.EdmAddin
             else //insert the button at the top
             {
                 commandControl = ribbonPanel.CommandControls.AddButton(btnDef,
-                                                                        (element is UI.RibbonButton) ? (element as UI.RibbonButton).Size == UI.Size.Large : true,
+                                                                        buttonElement != null ? buttonElement.Size == UI.Size.Large : true,
                                                                         true,
                                                                         "",
                                                                         false);
