@@ -22,8 +22,8 @@ Namespace Autodesk.DataManagement.Client.Framework.Vault.Forms.Currency.Connecti
             AutoSize = True
             txtServer.Text = System.Environment.GetEnvironmentVariable("VAULT_SERVER")
             Dim grid As New TableLayoutPanel With {.ColumnCount = 2, .AutoSize = True, .Dock = DockStyle.Fill}
-            For Each row In {Tuple.Create("Server", CType(txtServer, Control)), Tuple.Create("Vault", CType(txtVault, Control)),
-                             Tuple.Create("User Name", CType(txtUser, Control)), Tuple.Create("Password", CType(txtPassword, Control))}
+            For Each row In {Tuple.Create("Server", txtServer), Tuple.Create("Vault", txtVault),
+                             Tuple.Create("User Name", txtUser), Tuple.Create("Password", txtPassword)}
                 grid.Controls.Add(New Label With {.Text = row.Item1, .AutoSize = True})
                 grid.Controls.Add(row.Item2)
             Next
