@@ -232,17 +232,17 @@ Public Class GridMenuTests
             f.Show()
             Dim box As ComboBox = GridWorkspace.Part(Of ComboBox)(f, "cboFlatPatternMap")
             Dim folder As RadioButton = GridWorkspace.Part(Of RadioButton)(f, "rbnFlatPatternFolder")
-            Dim sub1 As CheckBox = GridWorkspace.Part(Of CheckBox)(f, "chkFlatPatternSubFolders")
+            Dim subFolders As CheckBox = GridWorkspace.Part(Of CheckBox)(f, "chkFlatPatternSubFolders")
             Dim subName As TextBox = GridWorkspace.Part(Of TextBox)(f, "txtFlatPatternSubFolder")
             Dim part As String = Path.Combine(ws.Dir, "plate.ipt")
             folder.Checked = True
-            Assert.True(box.Enabled And Not sub1.Enabled)
+            Assert.True(box.Enabled And Not subFolders.Enabled)
             WhenShown(Sub() GridWorkspace.Part(Of Button)(f, "btnFlatPatternMap").PerformClick(),
                       Sub(d) GridWorkspace.Part(Of FolderBrowserDialog)(f, "fdbFlatPatternExport").SelectedPath = Path.Combine(ws.Dir, "sub"))
             Assert.Equal(Path.Combine(ws.Dir, "sub"), box.Text)
             Assert.Equal(Path.Combine(ws.Dir, "sub") & "\", f.FolderLocation(part, ""))
             GridWorkspace.Part(Of RadioButton)(f, "rbnFlatPatternLocation").Checked = True
-            sub1.Checked = True
+            subFolders.Checked = True
             Assert.True(Not box.Enabled And subName.Enabled)
             subName.Text = "DXF"
             Assert.Equal(ws.Dir & "\DXF\", f.FolderLocation(part, ""))

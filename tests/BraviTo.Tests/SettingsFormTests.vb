@@ -165,8 +165,8 @@ Public Class SettingsFormTests
             Chk(f, "chkFileNamePDF").Checked = True
             Cbo(f, "cboPropertyFieldPDF1").Text = "Part Number"
             Chk(f, "chkFolderStructurePDF1").Checked = True
-            Dim steps As CheckedListBox = Dialogs.Field(Of CheckedListBox)(f, "chkSTEPFileName")
-            steps.SetItemChecked(1, True)
+            Dim stepNaming As CheckedListBox = Dialogs.Field(Of CheckedListBox)(f, "chkSTEPFileName")
+            stepNaming.SetItemChecked(1, True)
             Txt(f, "txtSeparatorSTEP").Text = "+"
             Chk(f, "chkCreateFoldersSTEP").Checked = True
             Cbo(f, "cboTopFolderSTEP").SelectedItem = "Stock number"

@@ -30,9 +30,9 @@ Public Class VaultFileTests
 
     ''' <summary>Puts a file into $/Parts (or the folder given) through the replacement, as version 1.</summary>
     Private Shared Sub Seed(name As String, content As String, Optional folder As String = "$/Parts")
-        Dim parts As WS.Folder = Conn.WebServiceManager.DocumentService.GetFolderByPath(folder)
+        Dim target As WS.Folder = Conn.WebServiceManager.DocumentService.GetFolderByPath(folder)
         Using s As New MemoryStream(Text.Encoding.UTF8.GetBytes(content))
-            Conn.FileManager.AddFile(New Autodesk.DataManagement.Client.Framework.Vault.Currency.Entities.Folder(Conn, parts), name, "seed", DateTime.Now,
+            Conn.FileManager.AddFile(New Autodesk.DataManagement.Client.Framework.Vault.Currency.Entities.Folder(Conn, target), name, "seed", DateTime.Now,
                                      Nothing, Nothing, WS.FileClassification.None, False, s)
         End Using
     End Sub
