@@ -108,10 +108,8 @@ Namespace InventorEldeVo
             Dim zeroDocToolsTab As Inventor.RibbonTab = zeroDocRibbon.RibbonTabs.Item("id_TabTools")
 
             ' Get the Tools menus from the other ribbons
-            Dim partToolsTab As Inventor.RibbonTab = assemblyRibbon.RibbonTabs.Item("id_TabAssemble")
-            ' Go by the tab ids rather than the names: partToolsTab holds the assembly Assemble
-            ' tab and AssemblyToolsTab holds the Weld tab.
-            Dim AssemblyToolsTab As Inventor.RibbonTab = assemblyRibbon.RibbonTabs.Item("id_TabWeld")
+            Dim assemblyAssembleTab As Inventor.RibbonTab = assemblyRibbon.RibbonTabs.Item("id_TabAssemble")
+            Dim assemblyWeldTab As Inventor.RibbonTab = assemblyRibbon.RibbonTabs.Item("id_TabWeld")
             Dim partModelTab As Inventor.RibbonTab = partRibbon.RibbonTabs.Item("id_TabModel")
             Dim partSheetMetalTab As Inventor.RibbonTab = partRibbon.RibbonTabs.Item("id_TabSheetMetal")
             Dim FlatPatternTab As Inventor.RibbonTab = partRibbon.RibbonTabs.Item("id_TabFlatPattern")
@@ -132,19 +130,19 @@ Namespace InventorEldeVo
 
             'Obtain the assemblypanel if exists
             Try
-                EldeVoAssemblepanel = partToolsTab.RibbonPanels.Item("RibbonUIEldeVoPanel")
+                EldeVoAssemblepanel = assemblyAssembleTab.RibbonPanels.Item("RibbonUIEldeVoPanel")
             Catch ex As Exception
                 ' The panel is inserted before the id_PanelP_ShowPanels panel, because the last
                 ' argument is True.
-                EldeVoAssemblepanel = partToolsTab.RibbonPanels.Add("EldeVo", "RibbonUIEldeVoPanel", AddInClientID(), "id_PanelP_ShowPanels", True)
+                EldeVoAssemblepanel = assemblyAssembleTab.RibbonPanels.Add("EldeVo", "RibbonUIEldeVoPanel", AddInClientID(), "id_PanelP_ShowPanels", True)
             End Try
 
 
             'Obtain the weldpanel if exists
             Try
-                EldeVoWeldpanel = AssemblyToolsTab.RibbonPanels.Item("RibbonUIEldeVoPanel")
+                EldeVoWeldpanel = assemblyWeldTab.RibbonPanels.Item("RibbonUIEldeVoPanel")
             Catch ex As Exception
-                EldeVoWeldpanel = AssemblyToolsTab.RibbonPanels.Add("EldeVo", "RibbonUIEldeVoPanel", AddInClientID(), "id_PanelP_ShowPanels", True)
+                EldeVoWeldpanel = assemblyWeldTab.RibbonPanels.Add("EldeVo", "RibbonUIEldeVoPanel", AddInClientID(), "id_PanelP_ShowPanels", True)
             End Try
 
             'Obtain the sheetmetalpanel.
@@ -211,7 +209,7 @@ Namespace InventorEldeVo
 
             ' The method is found by name. If it is absent, GetMethod returns Nothing and the
             ' Invoke call throws.
-            Dim dllRes = v.GetType().GetMethod("StartPublishTool").Invoke(v, Nothing)
+            v.GetType().GetMethod("StartPublishTool").Invoke(v, Nothing)
 
         End Sub
 
