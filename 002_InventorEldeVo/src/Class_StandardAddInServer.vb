@@ -226,10 +226,8 @@ Namespace InventorEldeVo
             Dim v_class As String = "EldevoPublishTool.clsDefaultClass"
             Dim dll As Reflection.Assembly = Assembly.Load(System.IO.File.ReadAllBytes(BraviToExist))
             Dim oType As Type = dll.GetType(v_class)
-            ' This local shadows the AssemblyFolder field with the same path.
-            Dim AssemblyFolder As String = My.Application.Info.DirectoryPath & "\"
             Dim v As Object = Activator.CreateInstance(oType, {g_inventorApplication, _lic, True, AssemblyFolder})
-            Dim dllRes = v.GetType().GetMethod("StartPublishTool").Invoke(v, Nothing)
+            v.GetType().GetMethod("StartPublishTool").Invoke(v, Nothing)
 
         End Sub
 
@@ -245,9 +243,8 @@ Namespace InventorEldeVo
             Dim v_class As String = "EldevoPublishTool.clsDefaultClass"
             Dim dll As Reflection.Assembly = Assembly.Load(System.IO.File.ReadAllBytes(BraviToExist))
             Dim oType As Type = dll.GetType(v_class)
-            Dim AssemblyFolder As String = My.Application.Info.DirectoryPath & "\"
             Dim v As Object = Activator.CreateInstance(oType, {g_inventorApplication, _lic, True, AssemblyFolder})
-            Dim dllRes = v.GetType().GetMethod("StartPublishToolSettings").Invoke(v, Nothing)
+            v.GetType().GetMethod("StartPublishToolSettings").Invoke(v, Nothing)
 
         End Sub
 
@@ -264,7 +261,7 @@ Namespace InventorEldeVo
             Dim dll As Reflection.Assembly = Assembly.Load(System.IO.File.ReadAllBytes(EldeVoActivationExist))
             Dim oType As Type = dll.GetType(v_class)
             Dim v As Object = Activator.CreateInstance(oType, {strVersion, "Publish Tool", AssemblyFolder})
-            Dim dllRes = v.GetType().GetMethod("StartActivation").Invoke(v, Nothing)
+            v.GetType().GetMethod("StartActivation").Invoke(v, Nothing)
 
         End Sub
 
