@@ -61,14 +61,14 @@ Public Class frmActivation
             End If
         End If
 
-        Dim sSPSheetmetal As String = Nothing
+        Dim sServicePack As String = Nothing
 
         ' The service pack is appended only for major versions below 21.
         If g_inventorApplication.SoftwareVersion.Major < 21 Then
-            sSPSheetmetal = " SP" & g_inventorApplication.SoftwareVersion.ServicePack
+            sServicePack = " SP" & g_inventorApplication.SoftwareVersion.ServicePack
         End If
 
-        grpInventorVersion.Text = "Inventor " & g_inventorApplication.SoftwareVersion.DisplayVersion & sSPSheetmetal
+        grpInventorVersion.Text = "Inventor " & g_inventorApplication.SoftwareVersion.DisplayVersion & sServicePack
         tsCopyright.Text = My.Application.Info.Copyright
         Me.PictureBox1.Image = My.Resources.LogoPublishTool.ToBitmap
 
