@@ -27,12 +27,9 @@ Public Module SearchForDrawing
         ' Declared As Object, so the WebServiceManager calls are late-bound. On a Nothing
         ' connection they throw at run time.
         Dim mConn As Object = VaultConnection(False, WelkeHandler)
-        Dim VaultWorkingFolder As String = Nothing
 
         ' get login folder
-        VaultWorkingFolder = mConn.WebServiceManager.DocumentService.GetRequiredWorkingFolderLocation
-
-        Return VaultWorkingFolder
+        Return mConn.WebServiceManager.DocumentService.GetRequiredWorkingFolderLocation
 
 
     End Function
@@ -153,7 +150,7 @@ Public Module SearchForDrawing
 
     Public Function getFileIteration(nameOfFile As String, connection As Connection) As FileIteration
         Dim searchConditions(0) As SrchCond
-        Dim searchCond As Long = 1
+        Dim searchOperator As Long = 1
         Dim propDefs As PropDef() = _
             connection.WebServiceManager.PropertyService.
             GetPropertyDefinitionsByEntityClassId("FILE")
@@ -168,7 +165,7 @@ Public Module SearchForDrawing
         Dim searchCondition As New SrchCond()
         searchCondition.PropDefId = propDef.Id
         searchCondition.PropTyp = PropertySearchType.SingleProperty
-        searchCondition.SrchOper = searchCond
+        searchCondition.SrchOper = searchOperator
         searchCondition.SrchTxt = nameOfFile
         searchConditions(0) = searchCondition
 
@@ -463,13 +460,13 @@ Public Module SearchForDrawing
         ' from its Vault subfolder.
         Dim oPfad As String = IO.Path.Combine(userEldevoFolder, "Eldevo\Buttonizer")
 
-        Dim test As Assembly = Assembly.GetExecutingAssembly
-        For Each assemblyString In test.GetReferencedAssemblies
+        Dim executingAssembly As Assembly = Assembly.GetExecutingAssembly
+        For Each referencedAssembly In executingAssembly.GetReferencedAssemblies
             ' Compares simple names only, the text before the first comma, so any version of a
             ' referenced assembly matches. args.Name must contain a comma, or Substring is given
             ' -1 and throws. The first match returns even when the DLL is absent, and the result
             ' is then Nothing.
-            If assemblyString.FullName.Substring(0, assemblyString.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+            If referencedAssembly.FullName.Substring(0, referencedAssembly.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
                 Dim struserfolder = oPfad & "\Vault\"
 
                 Dim oDLL As String = struserfolder & args.Name.Substring(0, args.Name.IndexOf(",")) & ".dll"
@@ -480,7 +477,7 @@ Public Module SearchForDrawing
 
                 Return myAssembly  'Load dll
             End If
-        Next assemblyString
+        Next referencedAssembly
 
         Return Nothing
     End Function
