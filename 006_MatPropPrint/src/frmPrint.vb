@@ -78,7 +78,7 @@ Public Class frmPrint
 
         ' The composed text has to match one of the designer's items exactly, for example "300
         ' DPI", or it will not select that entry.
-        cbVectorResolutionPDF.Text = My.Settings.PDFResolution2 & " DPI".ToString
+        cbVectorResolutionPDF.Text = My.Settings.PDFResolution2 & " DPI"
 
     End Sub
 
@@ -95,7 +95,7 @@ Public Class frmPrint
             oPrintMgr.AllColorsAsBlack = chkA4AllColorsAsBlack.Checked
             oPrintMgr.NumberOfCopies = 1
             ' Only the first sheet decides the orientation, even when every sheet is printed.
-            If _invApp.ActiveDocument.Sheets.Item(1).Orientation = 10242 Then
+            If _invApp.ActiveDocument.Sheets.Item(1).Orientation = PageOrientationTypeEnum.kLandscapePageOrientation Then
                 oPrintMgr.Orientation = PrintOrientationEnum.kLandscapeOrientation
             Else
                 oPrintMgr.Orientation = PrintOrientationEnum.kPortraitOrientation
@@ -130,7 +130,7 @@ Public Class frmPrint
             oPrintMgr.ColorMode = PrintColorModeEnum.kPrintDefaultColorMode
             oPrintMgr.AllColorsAsBlack = chkA3AllColorsAsBlack.Checked
             oPrintMgr.NumberOfCopies = 1
-            If _invApp.ActiveDocument.Sheets.Item(1).Orientation = 10242 Then
+            If _invApp.ActiveDocument.Sheets.Item(1).Orientation = PageOrientationTypeEnum.kLandscapePageOrientation Then
                 oPrintMgr.Orientation = PrintOrientationEnum.kLandscapeOrientation
             Else
                 oPrintMgr.Orientation = PrintOrientationEnum.kPortraitOrientation
