@@ -29,9 +29,9 @@ Public Class DrawingScale
             Dim oDrgPropSet As Inventor.PropertySet
             oDrgPropSet = oDrgPropSets.Item("{D5CDD505-2E9C-101B-9397-08002B2CF9AE}")
             Dim scaleValue As String = ConvScale(oDrgDoc.Sheets.Item(1).DrawingViews.Item(1).Scale)
-            Dim MCI_OLDrgDoc As Inventor.Document = oDrgDoc
-            UpdateCustomiProperty(MCI_OLDrgDoc, My.Settings.ScalePropertyField, scaleValue)
-            oDrgDoc = MCI_OLDrgDoc
+            Dim oDoc As Inventor.Document = oDrgDoc
+            UpdateCustomiProperty(oDoc, My.Settings.ScalePropertyField, scaleValue)
+            oDrgDoc = oDoc
         End If
     End Sub
     ''' <summary>

@@ -79,7 +79,7 @@ Public Class Parameters
         End If
 
 
-        Dim oDoc2 As ComponentDefinition = CType(oDoc23, PartDocument).ComponentDefinition
+        Dim oCompDef As ComponentDefinition = CType(oDoc23, PartDocument).ComponentDefinition
         Dim SM_CompDef As SheetMetalComponentDefinition = Nothing
         Dim tmpLength As Double = 0
         Dim tmpWidth As Double = 0
@@ -97,13 +97,13 @@ Public Class Parameters
         End Select
 
 
-        If TypeOf oDoc2 Is ComponentDefinition Then
+        If TypeOf oCompDef Is ComponentDefinition Then
 
             If oDoc23.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
 
                 ' This cast depends on the subtype check above.
                 SM_CompDef = CType(oDoc23, PartDocument).ComponentDefinition
-                Dim uomToInternalFactor As Double
+                Dim internalToUomFactor As Double
                 Dim uom_ As Integer
                 If SM_CompDef IsNot Nothing Then
                     If SM_CompDef.HasFlatPattern Then
@@ -113,19 +113,19 @@ Public Class Parameters
                         ' They also stay 0 when there is no flat pattern.
                         If oDoc23.UnitsOfMeasure.LengthUnits = UnitsTypeEnum.kMillimeterLengthUnits Then
                             uom_ = UnitsTypeEnum.kMillimeterLengthUnits
-                            uomToInternalFactor = 10
+                            internalToUomFactor = 10
                         ElseIf oDoc23.UnitsOfMeasure.LengthUnits = UnitsTypeEnum.kInchLengthUnits Then
                             uom_ = UnitsTypeEnum.kInchLengthUnits
-                            uomToInternalFactor = 0.393700787401575
+                            internalToUomFactor = 0.393700787401575
                         End If
-                        tmpLength = CType(FormatNumber(SM_CompDef.FlatPattern.Length * uomToInternalFactor, decim), Double)
-                        tmpWidth = CType(FormatNumber(SM_CompDef.FlatPattern.Width * uomToInternalFactor, decim), Double)
+                        tmpLength = CType(FormatNumber(SM_CompDef.FlatPattern.Length * internalToUomFactor, decim), Double)
+                        tmpWidth = CType(FormatNumber(SM_CompDef.FlatPattern.Width * internalToUomFactor, decim), Double)
                     End If
                 End If
 
 
 
-                Dim oParams As Inventor.Parameters = CType(oDoc2.Parameters, Inventor.Parameters)
+                Dim oParams As Inventor.Parameters = CType(oCompDef.Parameters, Inventor.Parameters)
                 For Each oParam As Parameter In oParams
 
                     ' Matches both the English and the German name of the thickness parameter.
@@ -152,7 +152,7 @@ Public Class Parameters
                     End If
                 Next
 
-                Dim oUserParams As UserParameters = CType(oDoc2.Parameters.UserParameters, UserParameters)
+                Dim oUserParams As UserParameters = CType(oCompDef.Parameters.UserParameters, UserParameters)
                 Dim bHasLength As Boolean
                 Dim bHasWidth As Boolean
                 If oUserParams.Count > 0 Then
@@ -182,7 +182,7 @@ Public Class Parameters
                     End If
                 Else
                     'checking GL decimal places
-                    If ((tmpLength.ToString = Convert.ToDecimal(oUserParams("G_L").Value * uomToInternalFactor).ToString("0.####")) And (uomPrecision = oUserParams("G_L").CustomPropertyFormat.Precision)) Then
+                    If ((tmpLength.ToString = Convert.ToDecimal(oUserParams("G_L").Value * internalToUomFactor).ToString("0.####")) And (uomPrecision = oUserParams("G_L").CustomPropertyFormat.Precision)) Then
                         ParamsCount2 = 0
                     Else
                         ParamsCount2 = 1
@@ -213,7 +213,7 @@ Public Class Parameters
                     End If
                 Else
                     'checking XB decimal places
-                    If ((tmpWidth.ToString = Convert.ToDecimal(oUserParams("XB").Value * uomToInternalFactor).ToString("0.####")) And (uomPrecision = oUserParams("XB").CustomPropertyFormat.Precision)) Then
+                    If ((tmpWidth.ToString = Convert.ToDecimal(oUserParams("XB").Value * internalToUomFactor).ToString("0.####")) And (uomPrecision = oUserParams("XB").CustomPropertyFormat.Precision)) Then
                         ParamsCount4 = 0
                     Else
                         ParamsCount4 = 1
