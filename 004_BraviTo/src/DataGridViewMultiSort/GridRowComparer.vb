@@ -23,9 +23,7 @@ Public Class GridRowComparer
         Dim DataGridViewRow1 As DataGridViewRow = CType(x, DataGridViewRow)
         Dim DataGridViewRow2 As DataGridViewRow = CType(y, DataGridViewRow)
 
-        Dim result As Integer = compareResult(DataGridViewRow1, DataGridViewRow2, 0)
-
-        Return result
+        Return compareResult(DataGridViewRow1, DataGridViewRow2, 0)
     End Function
 
 
@@ -34,7 +32,7 @@ Public Class GridRowComparer
     ''' </summary>
     Public Function compareResult(ByVal DataGridViewRow1 As DataGridViewRow, ByVal DataGridViewRow2 As DataGridViewRow, ByVal i As Integer) As Integer
         Dim dgvColumn As DataGridViewColumn = _columnList(i).Key
-        Dim iNegation As Integer
+        Dim comparison As Integer
 
         Dim sortNegation As Integer = 0
         If _columnList(i).Value Then
@@ -51,11 +49,11 @@ Public Class GridRowComparer
         ' Null or empty text counts as smallest, so empty cells come first ascending and last
         ' descending.
         If (X Is Nothing OrElse X = String.Empty) AndAlso Not (Y Is Nothing OrElse Y = String.Empty) Then
-            iNegation = -1 * sortNegation
+            comparison = -1 * sortNegation
         ElseIf Not (X Is Nothing OrElse X = String.Empty) AndAlso (Y Is Nothing OrElse Y = String.Empty) Then
-            iNegation = 1 * sortNegation
+            comparison = 1 * sortNegation
         ElseIf (X Is Nothing OrElse X = String.Empty) AndAlso (Y Is Nothing OrElse Y = String.Empty) Then
-            iNegation = 0
+            comparison = 0
         Else
             ' Double columns compare numerically, so 9 sorts before 10; other types compare as
             ' text, where "10" sorts before "9".
@@ -64,23 +62,23 @@ Public Class GridRowComparer
                 Dim b As Double = Convert.ToDouble(Y)
 
                 If a > b Then
-                    iNegation = 1
+                    comparison = 1
                 ElseIf a < b Then
-                    iNegation = -1
+                    comparison = -1
                 Else
-                    iNegation = 0
+                    comparison = 0
                 End If
             Else
-                iNegation = String.Compare(X, Y)
+                comparison = String.Compare(X, Y)
             End If
-            iNegation = iNegation * sortNegation
-            If iNegation = 0 AndAlso i <> _columnList.Count - 1 Then
+            comparison = comparison * sortNegation
+            If comparison = 0 AndAlso i <> _columnList.Count - 1 Then
                 i = i + 1
-                iNegation = compareResult(DataGridViewRow1, DataGridViewRow2, i)
+                comparison = compareResult(DataGridViewRow1, DataGridViewRow2, i)
             End If
         End If
 
-        Return iNegation
+        Return comparison
     End Function
 End Class
 End Namespace
