@@ -277,7 +277,7 @@ Partial Public Class frmSheetMetalSettings
         End If
 
         ' For example, 300 is shown as "300 DPI".
-        Me.cboPDFResolution.Text = My.Settings.PDFResolution & " DPI".ToString()
+        Me.cboPDFResolution.Text = My.Settings.PDFResolution & " DPI"
 
         ' Only the value 1 checks the box. Any other value leaves the designer state.
         If My.Settings.PDFColorsBlack = 1 Then
@@ -432,7 +432,7 @@ Partial Public Class frmSheetMetalSettings
                 Next i
                 ' Editing the k-factor table and the unfold check are enabled only for this
                 ' library access value.
-                If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = 54018 Then
+                If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = Inventor.StylesLibraryAccessEnum.kReadWriteStylesLibraryAccess Then
                     DataGridView2.ReadOnly = False
                     kfactorName.ReadOnly = False
                     kfactorValue.ReadOnly = False
@@ -447,7 +447,7 @@ Partial Public Class frmSheetMetalSettings
         Else
             ' Same rule as when the file exists, so without the file the grid starts empty but can
             ' be edited.
-            If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = 54018 Then
+            If oDesignProjectMgr.ActiveDesignProject.StylesLibraryAccess = Inventor.StylesLibraryAccessEnum.kReadWriteStylesLibraryAccess Then
                 DataGridView2.ReadOnly = False
                 kfactorName.ReadOnly = False
                 kfactorValue.ReadOnly = False
