@@ -114,8 +114,7 @@ Public Class frmCSVlist
             myList.Add(sItem)
         Next
         ' For example, "Part Number" and "Qty" give "Part Number;Qty".
-        Dim strLine As String = String.Join(";", myList)
-        txtCSVstring.Text = strLine
+        txtCSVstring.Text = String.Join(";", myList)
     End Sub
 
     Private Sub btnInsertFieldCSV_Click(sender As System.Object, e As System.EventArgs) Handles btnInsertFieldCSV.Click

@@ -35,15 +35,15 @@ Partial Public Class frmSheetMetalSettings
 
 		'TEXT ON DXF
 		Try
-			Dim ArrayList As String(,) = MatpropLib.XMLlib.readPropList(oLayerXMLfile, "Default" + "/" + "TextOnDXF")
+			Dim propList As String(,) = MatpropLib.XMLlib.readPropList(oLayerXMLfile, "Default" + "/" + "TextOnDXF")
 			' The loop stops one short of the array's second dimension, so its last entry is never
 			' listed. Row 1 fills the item text and rows 0 and 2 fill the sub-items. Any read
 			' error leaves the list as filled so far.
-			For i = 0 To (ArrayList.GetLength(1) - 2)
+			For i = 0 To (propList.GetLength(1) - 2)
 				Dim item As ListViewItem = New ListViewItem
-				item.Text = ArrayList(1, i)
-				item.SubItems.Add(ArrayList(0, i))
-				item.SubItems.Add(ArrayList(2, i))
+				item.Text = propList(1, i)
+				item.SubItems.Add(propList(0, i))
+				item.SubItems.Add(propList(2, i))
 				lvwPropertiesText.Items.Add(item)
 			Next
 		Catch ex As Exception
@@ -52,12 +52,12 @@ Partial Public Class frmSheetMetalSettings
 
 		'Naming
 		Try
-			Dim ArrayList As String(,) = MatpropLib.XMLlib.readPropList(oLayerXMLfile, "Default" + "/" + "SheetMetalFileNaming")
-			For i = 0 To (ArrayList.GetLength(1) - 2)
+			Dim propList As String(,) = MatpropLib.XMLlib.readPropList(oLayerXMLfile, "Default" + "/" + "SheetMetalFileNaming")
+			For i = 0 To (propList.GetLength(1) - 2)
 				Dim item As ListViewItem = New ListViewItem
-				item.Text = ArrayList(1, i)
-				item.SubItems.Add(ArrayList(0, i))
-				item.SubItems.Add(ArrayList(2, i))
+				item.Text = propList(1, i)
+				item.SubItems.Add(propList(0, i))
+				item.SubItems.Add(propList(2, i))
 				lvwSheetMetalFileNaming.Items.Add(item)
 			Next
 		Catch ex As Exception

@@ -208,7 +208,7 @@ Partial Public Class frmSheetMetalSettings
                     ' columns 0 and 4 do nothing.
                     If e.RowIndex = 6 Or e.RowIndex = 7 Then
                         If e.ColumnIndex = 2 Then
-                            Dim dgForm As New frmWorkCenters(oDesignProjectMgr.ActiveDesignProject.DesignDataPath.ToString)
+                            Dim dgForm As New frmWorkCenters(oDesignProjectMgr.ActiveDesignProject.DesignDataPath)
                             dgForm.ShowDialog()
                         End If
                     ElseIf e.RowIndex > 7 Then

@@ -49,14 +49,14 @@ Partial Public Class frmSheetMetalSettings
         '------------------------------------------------------------------
         'Get all active routings
         '------------------------------------------------------------------
-        Dim strArray As String = "111122"
+        Dim layoutNumbers As String = "111122"
         ' The fixed prefix "111122" always comes first, followed by the column 4 value of each
         ' routing row from index 8. The bound RowCount - 2 leaves out the last grid row. Two
         ' routing rows holding "3" and "5" give "11112235". The CSV loop below uses the same rows.
         For i = 8 To dgvWorkCenters.RowCount - 2
-            strArray = strArray & dgvWorkCenters.Rows.Item(i).Cells.Item(4).Value
+            layoutNumbers = layoutNumbers & dgvWorkCenters.Rows.Item(i).Cells.Item(4).Value
         Next
-        My.Settings.LayoutNumbers = strArray
+        My.Settings.LayoutNumbers = layoutNumbers
         'Folder aanmaken als deze nog niet bestaat
         Dim strPath As String = System.IO.Path.GetDirectoryName(CSVfileWorkCenters)
         Try
@@ -82,16 +82,15 @@ Partial Public Class frmSheetMetalSettings
                 Dim strArrayCodeTemp() As String = Convert.ToString(dgvWorkCenters.Rows(row).Cells(2).Value).Split(";")
                 Dim strArraySepTemp() As String = Convert.ToString(dgvWorkCenters.Rows(row).Cells(3).Value).Split(";")
 
-                Dim strListTempFromImage As New List(Of String)
-                strListTempFromImage.Add(dgvWorkCenters.Rows(row).Cells(1).Tag & dgvWorkCenters.Rows(row).Cells(1).Value)
+                Dim csvFields As New List(Of String)
+                csvFields.Add(dgvWorkCenters.Rows(row).Cells(1).Tag & dgvWorkCenters.Rows(row).Cells(1).Value)
                 For i As Integer = 0 To strArrayCodeTemp.Count - 1
-                    strListTempFromImage.Add(strArrayCodeTemp(i))
-                    strListTempFromImage.Add(strArraySepTemp(i))
+                    csvFields.Add(strArrayCodeTemp(i))
+                    csvFields.Add(strArraySepTemp(i))
                 Next
                 ' Example: cell 1 with tag "x" and value "y", codes "A;B" and separators "-;+"
                 ' give the line "xy;A;-;B;+".
-                Dim strLineTempFromImage As String = String.Join(";", strListTempFromImage)
-                objWriter.WriteLine(strLineTempFromImage)
+                objWriter.WriteLine(String.Join(";", csvFields))
             Next
             End Using
         Catch ex As Exception
@@ -188,8 +187,7 @@ Partial Public Class frmSheetMetalSettings
                             ' written under either culture parses with CDbl. A value with a
                             ' thousands separator, such as "1,234.5", then holds two separators
                             ' and fails.
-                            Dim Regel2 As String = Regel(2).Replace(".", Punt).Replace(",", Punt)
-                            My.Settings.Item(Regel(1)) = CDbl(Regel2)
+                            My.Settings.Item(Regel(1)) = CDbl(Regel(2).Replace(".", Punt).Replace(",", Punt))
                         Case "System.Drawing.Color"
                             My.Settings.Item(Regel(1)) = System.Drawing.Color.FromArgb(CInt(Regel(2)))
                     End Select
@@ -204,7 +202,7 @@ Partial Public Class frmSheetMetalSettings
     Private Sub grpWorkCenters_MouseHover(sender As Object, e As EventArgs) Handles grpWorkCenters.MouseHover
         tt2.ToolTipTitle = "Design Data Folder"
         tt2.ToolTipIcon = System.Windows.Forms.ToolTipIcon.Info
-        tt2.SetToolTip(grpWorkCenters, oDesignProjectMgr.ActiveDesignProject.DesignDataPath.ToString)
+        tt2.SetToolTip(grpWorkCenters, oDesignProjectMgr.ActiveDesignProject.DesignDataPath)
     End Sub
 
 

@@ -131,7 +131,6 @@ Partial Public Class frmSheetMetalSettings
         Dim nodeUnfoldCheck As XmlNode = Nothing
         For Each nodeUnfoldCheck In myNodeList
             If nodeUnfoldCheck Is Nothing Then Exit For
-            nodeUnfoldCheck = nodeUnfoldCheck
             Exit For
         Next
 
@@ -388,8 +387,7 @@ Partial Public Class frmSheetMetalSettings
     End Sub
 
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
-        Dim myCurrentTabName As String = TabControl1.SelectedTab.Name
-        Select Case myCurrentTabName
+        Select Case TabControl1.SelectedTab.Name
             ' This matches the tab's control Name, so renaming TabPage4 stops the templates from
             ' loading.
             Case Is = "TabPage4"
