@@ -1,9 +1,9 @@
 Public Class frmQtyFontSettings
     Public Sub New()
-        ' T‰m‰ kutsu vaaditaan suunnittelijalle.
+        ' Tämä kutsu vaaditaan suunnittelijalle.
         InitializeComponent()
 
-        ' Lis‰‰ kaikki InitializeComponent()-kutsun j‰lkeen tehtyj‰ alustuksia.
+        ' Lisää kaikki InitializeComponent()-kutsun jälkeen tehtyjä alustuksia.
         Me.Text = "QTY on drawings"
         Try
             ' A saved height outside 6–30 throws here, which skips both position loads and leaves
