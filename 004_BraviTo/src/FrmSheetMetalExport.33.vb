@@ -111,9 +111,9 @@ Partial Public Class frmSheetMetalExport
         options = oTO.CreateNameValueMap
         options.Value("ImportAASP") = True
 
-        Dim thumbnail = Nothing
+        Dim importedDoc = Nothing
 
-        FLATAddIn.Open(oDataMedium, fileContext, options, thumbnail)
+        FLATAddIn.Open(oDataMedium, fileContext, options, importedDoc)
 
         ' Open FLAT exportLAT Save
 

@@ -457,7 +457,7 @@ Partial Public Class frmSheetMetalExport
     End Function
 
     Public Sub WorkCenters()
-        Dim Test As New Dictionary(Of String, Integer)
+        Dim filterIds As New Dictionary(Of String, Integer)
         Dim oSheetMetal As String = lng("Sheet Metal Parts")
         Dim oFoldedMetal As String = lng("Folded Sheet Metal Parts")
         Dim oFlatMetal As String = lng("Flat Sheet Metal Parts")
@@ -468,21 +468,21 @@ Partial Public Class frmSheetMetalExport
         Dim oAllNoSheetMetal As String = lng("All Parts (no Sheet Metal)")
         Dim oDrawings As String = lng("Drawings")
         Dim oThreaded As String = lng("Threaded Sheet Metal Parts")
-        Test.Add(oSheetMetal, 1)
-        Test.Add(oFoldedMetal, 2)
-        Test.Add(oFlatMetal, 3)
-        Test.Add(oThreaded, 203)
-        Test.Add(oLibraryParts, 4)
-        Test.Add(oAllParts, 200)
-        Test.Add(oAllNoSheetMetal, 201)
-        Test.Add(oDrawings, 202)
+        filterIds.Add(oSheetMetal, 1)
+        filterIds.Add(oFoldedMetal, 2)
+        filterIds.Add(oFlatMetal, 3)
+        filterIds.Add(oThreaded, 203)
+        filterIds.Add(oLibraryParts, 4)
+        filterIds.Add(oAllParts, 200)
+        filterIds.Add(oAllNoSheetMetal, 201)
+        filterIds.Add(oDrawings, 202)
 
         ' DesignDataPath is used as given and must already end with a separator.
         Dim oFileNameIncludeExclude As String = oDesignProjectMgr.ActiveDesignProject.DesignDataPath + "Matprop\" + "Libraryfolders.txt"
         ' Include and Exclude are offered only when Libraryfolders.txt exists and is not empty.
         If File.Exists(oFileNameIncludeExclude) = True AndAlso File.ReadAllText(oFileNameIncludeExclude).Length > 0 Then
-            Test.Add(oInclude, 5)
-            Test.Add(oExclude, 6)
+            filterIds.Add(oInclude, 5)
+            filterIds.Add(oExclude, 6)
         End If
         ' Fixed filters use ids 1 to 6 and 200 to 203. CSV rows are numbered from 7 in file order,
         ' so an id depends on the row's position in Workcenters.csv.
@@ -493,14 +493,14 @@ Partial Public Class frmSheetMetalExport
             Dim oReader As New StreamReader(oDesignProjectMgr.ActiveDesignProject.DesignDataPath + "Matprop\" + "Workcenters.csv", utf8WithoutBom)
             Do Until oReader.EndOfStream
                 Dim records As String = oReader.ReadLine()
-                Dim Proview2 As String() = records.Split(";")
-                Dim strEntry As String = Proview2(0)
-                If Proview2(0).StartsWith("{Or}") Or Proview2(0).StartsWith("{OR}") Then
+                Dim fields As String() = records.Split(";")
+                Dim strEntry As String = fields(0)
+                If fields(0).StartsWith("{Or}") Or fields(0).StartsWith("{OR}") Then
                     ' The 4-character "{Or}" or "{OR}" prefix is removed for display only.
                     ' FindWorkCenterProp adds it back when searching.
-                    Test.Add(strEntry.Substring(4), h)
+                    filterIds.Add(strEntry.Substring(4), h)
                 Else
-                    Test.Add(strEntry, h)
+                    filterIds.Add(strEntry, h)
                 End If
                 h = h + 1
             Loop
@@ -510,7 +510,7 @@ Partial Public Class frmSheetMetalExport
         End Try
         tsCB0.ComboBox.DisplayMember = "Key"
         tsCB0.ComboBox.ValueMember = "Value"
-        tsCB0.ComboBox.DataSource = New BindingSource(Test, Nothing)
+        tsCB0.ComboBox.DataSource = New BindingSource(filterIds, Nothing)
     End Sub
 
     Public Function FindWorkCenterProp(WorkCenterName As String)
@@ -521,13 +521,13 @@ Partial Public Class frmSheetMetalExport
             Dim oReader As New StreamReader(oDesignProjectMgr.ActiveDesignProject.DesignDataPath + "Matprop\" + "Workcenters.csv", utf8WithoutBom)
             Do Until oReader.EndOfStream
                 Dim records As String = oReader.ReadLine()
-                Dim Proview2 As String() = records.Split(";")
-                If Proview2(0).StartsWith("{Or}") Then
+                Dim fields As String() = records.Split(";")
+                If fields(0).StartsWith("{Or}") Then
                     WorkCenterSearch = "{Or}" & WorkCenterName
                     ' oOperator is overwritten on every line read. After the loop it describes the
                     ' matched line, or the last line when no match is found.
                     oOperator = True
-                ElseIf Proview2(0).StartsWith("{OR}") Then
+                ElseIf fields(0).StartsWith("{OR}") Then
                     WorkCenterSearch = "{OR}" & WorkCenterName
                     oOperator = True
                 Else
@@ -537,7 +537,7 @@ Partial Public Class frmSheetMetalExport
 
                 ' The whole CSV line is returned, not just the first field. Nothing is returned
                 ' when there is no match or reading fails.
-                If Proview2(0) = WorkCenterSearch Then
+                If fields(0) = WorkCenterSearch Then
                     strReturnProperty = records
                     Exit Do
                 End If

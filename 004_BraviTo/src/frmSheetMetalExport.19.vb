@@ -62,15 +62,15 @@ Partial Public Class frmSheetMetalExport
         Dim cMaterialPosition As Integer = 6
 
         Dim cVendor As String = lng("Vendor")
-        Dim cDimensionPosition As Integer = 7
+        Dim cVendorPosition As Integer = 7
         Dim cDimensions As String = lng("Dimensions")
 
-        Dim cstatusPosition As Integer = 7
+        Dim cDimensionPosition As Integer = 7
         Dim cStatus As String = lng("Category")
 
 
         ' The cutting list grid has a different layout, so rows are read from other grid columns:
-        ' Rev 2, Qty 4, Dimensions 5. The seventh header reads Thickness instead of Vendor.
+        ' Rev 2, Qty 4, Thickness 5. The seventh header reads Thickness instead of Vendor.
         Select Case ExportMark
             Case 0
                 oReportHeader = lng("Parts list")
@@ -80,7 +80,7 @@ Partial Public Class frmSheetMetalExport
                 cRevPosition = 2
                 cQtyPosition = 4
                 cVendor = lng("Thickness")
-                cDimensionPosition = 5
+                cVendorPosition = 5
             Case 2
                 oReportHeader = lng("Library Parts list")
         End Select
@@ -394,16 +394,16 @@ Partial Public Class frmSheetMetalExport
                         cellHead.HorizontalAlignment = 0
                         table.AddCell(cellHead)
 
-                        ' The seventh column shows grid column cDimensionPosition, which is 7
+                        ' The seventh column shows grid column cVendorPosition, which is 7
                         ' normally and 5 for the cutting list.
-                        cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cDimensionPosition).Value, fontNormal))
+                        cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cVendorPosition).Value, fontNormal))
                         cellHead.HorizontalAlignment = 0
                         table.AddCell(cellHead)
 
                         ' The cutting list shows grid column 7 here. The other lists show the
                         ' Abmessungen property, which stays Nothing if it is missing.
                         If ExportMark = 1 Then
-                            cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cstatusPosition).Value, fontNormal))
+                            cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cDimensionPosition).Value, fontNormal))
                         Else
                             cellHead = New PdfPCell(New Phrase(oDimensions, fontNormal))
                         End If

@@ -42,12 +42,12 @@ Partial Public Class frmSheetMetalExport
         Dim oPageSize As iTextSharp.text.Rectangle = PageSize.A4
         ' If the XML has no node for this mark, SelectSingleNode returns Nothing and the next line
         ' throws.
-        Dim isetProperty8 As XmlNode = xmlDoc.SelectSingleNode("/Partslists/" & ExportMark)
+        Dim partsListNode As XmlNode = xmlDoc.SelectSingleNode("/Partslists/" & ExportMark)
 
         ' The extra column is the thumbnail column, so every child node under the mark must supply
         ' exactly one Size and one Property. Otherwise the widths array or the header text list
         ' ends up shorter than the column count.
-        Dim PartListLength As Integer = isetProperty8.ChildNodes.Count + 1
+        Dim PartListLength As Integer = partsListNode.ChildNodes.Count + 1
 
         Dim popCellsWidth As New List(Of Single)
 
@@ -57,7 +57,7 @@ Partial Public Class frmSheetMetalExport
 
         popCellsText.Add(" ")
 
-        For Each iSet As XmlNode In isetProperty8
+        For Each iSet As XmlNode In partsListNode
             For Each ipty As XmlNode In iSet
 
                 Dim proper As String = ipty.Attributes.GetNamedItem("Name").Value
@@ -173,11 +173,11 @@ Partial Public Class frmSheetMetalExport
         cell2.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell2)
 
-        Dim Cell3 As String = Nothing
+        Dim headerText As String = Nothing
 
         For i As Integer = 0 To PartListLength - 1
-            Cell3 = lng(popCellsText.Item(i))
-            cell2 = New PdfPCell(New Phrase(New Chunk(Cell3, fontColumnsHeaderTable)))
+            headerText = lng(popCellsText.Item(i))
+            cell2 = New PdfPCell(New Phrase(New Chunk(headerText, fontColumnsHeaderTable)))
             cell2.HorizontalAlignment = Element.ALIGN_CENTER
             table.AddCell(cell2)
         Next
@@ -240,12 +240,12 @@ Partial Public Class frmSheetMetalExport
 
                         ' This reads strThumbJpeg, so ConvertBMP must have produced that file by
                         ' now.
-                        Dim gif As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(strThumbJpeg)
-                        gif.ScaleAbsolute(60, 34)
+                        Dim thumbImage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(strThumbJpeg)
+                        thumbImage.ScaleAbsolute(60, 34)
                         cell2 = New PdfPCell
                         ' The offset shifts the 60×34 picture down inside its cell, which has a
                         ' fixed height of 39.
-                        cell2.AddElement(New Chunk(gif, 1, -15.5))
+                        cell2.AddElement(New Chunk(thumbImage, 1, -15.5))
                         table.AddCell(cell2)
 
                         Dim sPdfProperty As String = Nothing

@@ -312,8 +312,8 @@ Partial Public Class frmSheetMetalExport
         BaseView = oSheet.DrawingViews.AddBaseView(oMetalDoc, BaseViewPoint, dScale, ViewOrientationTypeEnum.kDefaultViewOrientation, DrawingViewStyleEnum.kHiddenLineRemovedDrawingViewStyle, , , oNameValMaps)
         BaseView.DisplayTangentEdges = True
 
-        Dim intParX As Inventor.Point2d = Me.IV.TransientGeometry.CreatePoint2d(oSheet.Width - 10, yBase_3Angle)
-        BaseView = oSheet.DrawingViews.AddBaseView(oMetalDoc, intParX, dScale / 1.2, ViewOrientationTypeEnum.kIsoTopRightViewOrientation, DrawingViewStyleEnum.kShadedDrawingViewStyle,)
+        Dim isoViewPoint As Inventor.Point2d = Me.IV.TransientGeometry.CreatePoint2d(oSheet.Width - 10, yBase_3Angle)
+        BaseView = oSheet.DrawingViews.AddBaseView(oMetalDoc, isoViewPoint, dScale / 1.2, ViewOrientationTypeEnum.kIsoTopRightViewOrientation, DrawingViewStyleEnum.kShadedDrawingViewStyle,)
         BaseView.DisplayTangentEdges = True
 
         Dim PointViz As Inventor.Point2d = Me.IV.TransientGeometry.CreatePoint2d(oSheet.Width - 30, 15)

@@ -554,7 +554,7 @@ Partial Public Class frmSheetMetalExport
 
     End Sub
 
-    Public Function UpdateLinearCell(ByVal strBest As String, ByVal cCurrentCell As Integer, ByVal strLName As String, ByVal strLValue As String)
+    Public Function UpdateLinearCell(ByVal strBest As String, ByVal iRow As Integer, ByVal strLName As String, ByVal strLValue As String)
         Dim newDocument As Document
         ' When a part is the active edit document, it is changed instead of strBest. strBest is
         ' then only used for the error text and for UpdateDimensions.
@@ -565,7 +565,7 @@ Partial Public Class frmSheetMetalExport
         End If
 
         Dim oPartCompDef As SheetMetalComponentDefinition = DirectCast(newDocument, PartDocument).ComponentDefinition
-        Dim BendRadius As String()
+        Dim strDimensions As String()
 
         Try
             'first delete all unfoldmethods
@@ -592,11 +592,11 @@ Partial Public Class frmSheetMetalExport
 
         newDocument.Save()
 
-        BendRadius = UpdateDimensions(strBest, Nothing, Nothing)
-        ' Column 7 gets the first bend radius returned and column 8 the K-factor text, whatever
+        strDimensions = UpdateDimensions(strBest, Nothing, Nothing)
+        ' Column 7 gets the flat-pattern size returned and column 8 the K-factor text, whatever
         ' the outcome above.
-        DataGridView1.Item(7, cCurrentCell).Value = BendRadius(0)
-        DataGridView1.Item(8, cCurrentCell).Value = strLValue
+        DataGridView1.Item(7, iRow).Value = strDimensions(0)
+        DataGridView1.Item(8, iRow).Value = strLValue
 
 
         ' Always returns Nothing; callers get no success flag.

@@ -9,10 +9,10 @@ Partial Public Class frmSheetMetalExport
 
     ''' <summary>
     ''' Switches the part's unfold method to strMenu and refreshes columns 7 (flat size) and 8
-    ''' (method name) of row cCurrentCell. Nothing happens when strMenu is already active. Always
+    ''' (method name) of row iRow. Nothing happens when strMenu is already active. Always
     ''' returns Nothing.
     ''' </summary>
-    Public Function UpdateTableCell(strBest As String, cCurrentCell As Integer, strMenu As String, strBendFolder As String)
+    Public Function UpdateTableCell(strBest As String, iRow As Integer, strMenu As String, strBendFolder As String)
 
         Dim oCompDef As Inventor.SheetMetalComponentDefinition
         Dim oDoc As Inventor.Document
@@ -36,8 +36,8 @@ Partial Public Class frmSheetMetalExport
                         oCompDef.UnfoldMethod = oUnfoldMethod
                         oDoc.Save()
                         Dim strDimensions() As String = UpdateDimensions(strBest)
-                        DataGridView1.Item(7, cCurrentCell).Value = strDimensions(0)
-                        DataGridView1.Item(8, cCurrentCell).Value = strMenu
+                        DataGridView1.Item(7, iRow).Value = strDimensions(0)
+                        DataGridView1.Item(8, iRow).Value = strMenu
                         Exit For
                     End If
                 Next
@@ -70,8 +70,8 @@ Partial Public Class frmSheetMetalExport
                 ' UpdateDimensions looks the part up again by strBest in IV.Documents, so strBest
                 ' must be the document's name there even when the active edit document was used.
                 Dim strDimensions() As String = UpdateDimensions(strBest)
-                DataGridView1.Item(7, cCurrentCell).Value = strDimensions(0)
-                DataGridView1.Item(8, cCurrentCell).Value = strMenu
+                DataGridView1.Item(7, iRow).Value = strDimensions(0)
+                DataGridView1.Item(8, iRow).Value = strMenu
 
             Catch ex As Exception
                 MessageBox.Show("Update Unfold Table for " & Path.GetFileName(strBest) & " failed!", strAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -146,9 +146,9 @@ exitSub:
             ' Length is written first and Width second, e.g. 30 by 12.5 in a millimetre document
             ' gives "300 x 125 mm". Math.Round needs sPlaces between 0 and 15, so the
             ' ExtendsDisplayPrecision setting must stay in that range.
-            w = Math.Round(oSheetMetalCompDef.FlatPattern.Length * Factor, sPlaces)
-            l = Math.Round(oSheetMetalCompDef.FlatPattern.Width * Factor, sPlaces)
-            strDimensions = w & " x " & l & " " & Units
+            l = Math.Round(oSheetMetalCompDef.FlatPattern.Length * Factor, sPlaces)
+            w = Math.Round(oSheetMetalCompDef.FlatPattern.Width * Factor, sPlaces)
+            strDimensions = l & " x " & w & " " & Units
         End If
 
         Dim strReturn As String() = {strDimensions, strThickness}

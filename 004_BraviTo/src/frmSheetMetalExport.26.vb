@@ -96,7 +96,7 @@ Partial Public Class frmSheetMetalExport
             Dim Row As Integer
             Dim partDoc As Document
             Dim smCompDef As SheetMetalComponentDefinition
-            Dim dimension As String
+            Dim lastMaterial As String
             Dim Dikte As String
             oExcel = CreateObject("Excel.Application")
             oTemplateBook = oExcel.Workbooks.Open(strTemplatePL)
@@ -165,13 +165,13 @@ Partial Public Class frmSheetMetalExport
                             smCompDef = CType(partDoc, PartDocument).ComponentDefinition
 
                             'Gelijke orders naast elkaar plaatsen
-                            If dimension <> Nothing Then
-                                If DataGridView1.Rows(z).Cells(6).Value <> dimension Then
+                            If lastMaterial <> Nothing Then
+                                If DataGridView1.Rows(z).Cells(6).Value <> lastMaterial Then
                                     Row += 1
                                 End If
                             End If
                             'Waarden invoeren
-                            dimension = CStr(DataGridView1.Rows(z).Cells(6).Value)
+                            lastMaterial = CStr(DataGridView1.Rows(z).Cells(6).Value)
                             oFrontSheet.Cells(Row, 1) = partDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value
                             oFrontSheet.Cells(Row, 2) = DataGridView1.Rows(z).Cells(6).Value
                             oFrontSheet.Cells(Row, 9) = DataGridView1.Rows(z).Cells(4).Value

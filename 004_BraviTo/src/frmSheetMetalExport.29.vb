@@ -56,11 +56,11 @@ Partial Public Class frmSheetMetalExport
                 ' AllPartsList whose file name matches the grid name and whose grid row is visible
                 ' gets its own sheet row, so duplicate file names give duplicate rows.
                 If Not DataGridView1.Rows(i).Cells(1).Value = False Then ' Checks not ok (=True)
-                    For Each AllParts In AllPartsList
+                    For Each partFile In AllPartsList
                         ' add check to DataGridView..visible
-                        If IO.Path.GetFileNameWithoutExtension(AllParts) = DataGridView1.Rows(i).Cells(0).Value _
+                        If IO.Path.GetFileNameWithoutExtension(partFile) = DataGridView1.Rows(i).Cells(0).Value _
                             AndAlso DataGridView1.Rows(i).Visible Then
-                            iPartdoc = IV.Documents.ItemByName(AllParts)
+                            iPartdoc = IV.Documents.ItemByName(partFile)
 
                             Dim pic As Inventor.IPictureDisp = CType(iPartdoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value, Inventor.IPictureDisp)
                             ' The same temp file is overwritten for each part. AddPicture is

@@ -16,7 +16,7 @@ Partial Public Class frmSheetMetalExport
     Public Sub ExcelSheetMetalZalratra(ByVal strTemplatePL As String, ByVal strPartList As String)
         Dim oExcelApp As Object
         Dim oWb As Object
-        Dim oWIV As Object
+        Dim oBomSheet As Object
         Dim strTemp As String
         Dim intRow As Integer
         Dim PartDoc As Inventor.Document
@@ -39,13 +39,13 @@ Partial Public Class frmSheetMetalExport
                 oExcelApp.Workbooks.Close()
 
                 'Open copied template
-                oWIV = oExcelApp.Workbooks.Open(strPartList).Worksheets("BOM")
+                oBomSheet = oExcelApp.Workbooks.Open(strPartList).Worksheets("BOM")
 
                 oExcelApp.Visible = True
                 ' Header cells C3 and C4 take the project and description of the active edit
                 ' document, not of the exported parts.
-                oWIV.Cells(3, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(7).Value
-                oWIV.Cells(4, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
+                oBomSheet.Cells(3, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(7).Value
+                oBomSheet.Cells(4, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
 
                 strTemp = Nothing
                 ' Part rows start at row 7. The position number is intRow - 7, so row 7 gets 0 and
@@ -68,12 +68,12 @@ Partial Public Class frmSheetMetalExport
                                 ' later overwrites do not change pictures already placed.
                                 strTemp = My.Computer.FileSystem.SpecialDirectories.Temp & "\IV_TempThumb.bmp"
 
-                                oWIV.Cells(intRow, 1) = intRow - 7 'positienummer
-                                oWIV.Cells(intRow, 2) = DataGridView1.Rows(K).Cells(4).Value 'aantal
-                                oWIV.Cells(intRow, 3) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value
-                                oWIV.Cells(intRow, 4) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
-                                oWIV.Cells(intRow, 5) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(9).Value
-                                oWIV.Cells(intRow, 6) = DataGridView1.Rows(K).Cells(6).Value
+                                oBomSheet.Cells(intRow, 1) = intRow - 7 'positienummer
+                                oBomSheet.Cells(intRow, 2) = DataGridView1.Rows(K).Cells(4).Value 'aantal
+                                oBomSheet.Cells(intRow, 3) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value
+                                oBomSheet.Cells(intRow, 4) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
+                                oBomSheet.Cells(intRow, 5) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(9).Value
+                                oBomSheet.Cells(intRow, 6) = DataGridView1.Rows(K).Cells(6).Value
                                 Dim strSize As String = DataGridView1.Rows(K).Cells(7).Value
                                 Try
                                     ' The size is expected as "A x B", for example "2 x 1250"
@@ -81,28 +81,28 @@ Partial Public Class frmSheetMetalExport
                                     ' or an empty value, the split or index throws and both cells
                                     ' get "-".
                                     Dim oSplit() As String = strSize.Split("x")
-                                    oWIV.Cells(intRow, 7) = oSplit(0).Trim & " mm"
-                                    oWIV.Cells(intRow, 8) = oSplit(1).Trim
+                                    oBomSheet.Cells(intRow, 7) = oSplit(0).Trim & " mm"
+                                    oBomSheet.Cells(intRow, 8) = oSplit(1).Trim
                                 Catch ex As Exception
-                                    oWIV.Cells(intRow, 7) = "-"
-                                    oWIV.Cells(intRow, 8) = "-"
+                                    oBomSheet.Cells(intRow, 7) = "-"
+                                    oBomSheet.Cells(intRow, 8) = "-"
                                 End Try
-                                oWIV.Cells(intRow, 9) = DataGridView1.Rows(K).Cells(5).Value
+                                oBomSheet.Cells(intRow, 9) = DataGridView1.Rows(K).Cells(5).Value
                                 ' A height of 98 points fits the 92-point thumbnail placed 2
                                 ' points below the row top.
-                                oWIV.Rows(intRow).RowHeight = 98
+                                oBomSheet.Rows(intRow).RowHeight = 98
 
                                 If Not oPictureDisp Is Nothing Then
                                     ' A thumbnail that cannot be saved or placed is skipped, and
                                     ' the row is still written without a picture.
                                     Try
                                         OleSavePictureFile(oPictureDisp, strTemp)
-                                        oWIV.Shapes.AddPicture(strTemp, False, True, oWIV.Cells(intRow, 10).Left + 4, oWIV.Cells(intRow, 10).Top + 2, 92, 92)
+                                        oBomSheet.Shapes.AddPicture(strTemp, False, True, oBomSheet.Cells(intRow, 10).Left + 4, oBomSheet.Cells(intRow, 10).Top + 2, 92, 92)
                                     Catch ex As Exception
                                     End Try
                                 End If
 
-                                oWIV.Cells(intRow, 11) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(6).Value 'artikelnummer
+                                oBomSheet.Cells(intRow, 11) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(6).Value 'artikelnummer
                                 intRow = intRow + 1
                             End If
                         Next
@@ -119,7 +119,7 @@ Partial Public Class frmSheetMetalExport
     Public Sub ExcelOnderdelenZalratra(ByVal strTemplatePL As String, ByVal strPartList As String)
         Dim oExcelApp As Object
         Dim oWb As Object
-        Dim oWIV As Object
+        Dim oBomSheet As Object
         Dim strTemp As String
         Dim intRow As Integer
         Dim PartDoc As Inventor.Document
@@ -141,11 +141,11 @@ Partial Public Class frmSheetMetalExport
                 oExcelApp.Workbooks.Close()
 
                 'Open copied template
-                oWIV = oExcelApp.Workbooks.Open(strPartList).Worksheets("BOM")
+                oBomSheet = oExcelApp.Workbooks.Open(strPartList).Worksheets("BOM")
 
                 oExcelApp.Visible = True
-                oWIV.Cells(3, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(7).Value
-                oWIV.Cells(4, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
+                oBomSheet.Cells(3, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(7).Value
+                oBomSheet.Cells(4, 3) = IV.ActiveEditDocument.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
 
                 strTemp = Nothing
                 intRow = 7 'Beginrij aanduiding
@@ -158,32 +158,32 @@ Partial Public Class frmSheetMetalExport
                                 Dim oPictureDisp As Inventor.IPictureDisp = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value
                                 strTemp = My.Computer.FileSystem.SpecialDirectories.Temp & "\IV_TempThumb.bmp"
 
-                                oWIV.Cells(intRow, 1) = intRow - 7 'positienummer
-                                oWIV.Cells(intRow, 2) = DataGridView1.Rows(K).Cells(5).Value 'aantal
-                                oWIV.Cells(intRow, 3) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value
-                                oWIV.Cells(intRow, 4) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
-                                oWIV.Cells(intRow, 5) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(55).Value
-                                oWIV.Cells(intRow, 6) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(9).Value
-                                oWIV.Cells(intRow, 7) = DataGridView1.Rows(K).Cells(6).Value
+                                oBomSheet.Cells(intRow, 1) = intRow - 7 'positienummer
+                                oBomSheet.Cells(intRow, 2) = DataGridView1.Rows(K).Cells(5).Value 'aantal
+                                oBomSheet.Cells(intRow, 3) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value
+                                oBomSheet.Cells(intRow, 4) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(29).Value
+                                oBomSheet.Cells(intRow, 5) = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").ItemByPropId(55).Value
+                                oBomSheet.Cells(intRow, 6) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(9).Value
+                                oBomSheet.Cells(intRow, 7) = DataGridView1.Rows(K).Cells(6).Value
                                 Try
                                     ' A part without the custom property "G_L" throws here, and
                                     ' the cell is left empty.
-                                    oWIV.Cells(intRow, 8) = PartDoc.PropertySets.Item("{D5CDD505-2E9C-101B-9397-08002B2CF9AE}").Item("G_L").Value
+                                    oBomSheet.Cells(intRow, 8) = PartDoc.PropertySets.Item("{D5CDD505-2E9C-101B-9397-08002B2CF9AE}").Item("G_L").Value
                                 Catch ex As Exception
-                                    oWIV.Cells(intRow, 8) = ""
+                                    oBomSheet.Cells(intRow, 8) = ""
                                 End Try
 
-                                oWIV.Rows(intRow).RowHeight = 98
+                                oBomSheet.Rows(intRow).RowHeight = 98
 
                                 If Not oPictureDisp Is Nothing Then
                                     Try
                                         OleSavePictureFile(oPictureDisp, strTemp)
-                                        oWIV.Shapes.AddPicture(strTemp, False, True, oWIV.Cells(intRow, 9).Left + 4, oWIV.Cells(intRow, 9).Top + 2, 92, 92)
+                                        oBomSheet.Shapes.AddPicture(strTemp, False, True, oBomSheet.Cells(intRow, 9).Left + 4, oBomSheet.Cells(intRow, 9).Top + 2, 92, 92)
                                     Catch ex As Exception
                                     End Try
                                 End If
 
-                                oWIV.Cells(intRow, 10) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(6).Value 'artikelnummer
+                                oBomSheet.Cells(intRow, 10) = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(6).Value 'artikelnummer
                                 intRow = intRow + 1
                             End If
                         Next

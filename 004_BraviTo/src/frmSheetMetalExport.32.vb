@@ -84,18 +84,18 @@ Partial Public Class frmSheetMetalExport
     End Sub
 
 
-    Public Sub CreateLogFile(ByVal intLogStart As String, ByVal strLogFile As String)
+    Public Sub CreateLogFile(ByVal strLogText As String, ByVal strLogFile As String)
 
         ' LOG
         If IO.File.Exists(strLogFile) = True Then
             ' Existing logs get a line break before each entry, so entries stay on separate lines
             ' without a trailing newline.
             Dim objLogVoorraad As New IO.StreamWriter(strLogFile, True)
-            objLogVoorraad.Write(vbCrLf + intLogStart)
+            objLogVoorraad.Write(vbCrLf + strLogText)
             objLogVoorraad.Close()
         Else
             Dim objLogVoorraad As New IO.StreamWriter(strLogFile, False)
-            objLogVoorraad.Write(intLogStart)
+            objLogVoorraad.Write(strLogText)
             objLogVoorraad.Close()
         End If
     End Sub
@@ -177,14 +177,13 @@ Partial Public Class frmSheetMetalExport
         Try
             iProps.iProp = My.Settings.DXFJobNumberQtyField
             Dim iPropSet As String = iProps.iProp2
-            ' This local String shadows the iJobNumber field. FindJobQuantity still divides by the
-            ' field, which was just set to 1, so the grid is multiplied by the stored job
-            ' quantity. With a stored 5, every quantity is multiplied by 5 and the field becomes
-            ' 5.
-            Dim iJobNumber As String = oDoc.PropertySets.Item(iPropSet).Item(My.Settings.DXFJobNumberQtyField).Value
+            ' FindJobQuantity divides by the iJobNumber field, which was just set to 1, so the grid
+            ' is multiplied by the stored job quantity. With a stored 5, every quantity is
+            ' multiplied by 5 and the field becomes 5.
+            Dim storedJobQty As String = oDoc.PropertySets.Item(iPropSet).Item(My.Settings.DXFJobNumberQtyField).Value
             Dim oColumn As Integer = 4
             If oTableLayout Then oColumn = 5
-            tsmUpdateQty.Text = FindJobQuantity(iJobNumber, False, oColumn)
+            tsmUpdateQty.Text = FindJobQuantity(storedJobQty, False, oColumn)
         Catch ex As Exception
             ' Any failure, including an unreadable stored quantity, shows 1.
             tsmUpdateQty.Text = 1
@@ -286,7 +285,7 @@ Partial Public Class frmSheetMetalExport
                 Dim sFilePath1 As String = IO.Path.GetDirectoryName(vBody) & "\" & IO.Path.GetFileNameWithoutExtension(vBody) & ".iam"
                 ' Returns Nothing when saving a new assembly fails, and the matching below then
                 ' has no file name to compare.
-                Dim oOccs As AssemblyDocument = CreateSubAssembly(sFilePath1, Nothing)
+                Dim oSubAssyDoc As AssemblyDocument = CreateSubAssembly(sFilePath1, Nothing)
 
                 Dim oOcc2 As ComponentOccurrence
 
@@ -297,7 +296,7 @@ Partial Public Class frmSheetMetalExport
                         Select Case oOcc2.Definition.Document.FullDocumentName
                             Case oDocDerived.FullFileName
                                 oOccDerivedIPT = oOcc2
-                            Case oOccs.FullFileName
+                            Case oSubAssyDoc.FullFileName
                                 oOccDerivedIAM = oOcc2
                         End Select
 
@@ -308,12 +307,12 @@ Partial Public Class frmSheetMetalExport
                 ' oDoc. If several match, the last one wins.
                 StorePosition(oOccDerivedIPT, oOccDerivedIAM)
 
-                CreateDerived(oDocDerived, oOccs)
+                CreateDerived(oDocDerived, oSubAssyDoc)
 
-                oOccs.Save()
-                oOccs.Close()
+                oSubAssyDoc.Save()
+                oSubAssyDoc.Close()
 
-                oOccs = Nothing
+                oSubAssyDoc = Nothing
                 ' Derived parts are placed with the identity matrix inside the sub-assembly.
                 ' Giving the sub-assembly occurrence the source part's transformation therefore
                 ' puts the bodies where the part sat.
@@ -323,7 +322,7 @@ Partial Public Class frmSheetMetalExport
 
                 IV.SilentOperation = bSilentOperation
             Else
-                If DerivedPartsExist(oDocDerived) Then
+                If DerivedPartsMissing(oDocDerived) Then
                     Return True
 
                 End If
@@ -338,7 +337,7 @@ Partial Public Class frmSheetMetalExport
     ''' Returns True when any expected letter-suffixed file is missing, and False when all of them
     ''' exist.
     ''' </summary>
-    Function DerivedPartsExist(oDocDerived As Inventor.PartDocument) As Boolean
+    Function DerivedPartsMissing(oDocDerived As Inventor.PartDocument) As Boolean
         Dim oCompDef2 As SheetMetalComponentDefinition = oDocDerived.ComponentDefinition
         Dim sDir As String = IO.Path.GetDirectoryName(oDocDerived.FullFileName) & "\"
         Dim sFile2 As String
@@ -390,7 +389,7 @@ Partial Public Class frmSheetMetalExport
         Dim oSurfbodyIPT As SurfaceBody = Nothing
         For i = 1 To oCompDef.SurfaceBodies.Count
             If oCompDef.SurfaceBodies.Item(i).IsSolid Then
-                ' Uses the same naming as DerivedPartsExist. Existing files are skipped, so a
+                ' Uses the same naming as DerivedPartsMissing. Existing files are skipped, so a
                 ' rerun only adds bodies whose part is missing.
                 sFile2 = sDir & sFile3 & Strings.GetChar(charSet, i) & ".ipt"
                 If Not IO.File.Exists(sFile2) Then
@@ -513,22 +512,22 @@ Partial Public Class frmSheetMetalExport
     End Sub
 
     Function CreateSubAssembly(sFilePath1 As String, sPartNr As String)
-        Dim oOccs As AssemblyDocument = Nothing
+        Dim oSubAssyDoc As AssemblyDocument = Nothing
 
         ' An existing assembly is fetched from the open documents rather than opened, and no
         ' occurrence is added. It must therefore already be open and placed in oDoc.
         If IO.File.Exists(sFilePath1) Then
-            oOccs = IV.Documents.ItemByName(sFilePath1)
+            oSubAssyDoc = IV.Documents.ItemByName(sFilePath1)
         Else
             'File does not exist so
             'We have to make a new assembly document (.iam)
-            oOccs = IV.Documents.Add(DocumentTypeEnum.kAssemblyDocumentObject, IV.GetTemplateFile(DocumentTypeEnum.kAssemblyDocumentObject), True)
+            oSubAssyDoc = IV.Documents.Add(DocumentTypeEnum.kAssemblyDocumentObject, IV.GetTemplateFile(DocumentTypeEnum.kAssemblyDocumentObject), True)
 
             'Fill in the part number. Only needed when creating a new part file.
-            oOccs.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value = IO.Path.GetFileNameWithoutExtension(sFilePath1)
+            oSubAssyDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value = IO.Path.GetFileNameWithoutExtension(sFilePath1)
 
             Try
-                oOccs.SaveAs(sFilePath1, False)
+                oSubAssyDoc.SaveAs(sFilePath1, False)
             Catch ex As Exception
                 Return Nothing
             End Try
@@ -545,7 +544,7 @@ Partial Public Class frmSheetMetalExport
             Dim oOccIAM As ComponentOccurrence = CObj(oDoc).ComponentDefinition.Occurrences.Add(sFilePath1, oTrans)
         End If
 
-        Return oOccs
+        Return oSubAssyDoc
     End Function
 
 

@@ -585,14 +585,14 @@ Public Module SearchForDrawing
     ''' Every entry after the first is preceded by CRLF, so the file never ends with a newline.
     ''' Writing "3" and then "0) SUCCES x" gives "3", CRLF, "0) SUCCES x".
     ''' </summary>
-    Public Sub CreateLogFile(intLogStart As String, strLogFile As String)
+    Public Sub CreateLogFile(strLogText As String, strLogFile As String)
         If IO.File.Exists(strLogFile) = True Then
             Dim objWriter As New System.IO.StreamWriter(strLogFile, True)
-            objWriter.Write(vbCrLf & intLogStart)
+            objWriter.Write(vbCrLf & strLogText)
             objWriter.Close()
         Else
             Dim objWriter1 As New System.IO.StreamWriter(strLogFile, False)
-            objWriter1.Write(intLogStart)
+            objWriter1.Write(strLogText)
             objWriter1.Close()
         End If
     End Sub
