@@ -54,7 +54,6 @@ Partial Public Class frmSheetMetalExport
 
                                     ' Suppressed corner features are skipped.
                                     If (oCornerfeature IsNot Nothing) And (oPartFeature.Suppressed = False) Then
-                                        oCornerfeature = CType(oPartFeature, Inventor.CornerFeature)
                                         Try
                                             ' The relief shape is written only when it differs
                                             ' from linear.
@@ -127,10 +126,7 @@ Partial Public Class frmSheetMetalExport
         If STEPAddIn.HasSaveCopyAsOptions(IV.ActiveDocument, oSaveContext, oOptions) Then
             ' Set the save option to be a STEP
             Dim oResultMedium As Inventor.DataMedium
-            Dim sProtocol As String
-            sProtocol = ExportFormatSTEP
-
-            Select Case sProtocol
+            Select Case ExportFormatSTEP
                 Case "203"
                     'Configuration 2 = STEP AP203
                     oOptions.Value("ApplicationProtocolType") = 2

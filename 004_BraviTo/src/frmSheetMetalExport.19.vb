@@ -230,8 +230,6 @@ Partial Public Class frmSheetMetalExport
 
         ' Add Column Names to Columns here
         Dim cellHead As PdfPCell = Nothing
-        For cCount = 1 To 9
-        Next
         ' The header above the thumbnail column is empty.
         cellHead = New PdfPCell(New Phrase(New Chunk("", fontheader)))
         cellHead.HorizontalAlignment = 1

@@ -151,9 +151,7 @@ exitSub:
             strDimensions = l & " x " & w & " " & Units
         End If
 
-        Dim strReturn As String() = {strDimensions, strThickness}
-
-        Return strReturn
+        Return New String() {strDimensions, strThickness}
 
     End Function
     ''' <summary>

@@ -399,8 +399,7 @@ Partial Public Class frmSheetMetalExport
         Dim sFolderMap As String = cboFlatPatternMap.Text
         ' The output folder is taken from cboFlatPatternMap and must exist before anything is
         ' built.
-        Dim bResult As Boolean = CheckIfFolderExist(sFolderMap)
-        If bResult = False Then Exit Sub
+        If Not CheckIfFolderExist(sFolderMap) Then Exit Sub
         Dim tsmi As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         Dim strText As String = tsmi.Text
         Dim strSM As String = tsmi.Tag.ToString

@@ -152,7 +152,7 @@ Partial Public Class frmSheetMetalExport
 
                             Else
                                 If DataGridView1.Rows(z).Cells(6).Value.ToString.StartsWith("RVS") AndAlso i <> -1 Then
-                                    If CDbl(Dikte.Substring(0, CInt(i))) <= 4 Then 'Alleen delen van kleiner dan 4mm invoeren
+                                    If CDbl(Dikte.Substring(0, i)) <= 4 Then 'Alleen delen van kleiner dan 4mm invoeren
                                         Continue For
                                     End If
                                 End If
@@ -182,7 +182,7 @@ Partial Public Class frmSheetMetalExport
                             If i <> -1 Then
                                 ' Thicknesses 1.5, 2, 3, 4 and 6 set an X in columns 3 to 7. Any
                                 ' other value writes the full thickness text into column 8.
-                                Select Case CDbl(Dikte.Substring(0, CInt(i)))
+                                Select Case CDbl(Dikte.Substring(0, i))
                                     Case 1.5
                                         oFrontSheet.Cells(Row, 3) = "X"
                                     Case 2
@@ -220,7 +220,7 @@ Partial Public Class frmSheetMetalExport
                         Dim i As Integer = Dikte.IndexOf(" ")
 
                         If DataGridView1.Rows(r).Cells(6).Value.ToString.StartsWith("RVS") AndAlso i <> -1 Then
-                            If CDbl(Dikte.Substring(0, CInt(i))) <= 4 Then 'Alleen delen van kleiner dan 4mm invoeren
+                            If CDbl(Dikte.Substring(0, i)) <= 4 Then 'Alleen delen van kleiner dan 4mm invoeren
                                 Continue For
                             End If
                         End If
