@@ -104,7 +104,7 @@ Partial Public Class frmSheetMetalExport
 
         Dim fileContext As TranslationContext
         fileContext = oTO.CreateTranslationContext
-        fileContext.Type = 13058
+        fileContext.Type = IOMechanismEnum.kFileBrowseIOMechanism
 
         Dim options As NameValueMap
         options = oTO.CreateNameValueMap
@@ -143,7 +143,7 @@ Partial Public Class frmSheetMetalExport
                     oOptions.Value("ApplicationProtocolType") = 4
             End Select
 
-            oSaveContext.Type = 13059
+            oSaveContext.Type = IOMechanismEnum.kDataDropIOMechanism
             ' Create a DataMedium object to specify the new file name for the STEP file.
             oResultMedium = IV.TransientObjects.CreateDataMedium
             ' The STEP file goes next to the source with its extension replaced, for example

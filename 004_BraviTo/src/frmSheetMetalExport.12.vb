@@ -286,7 +286,7 @@ Partial Public Class frmSheetMetalExport
                 If System.IO.Path.GetFileNameWithoutExtension(itm) = DataGridView1.Rows(DataGridView1.CurrentRow.Index).Cells(0).Value Then
                     Dim oDoc As Inventor.Document
                     oDoc = findDocByName(itm)
-                    Dim oPicDisp As IPictureDisp = CType(oDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value, IPictureDisp)
+                    Dim oPicDisp As IPictureDisp = CType(oDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kThumbnailSummaryInformation).Value, IPictureDisp)
                     oStr = My.Computer.FileSystem.SpecialDirectories.Temp & "\PartThumbnail.wmf"
                     OleSavePictureFile(oPicDisp, oStr)
                     ' GDI+ opens the file by name itself, past MONO_IOMAP: each \ becomes the system's separator.

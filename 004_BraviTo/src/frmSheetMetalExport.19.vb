@@ -141,27 +141,27 @@ Partial Public Class frmSheetMetalExport
 
             Dim FirstTable As PdfPTable = New PdfPTable(1)
             FirstTable.TotalWidth = 530.0F
-            FirstTable.HorizontalAlignment = 1
+            FirstTable.HorizontalAlignment = Element.ALIGN_CENTER
 
             Dim FirstCell As PdfPCell = Nothing
 
             ' Job Number
             FirstCell = New PdfPCell(New Phrase(New Chunk(tsmJobNumber.Text, userfont)))
-            FirstCell.HorizontalAlignment = 1
+            FirstCell.HorizontalAlignment = Element.ALIGN_CENTER
             FirstCell.FixedHeight = 250
             FirstCell.Border = 0
             FirstTable.AddCell(FirstCell)
 
             ' Item Number
             FirstCell = New PdfPCell(New Phrase(New Chunk(strPartNumberVB, userfont)))
-            FirstCell.HorizontalAlignment = 1
+            FirstCell.HorizontalAlignment = Element.ALIGN_CENTER
             FirstCell.FixedHeight = 250
             FirstCell.Border = 0
             FirstTable.AddCell(FirstCell)
 
             ' Item Name
             FirstCell = New PdfPCell(New Phrase(New Chunk(strDescription, userfontQ)))
-            FirstCell.HorizontalAlignment = 1
+            FirstCell.HorizontalAlignment = Element.ALIGN_CENTER
             FirstCell.FixedHeight = 250
             FirstCell.Border = 0
             FirstTable.AddCell(FirstCell)
@@ -181,7 +181,7 @@ Partial Public Class frmSheetMetalExport
         ' Without LockedWidth the table ignores TotalWidth and uses its default width percentage.
         table.LockedWidth = True
         table.SetWidths(percentageSet)
-        table.HorizontalAlignment = 0
+        table.HorizontalAlignment = Element.ALIGN_LEFT
         table.SpacingBefore = 2
 
         ' Report Header Left
@@ -189,7 +189,7 @@ Partial Public Class frmSheetMetalExport
         ' Report Header Right
 
         cell = New PdfPCell(New Phrase(New Chunk(strQuantity, fontheader)))
-        cell.HorizontalAlignment = 0
+        cell.HorizontalAlignment = Element.ALIGN_LEFT
         cell.FixedHeight = 11.0F
         cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
@@ -198,32 +198,32 @@ Partial Public Class frmSheetMetalExport
         ' Every header row must span exactly cCount cells. Here 1 + 8, the next row 1 + 8, then 2
         ' + 7.
         cell.Colspan = cCount - 1
-        cell.HorizontalAlignment = 0
+        cell.HorizontalAlignment = Element.ALIGN_LEFT
         cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
         ' Report number =              
 
         cell = New PdfPCell(New Phrase(New Chunk(tsmUpdateQty.Text, userfontQ)))
-        cell.HorizontalAlignment = 1
+        cell.HorizontalAlignment = Element.ALIGN_CENTER
         cell.FixedHeight = 56.0F
         table.AddCell(cell)
 
         cell = New PdfPCell(New Phrase(New Chunk(tsmJobNumber.Text, userfont)))
         cell.Colspan = cCount - 1
-        cell.HorizontalAlignment = 1
+        cell.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cell)
 
         cell = New PdfPCell(New Phrase(New Chunk(strDateNow, fontheader)))
         cell.Colspan = 2
-        cell.HorizontalAlignment = 0
+        cell.HorizontalAlignment = Element.ALIGN_LEFT
         cell.FixedHeight = 18.0F
         cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
         cell = New PdfPCell(New Phrase(New Chunk(oReportHeader & "  " & oFilenameVB, font13pst)))
         cell.Colspan = cCount - 2
-        cell.HorizontalAlignment = 1
+        cell.HorizontalAlignment = Element.ALIGN_CENTER
         cell.BackgroundColor = BaseColor.LightGray
         table.AddCell(cell)
 
@@ -232,39 +232,39 @@ Partial Public Class frmSheetMetalExport
         Dim cellHead As PdfPCell = Nothing
         ' The header above the thumbnail column is empty.
         cellHead = New PdfPCell(New Phrase(New Chunk("", fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cPartNumber, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cDescription, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cRev, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cQty, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cMaterial, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cVendor, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cDimensions, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         cellHead = New PdfPCell(New Phrase(New Chunk(cStatus, fontheader)))
-        cellHead.HorizontalAlignment = 1
+        cellHead.HorizontalAlignment = Element.ALIGN_CENTER
         table.AddCell(cellHead)
 
         ' This is for Checkmarks
@@ -370,32 +370,32 @@ Partial Public Class frmSheetMetalExport
                         table.AddCell(cellImage)
 
                         cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cPartNumberPosition).Value, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         ' PaddingBottom on one cell sets the height of the whole row, which makes
                         ' room for the thumbnail.
                         cellHead.PaddingBottom = 25
                         table.AddCell(cellHead)
 
                         cellHead = New PdfPCell(New Phrase(strDescr, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         table.AddCell(cellHead)
 
                         cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cRevPosition).Value, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         table.AddCell(cellHead)
 
                         cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cQtyPosition).Value, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         table.AddCell(cellHead)
 
                         cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cMaterialPosition).Value, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         table.AddCell(cellHead)
 
                         ' The seventh column shows grid column cVendorPosition, which is 7
                         ' normally and 5 for the cutting list.
                         cellHead = New PdfPCell(New Phrase(DataGridView1.Rows(i).Cells(cVendorPosition).Value, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         table.AddCell(cellHead)
 
                         ' The cutting list shows grid column 7 here. The other lists show the
@@ -411,11 +411,11 @@ Partial Public Class frmSheetMetalExport
                             cellHead.BackgroundColor = BaseColor.CYAN
                         End If
 
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
                         table.AddCell(cellHead)
 
                         cellHead = New PdfPCell(New Phrase(strCategory, fontNormal))
-                        cellHead.HorizontalAlignment = 0
+                        cellHead.HorizontalAlignment = Element.ALIGN_LEFT
 
                         ' Yellow marks post-processing (tan_Nachbearbeitung) on the cutting list
                         ' and welded parts (wec_Schweißbauteil) on the other lists.

@@ -436,7 +436,7 @@ Partial Public Class frmSheetMetalExport
                 ExcelOnderdelenISM(strSM, strExcel)
             Case "Sheet Metal Valbelix"
                 Dim strDesc As String = CType(IV.ActiveEditDocument, Document).PropertySets(
-                    "{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(2).Value
+                    "{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kTitleSummaryInformation).Value
                 If strDesc IsNot Nothing Then
                     strExcel = strExcel & " - " & strDesc
                 End If

@@ -120,7 +120,7 @@ Partial Public Class frmSheetMetalExport
             oExcel.Visible = True
 
             'Show part and project properties
-            oFrontSheet.Cells(2, 2) = IV.ActiveEditDocument.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(2).Value
+            oFrontSheet.Cells(2, 2) = IV.ActiveEditDocument.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kTitleSummaryInformation).Value
 
             ' Data rows start at sheet row 5.
             Row = 5

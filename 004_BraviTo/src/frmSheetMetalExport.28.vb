@@ -53,7 +53,7 @@ Partial Public Class frmSheetMetalExport
                                 Dim oPartDoc As Document = IV.Documents.ItemByName(strItem)
 
                                 Dim oPic As Inventor.IPictureDisp
-                                oPic = oPartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value
+                                oPic = oPartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kThumbnailSummaryInformation).Value
                                 ' Every part reuses this one temp file, so each thumbnail
                                 ' overwrites the previous one.
                                 strThumbnail = My.Computer.FileSystem.SpecialDirectories.Temp & "\IV_TempThumb.bmp"

@@ -62,7 +62,7 @@ Partial Public Class frmSheetMetalExport
                             AndAlso DataGridView1.Rows(i).Visible Then
                             iPartdoc = IV.Documents.ItemByName(partFile)
 
-                            Dim pic As Inventor.IPictureDisp = CType(iPartdoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value, Inventor.IPictureDisp)
+                            Dim pic As Inventor.IPictureDisp = CType(iPartdoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kThumbnailSummaryInformation).Value, Inventor.IPictureDisp)
                             ' The same temp file is overwritten for each part. AddPicture is
                             ' called with LinkToFile False and SaveWithDocument True, so the sheet
                             ' keeps an embedded copy and the next overwrite does not change

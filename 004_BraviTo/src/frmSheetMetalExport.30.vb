@@ -61,7 +61,7 @@ Partial Public Class frmSheetMetalExport
                             ' checked.
                             If (System.IO.Path.GetFileNameWithoutExtension(strName) = DataGridView1.Rows(K).Cells(0).Value) AndAlso DataGridView1.Rows(K).Visible = True Then
                                 PartDoc = IV.Documents.ItemByName(strName)
-                                Dim oPictureDisp As Inventor.IPictureDisp = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value
+                                Dim oPictureDisp As Inventor.IPictureDisp = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kThumbnailSummaryInformation).Value
                                 ' Every thumbnail uses the same temp file, and each save
                                 ' overwrites the last. AddPicture is called with LinkToFile False
                                 ' and SaveWithDocument True, so the sheet keeps its own copy and
@@ -155,7 +155,7 @@ Partial Public Class frmSheetMetalExport
                         For Each strName As Object In AllPartsList
                             If (System.IO.Path.GetFileNameWithoutExtension(strName) = DataGridView1.Rows(K).Cells(0).Value) AndAlso DataGridView1.Rows(K).Visible = True Then
                                 PartDoc = IV.Documents.ItemByName(strName)
-                                Dim oPictureDisp As Inventor.IPictureDisp = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(17).Value
+                                Dim oPictureDisp As Inventor.IPictureDisp = PartDoc.PropertySets.Item("{F29F85E0-4FF9-1068-AB91-08002B27B3D9}").ItemByPropId(PropertiesForSummaryInformationEnum.kThumbnailSummaryInformation).Value
                                 strTemp = My.Computer.FileSystem.SpecialDirectories.Temp & "\IV_TempThumb.bmp"
 
                                 oBomSheet.Cells(intRow, 1) = intRow - 7 'positienummer

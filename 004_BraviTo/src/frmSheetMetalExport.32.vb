@@ -127,7 +127,7 @@ Partial Public Class frmSheetMetalExport
         'EDIT SKETCH NAME
         oSketch.Name = "Bend holes"
 
-        oEdges = oFlatPattern.GetEdgesOfType(CType(64004, FlatPatternEdgeTypeEnum), True)
+        oEdges = oFlatPattern.GetEdgesOfType(FlatPatternEdgeTypeEnum.kOuterProfileFlatPatternEdge, True)
 
         oTransGeom = IV.TransientGeometry
         For Each oEdge In oEdges

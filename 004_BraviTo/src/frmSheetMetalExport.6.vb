@@ -1072,7 +1072,7 @@ Partial Public Class frmSheetMetalExport
             ' Property ID 17 of the summary set is read as a picture. The file is saved to one
             ' fixed temp path that each call overwrites. Image.FromFile keeps that file open for
             ' as long as the image is in use.
-            PicDisp = opropset_summary.ItemByPropId(17).Value
+            PicDisp = opropset_summary.ItemByPropId(Inventor.PropertiesForSummaryInformationEnum.kThumbnailSummaryInformation).Value
             Dim ThumbnailFilename As String = My.Computer.FileSystem.SpecialDirectories.Temp & "\PartThumbnail.wmf"
             If Not PicDisp Is Nothing Then
                 OleSavePictureFile(PicDisp, ThumbnailFilename)
