@@ -83,20 +83,20 @@ Partial Public Class frmSheetMetalExport
             End If
 
             Dim libFilesFile As String = oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\Libraryfolders.txt"
-            Dim LibraryMatch As Boolean
+            Dim skipDocument As Boolean
 
             For Each oDoc In oRefDocumentDesc
-                LibraryMatch = False
+                skipDocument = False
                 Select Case oFilt
                     Case 5
                         'Omit Library File 1
                         For Each sLine As String In System.IO.File.ReadLines(libFilesFile)
                             If oDoc.FullFileName.StartsWith(sLine) Then
-                                LibraryMatch = True
-                                GoTo MatchFound
+                                skipDocument = True
+                                GoTo CheckSkip
                             End If
                         Next
-                        GoTo MatchFound
+                        GoTo CheckSkip
 
                     Case 6
                         'Only Library Files 2
@@ -104,14 +104,14 @@ Partial Public Class frmSheetMetalExport
                             If oDoc.FullFileName.StartsWith(sLine) Then
                                 ' Only-library mode keeps the document as soon as one listed
                                 ' folder prefixes its path. It jumps past the skip check at
-                                ' MatchFound. If no line matches, the document is skipped; if the
+                                ' CheckSkip. If no line matches, the document is skipped; if the
                                 ' folder file has no lines, the document is kept.
-                                GoTo MatchNotFound
+                                GoTo KeepDocument
                             Else
-                                LibraryMatch = True
+                                skipDocument = True
                             End If
                         Next
-                        GoTo MatchFound
+                        GoTo CheckSkip
 
                     Case 7 To 199
 
@@ -135,7 +135,7 @@ Partial Public Class frmSheetMetalExport
                                         If oOperator = True Then
                                             Continue For
                                         Else
-                                            LibraryMatch = True
+                                            skipDocument = True
                                             Exit For
                                         End If
                                     Else
@@ -144,21 +144,21 @@ Partial Public Class frmSheetMetalExport
                                         End If
                                     End If
                                 Catch ex As Exception
-                                    LibraryMatch = True
+                                    skipDocument = True
                                     Exit For
                                 End Try
                             End If
                         Next
                         ' In the any-match mode, a document with no matching pair is dropped.
-                        If oOperator = True And aCount = 0 Then LibraryMatch = True
+                        If oOperator = True And aCount = 0 Then skipDocument = True
 
                 End Select
 
 
-MatchFound:
-                If LibraryMatch = True Then Continue For
+CheckSkip:
+                If skipDocument = True Then Continue For
 
-MatchNotFound:
+KeepDocument:
 
                 'Ändring 2.3
                 If SheetMetalFileCheck = True And oDoc.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then Continue For
@@ -533,8 +533,8 @@ MatchNotFound:
 
         For X = 0 To fDrawFiles.Length - 1
 
-            Dim fFilad As String = fDrawFiles(X).FullName
-            If fFilad.Contains("OldVersions") Then
+            Dim fDrawFile As String = fDrawFiles(X).FullName
+            If fDrawFile.Contains("OldVersions") Then
                 Continue For
             End If
 

@@ -227,12 +227,12 @@ Partial Public Class frmSheetMetalExport
         myprocess.Start()
         myprocess.EnableRaisingEvents = True
 
-        Dim Boolerror As Boolean
+        Dim bExited As Boolean
         ' This polls on the calling thread in 1.5-second steps, so the form does not repaint until
         ' the batch process exits. The exit code is not checked, and True is always returned.
-        Do Until Boolerror
+        Do Until bExited
             If ProcessExited(myprocess) Then
-                Boolerror = True
+                bExited = True
             End If
         Loop
 
@@ -351,12 +351,12 @@ Partial Public Class frmSheetMetalExport
                         Dim strStatus As String = findDrawingProp(oPartFile, "User Status")
                         Dim strStock As String = findDrawingProp(oPartFile, "Stock Number")
                         strVendorCode = findDrawingProp(oPartFile, My.Settings.PDFPropertyField1)
-                        Dim oPrjName As String = findDrawingProp(oPartFile, My.Settings.DOSname)
+                        Dim oCustomDescription As String = findDrawingProp(oPartFile, My.Settings.DOSname)
 
                         ' Stock and project names are cleaned because they become folder names in
                         ' CreateFolderStructure.
                         strStock = findIllegalChars(strStock)
-                        oPrjName = findIllegalChars(oPrjName)
+                        oCustomDescription = findIllegalChars(oCustomDescription)
 
                         FullFileName = DataGridView1.Rows(i).Cells(iCell).Tag
                         strNachname = FolderLocation(oPartFile, oAblaufFolder)
@@ -402,39 +402,39 @@ Partial Public Class frmSheetMetalExport
                                 PdfNameSuffix = Nothing
                             End If
 
-                            Dim oPdfNameReplacement As String = Nothing
-                            Dim oVendorCode1 As String
+                            Dim strThickness As String = Nothing
+                            Dim strMaterial As String
                             ' Column 6 supplies the code used by the folder structure. QTY is only
                             ' borrowed here and is overwritten just below with the real quantity.
                             QTY = DataGridView1.Rows(i).Cells(6).Value
-                            oVendorCode1 = findIllegalChars(QTY)
+                            strMaterial = findIllegalChars(QTY)
 
                             ' Column positions depend on the table layout. In layout 0, quantity
-                            ' is in column 4 and the name is in column 5. In the other layout,
-                            ' quantity is in column 5 and no name replacement is used, so it stays
+                            ' is in column 4 and the thickness is in column 5. In the other layout,
+                            ' quantity is in column 5 and no thickness is used, so it stays
                             ' Nothing.
                             If oTableLayout = 0 Then
                                 QTY = DataGridView1.Rows(i).Cells(4).Value
-                                oPdfNameReplacement = DataGridView1.Rows(i).Cells(5).Value
+                                strThickness = DataGridView1.Rows(i).Cells(5).Value
                                 If My.Settings.UseSuffixFilenaming = True Then
-                                    oPdfNameReplacement = Replace(oPdfNameReplacement, " ", "")
+                                    strThickness = Replace(strThickness, " ", "")
                                 Else
                                     ' This drops the last space-separated word, so the value must
                                     ' contain a space. For example, "Bracket left 2" becomes
                                     ' "Bracket left". With suffix naming on, the spaces are
                                     ' removed instead, giving "Bracketleft2".
-                                    oPdfNameReplacement = oPdfNameReplacement.Substring(0, oPdfNameReplacement.LastIndexOf(" "))
+                                    strThickness = strThickness.Substring(0, strThickness.LastIndexOf(" "))
                                 End If
 
                                 ' Folder structures are only built when not merging, so merged
                                 ' output stays in one folder.
                                 If My.Settings.FolderStructurePDF1 = True And oMerge = False Then
-                                    strNachname = CreateFolderStructure(oVendorCode1, oPdfNameReplacement, oPrjName, strStock, strNachname, My.Settings.TopFolder, My.Settings.SubFolder) & "\"
+                                    strNachname = CreateFolderStructure(strMaterial, strThickness, oCustomDescription, strStock, strNachname, My.Settings.TopFolder, My.Settings.SubFolder) & "\"
                                 End If
                             Else
                                 QTY = DataGridView1.Rows(i).Cells(5).Value
                                 If My.Settings.FolderStructurePDF2 = True And oMerge = False Then
-                                    strNachname = CreateFolderStructure(oVendorCode1, oPdfNameReplacement, oPrjName, strStock, strNachname, My.Settings.TopFolder2, My.Settings.SubFolder2) & "\"
+                                    strNachname = CreateFolderStructure(strMaterial, strThickness, oCustomDescription, strStock, strNachname, My.Settings.TopFolder2, My.Settings.SubFolder2) & "\"
                                 End If
                             End If
 
@@ -545,13 +545,13 @@ Partial Public Class frmSheetMetalExport
 
             ElseIf My.Settings.PDFMergeFrontSheet = True Then
                 For Each Dateiname In PDFlist
-                    Dim PdfPageCount() As String = {My.Settings.PDFFrontFile, Dateiname}
+                    Dim pdfFilesToMerge() As String = {My.Settings.PDFFrontFile, Dateiname}
                     ' The leading "~" added for front-sheet intermediates is dropped with
                     ' Remove(0, 1). For example, "~P1.pdf" merges into "Tamp_P1.pdf", which is
                     ' then renamed to "P1.pdf". MergeResult only reflects the last part in the
                     ' list.
                     Dim mergeFile As String = strNachname & "Tamp_" & System.IO.Path.GetFileNameWithoutExtension(Dateiname).Remove(0, 1) & ".pdf"
-                    If MergePdfFiles(PdfPageCount, mergeFile) Then
+                    If MergePdfFiles(pdfFilesToMerge, mergeFile) Then
                         If oDelMerge = True Then
                             System.IO.File.Delete(Dateiname)
                         End If

@@ -195,8 +195,8 @@ Partial Public Class frmSheetMetalExport
     ''' </summary>
     Public Sub GenerateDWGfromFolder(Optional ByVal sAddInId As String = "{C24E3AC2-122E-11D5-8E91-0010B541CD80}", Optional ByVal sExtensie As String = ".dwg")
 
-        Dim PDFAddIn As Inventor.TranslatorAddIn
-        PDFAddIn = IV.ApplicationAddIns.ItemById(sAddInId)
+        Dim oTranslatorAddIn As Inventor.TranslatorAddIn
+        oTranslatorAddIn = IV.ApplicationAddIns.ItemById(sAddInId)
         Dim oFullfilename As String = String.Empty
         Dim oFolder As String = ""
 
@@ -249,13 +249,13 @@ Partial Public Class frmSheetMetalExport
                 Dim oOptions As NameValueMap = IV.TransientObjects.CreateNameValueMap
                 Dim oDataMedium As DataMedium = IV.TransientObjects.CreateDataMedium
 
-                If PDFAddIn.HasSaveCopyAsOptions(oDoc, oContext, oOptions) Then
+                If oTranslatorAddIn.HasSaveCopyAsOptions(oDoc, oContext, oOptions) Then
                     oOptions.Value("Export_Acad_IniFile") = oAcadIniFile
                 End If
 
                 oDataMedium.FileName = oFolder & System.IO.Path.GetFileNameWithoutExtension(oFullfilename) & sExtensie
 
-                PDFAddIn.SaveCopyAs(oDoc, oContext, oOptions, oDataMedium)
+                oTranslatorAddIn.SaveCopyAs(oDoc, oContext, oOptions, oDataMedium)
 
                 oDoc.Close(True)
                 i += 1
@@ -339,7 +339,7 @@ Partial Public Class frmSheetMetalExport
     Public Sub ChangeThumbnails(oDispMode As Integer)
         Dim oColorScheme As String = IV.ActiveColorScheme.Name
         Dim oBackgroundType As BackgroundTypeEnum = IV.ColorSchemes.BackgroundType
-        Dim oGeneralOptions As Boolean = IV.GeneralOptions.Show3DIndicator
+        Dim bShow3DIndicator As Boolean = IV.GeneralOptions.Show3DIndicator
         Dim oNewWindowDisplayMode As String = IV.DisplayOptions.NewWindowDisplayMode
         Dim iChanges As Integer = 0
 
@@ -373,7 +373,7 @@ Partial Public Class frmSheetMetalExport
                             iChanges += 1
                         Catch ex As Exception
                             oDoc.Close()
-                            IV.GeneralOptions.Show3DIndicator = oGeneralOptions
+                            IV.GeneralOptions.Show3DIndicator = bShow3DIndicator
                             IV.ColorSchemes.Item(oColorScheme).Activate()
                             IV.ColorSchemes.BackgroundType = oBackgroundType
                             IV.DisplayOptions.NewWindowDisplayMode = oNewWindowDisplayMode
@@ -388,7 +388,7 @@ Partial Public Class frmSheetMetalExport
 
             End If
         Next
-        IV.GeneralOptions.Show3DIndicator = oGeneralOptions
+        IV.GeneralOptions.Show3DIndicator = bShow3DIndicator
         IV.ColorSchemes.Item(oColorScheme).Activate()
         IV.ColorSchemes.BackgroundType = oBackgroundType
         IV.DisplayOptions.NewWindowDisplayMode = oNewWindowDisplayMode
@@ -459,11 +459,11 @@ Partial Public Class frmSheetMetalExport
 
         Dim ocFilename As String = Nothing
         Dim ocPartNumber As String = Nothing
-        Dim ocDescription As String = Nothing
+        Dim ocStockNumber As String = Nothing
         ' Read once, so every part gets the same job number.
         Dim ocJobNumber As String = Me.tsmJobNumber.Text
-        Dim ocProjectDescription As String = Nothing
-        Dim ocSheetMetalThickness As String = Nothing
+        Dim ocRevision As String = Nothing
+        Dim ocQty As String = Nothing
         Dim strPropset As String
         ' Assumes DesignDataPath ends with a separator.
         Dim settingsPath As String = oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\DXFlayers.xml"
@@ -482,9 +482,9 @@ Partial Public Class frmSheetMetalExport
 
                         ocFilename = System.IO.Path.GetFileNameWithoutExtension(itm)
                         ocPartNumber = CStr(oDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value)
-                        ocDescription = CStr(oDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Stock Number").Value)
-                        ocProjectDescription = DataGridView1.Rows(i).Cells(3).Value
-                        ocSheetMetalThickness = DataGridView1.Rows(i).Cells(5).Value
+                        ocStockNumber = CStr(oDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Stock Number").Value)
+                        ocRevision = DataGridView1.Rows(i).Cells(3).Value
+                        ocQty = DataGridView1.Rows(i).Cells(5).Value
 
                         iProps.iProp = My.Settings.CustomSTEPname
                         strPropset = iProps.iProp2
@@ -499,14 +499,14 @@ Partial Public Class frmSheetMetalExport
                         Dim strFilename As String = Nothing
                         If bSheetMetalLic = True Then
                             Dim sep As String = My.Settings.FileNameSeparatorSTEP
-                            strFilename = FileName3(ocFilename, ocPartNumber, ocJobNumber, ocProjectDescription, ocDescription, strAttributeName, ocSheetMetalThickness,
+                            strFilename = FileName3(ocFilename, ocPartNumber, ocJobNumber, ocRevision, ocStockNumber, strAttributeName, ocQty,
                                                            sep)
                             ' One separator is trimmed from the start or end. Example: sep "_" and
-                            ' "_A100_2mm" (9 chars) give SpaceCount 8, and Right returns
+                            ' "_A100_2mm" (9 chars) give trimmedLength 8, and Right returns
                             ' "A100_2mm".
-                            Dim SpaceCount As Long = Len(strFilename) - sep.Length
-                            If strFilename.StartsWith(sep) Then strFilename = Strings.Right(strFilename, SpaceCount)
-                            If strFilename.EndsWith(sep) Then strFilename = Strings.Left(strFilename, SpaceCount)
+                            Dim trimmedLength As Long = Len(strFilename) - sep.Length
+                            If strFilename.StartsWith(sep) Then strFilename = Strings.Right(strFilename, trimmedLength)
+                            If strFilename.EndsWith(sep) Then strFilename = Strings.Left(strFilename, trimmedLength)
                             strFilename += ".stp"
                         Else
                             strFilename = ocFilename & ".stp"
@@ -519,12 +519,12 @@ Partial Public Class frmSheetMetalExport
                             Dim strLevel0 As String = DataGridView1.Rows(i).Cells(6).Value
                             strLevel0 = findIllegalChars(strLevel0)
 
-                            ocDescription = findIllegalChars(ocDescription)
+                            ocStockNumber = findIllegalChars(ocStockNumber)
                             strAttributeName = findIllegalChars(strAttributeName)
 
                             Dim strLevel2 As String = Nothing
 
-                            oStr = CreateFolderStructure(strLevel0, strLevel2, strAttributeName, ocDescription, oStr, My.Settings.TopFolder2, My.Settings.SubFolder2) & "\"
+                            oStr = CreateFolderStructure(strLevel0, strLevel2, strAttributeName, ocStockNumber, oStr, My.Settings.TopFolder2, My.Settings.SubFolder2) & "\"
                         End If
 
                         ' A Nothing folder ends the whole export.

@@ -15,8 +15,8 @@ Partial Public Class frmSheetMetalExport
         Dim i As Integer
 
 
-        Dim strparameters As String = My.Settings.AcadIniFile 'EldeVo Vault - customer settings
-        If Not System.IO.File.Exists(strparameters) Then 'Controleer of het bestand wel bestaat.
+        Dim strIniFile As String = My.Settings.AcadIniFile 'EldeVo Vault - customer settings
+        If Not System.IO.File.Exists(strIniFile) Then 'Controleer of het bestand wel bestaat.
 
             With ofdFrontSheetFolder
                 .Title = "Select Configuration File [EldeVo Publish Tool]"
@@ -30,7 +30,7 @@ Partial Public Class frmSheetMetalExport
                     Exit Function
                 End If
 
-                strparameters = .FileName
+                strIniFile = .FileName
                 My.Settings.AcadIniFile = .FileName
                 My.Settings.Save()
             End With
@@ -42,7 +42,7 @@ Partial Public Class frmSheetMetalExport
         ' first only when a master drawing path is set.
         If oMasterDrawing <> Nothing Then
             strDrawingProp = findDrawingProp(oDoc.FullFileName, My.Settings.PDFPropertyField1)
-            i = CreateDXF(DXFAddIn, strparameters, oDoc.FullFileName, strDrawingProp, i, oAblaufFolder, oExtensie, oMasterDrawing)
+            i = CreateDXF(DXFAddIn, strIniFile, oDoc.FullFileName, strDrawingProp, i, oAblaufFolder, oExtensie, oMasterDrawing)
         End If
 
         ' intMaxExportCount is a form field and is not reset in this function, so it keeps
@@ -62,7 +62,7 @@ Partial Public Class frmSheetMetalExport
                     ' A checked row whose drawing file does not exist is skipped, as in GeneratePDF.
                     If Not System.IO.Path.GetFileNameWithoutExtension(item) <> DataGridView1.Rows(x).Cells(0).Value And System.IO.File.Exists(DataGridView1.Rows(x).Cells(iCell).Tag) Then 'Selecteer alleen de juiste Drawing in de lijst.
                         strDrawingProp = findDrawingProp(item, My.Settings.PDFPropertyField1)
-                        i = CreateDXF(DXFAddIn, strparameters, item, strDrawingProp, i, oAblaufFolder, oExtensie, DataGridView1.Rows(x).Cells(iCell).Tag)
+                        i = CreateDXF(DXFAddIn, strIniFile, item, strDrawingProp, i, oAblaufFolder, oExtensie, DataGridView1.Rows(x).Cells(iCell).Tag)
                     End If
                 Next
             End If
@@ -100,7 +100,7 @@ Partial Public Class frmSheetMetalExport
     End Function
 
 
-    Function CreateDXF(ByVal DXFAddIn As Inventor.TranslatorAddIn, ByVal strIniFile As String, ByVal strBestandsnaam As String, ByVal cF1 As String, ByVal ix As Integer, ByVal oAblaufFolder As String, ByVal oExtensie As String, ByVal FilenameExtendedDrawing As String) As Integer
+    Function CreateDXF(ByVal DXFAddIn As Inventor.TranslatorAddIn, ByVal strIniFile As String, ByVal strBestandsnaam As String, ByVal strDrawingProp As String, ByVal ix As Integer, ByVal oAblaufFolder As String, ByVal oExtensie As String, ByVal FilenameExtendedDrawing As String) As Integer
         Dim strFullFolderPath As String = FolderLocation(strBestandsnaam, oAblaufFolder)
         ' Returning 0 here instead of ix makes the caller's running count restart from zero for
         ' the files that follow.
@@ -110,7 +110,7 @@ Partial Public Class frmSheetMetalExport
         lblProgressExport.Text = "File: " & System.IO.Path.GetPathRoot(strBestandsnaam) & "....\" & System.IO.Path.GetFileName(strBestandsnaam)
         lblProgressExport.Refresh()
 
-        Dim strFileName As String
+        Dim strNameSuffix As String
 
         Dim oOptions As Inventor.NameValueMap = IV.TransientObjects.CreateNameValueMap
         ' Unresolved references are skipped so the drawing opens without stopping on missing
@@ -128,13 +128,13 @@ Partial Public Class frmSheetMetalExport
         If My.Settings.FileNamePDF And bSheetMetalLic = True Then
 
             ' The setting text "WhiteSpace" stands for a space. The suffix is used only with the
-            ' setting on and a sheet metal licence; separator "_" and cF1 "A12" give "_A12".
+            ' setting on and a sheet metal licence; separator "_" and strDrawingProp "A12" give "_A12".
             Dim sChar As String = My.Settings.FileNameSeparator
             If sChar = "WhiteSpace" Then sChar = " "
-            strFileName = sChar & cF1
+            strNameSuffix = sChar & strDrawingProp
         Else
             ' Nothing concatenates as an empty string, so the file name then has no suffix.
-            strFileName = Nothing
+            strNameSuffix = Nothing
         End If
 
         '*******************************************************************************
@@ -155,7 +155,7 @@ Partial Public Class frmSheetMetalExport
         ' The folder path is joined directly, so FolderLocation must return it with a trailing
         ' separator. E.g. "C:\Out\" & "bracket" & " A12" & ".dxf" gives "C:\Out\bracket A12.dxf".
         ' The name comes from the part file, not the drawing.
-        oPartData.FileName = strFullFolderPath & System.IO.Path.GetFileNameWithoutExtension(strBestandsnaam) & strFileName & oExtensie
+        oPartData.FileName = strFullFolderPath & System.IO.Path.GetFileNameWithoutExtension(strBestandsnaam) & strNameSuffix & oExtensie
 
         DXFAddIn.SaveCopyAs(oDrDoc, oPartCTX, oPartNVMp, oPartData)
         ' True skips saving, so the drawing is closed without writing changes back.
@@ -256,7 +256,7 @@ Partial Public Class frmSheetMetalExport
                    ByRef strLayersOn1 As String(,)) As Boolean
         ' Indices 4, 5 and 6 hold material, thickness and quantity, so DXFproperties needs at
         ' least seven entries.
-        Dim DXFprops As String = DXFproperties(5) 'dikte
+        Dim sThickness As String = DXFproperties(5) 'dikte
         Dim DXFpropp As String = DXFproperties(4) 'materiaal
         '******************************************************************************
         'Adds the property 'Part Material' and 'Material Thickness' to the DXF files
@@ -267,8 +267,8 @@ Partial Public Class frmSheetMetalExport
 
         ' Inventor's API measures length in centimetres. 10 turns cm into mm and 0.3937...
         ' (1/2.54) turns cm into inches, e.g. 0.5 cm gives 5 mm or 0.19685 in.
-        Dim RoundDecimals As Double = 10
-        If oDocDim.UnitsOfMeasure.LengthUnits = UnitsTypeEnum.kInchLengthUnits Then RoundDecimals = 0.39370078740157477
+        Dim dimFactor As Double = 10
+        If oDocDim.UnitsOfMeasure.LengthUnits = UnitsTypeEnum.kInchLengthUnits Then dimFactor = 0.39370078740157477
 
         '**************************************************************************
         'Change Top Visible layer and other colors to zero if it is set as shown
@@ -280,25 +280,25 @@ Partial Public Class frmSheetMetalExport
         ' "-NOTUSED", e.g. "3-NOTUSED". The DXF is only rewritten when at least one such clash
         ' exists.
         arrayLayerNames(1) = LayersAsTopList(1)
-        Dim iTopVisibleIsZero As Integer = 0
+        Dim iNameClashCount As Integer = 0
         For t = 2 To LayersAsTopList.Count - 1
             If LayersAsTopList(t) = LayersAsTopList(1) Then
                 arrayLayerNames(t) = t & "-NOTUSED"
-                iTopVisibleIsZero += 1
+                iNameClashCount += 1
             Else
                 arrayLayerNames(t) = LayersAsTopList(t)
             End If
         Next
 
-        If iTopVisibleIsZero > 0 Then lines = ChangeTopLayerDXF(lines, arrayLayerNames, ColorsAsTopList, strDXFVersion)
+        If iNameClashCount > 0 Then lines = ChangeTopLayerDXF(lines, arrayLayerNames, ColorsAsTopList, strDXFVersion)
 
-        Dim arrayThreadHoles As ArrayList = FindFlatPatternThreadHoles(oFlatPattern, RoundDecimals)
+        Dim arrayThreadHoles As ArrayList = FindFlatPatternThreadHoles(oFlatPattern, dimFactor)
         Dim listExtraProperties As New List(Of String)
         Dim sSheetMetalHolesLayerName As String = Nothing
-        Dim sInteriorLayerName As String = Nothing
+        Dim sCustom1LayerName As String = Nothing
         Dim strPropertyLayerName As String = Nothing
-        Dim sLayerName3 As String = Nothing
-        Dim sLayerName4 As String = Nothing
+        Dim sCustom2LayerName As String = Nothing
+        Dim sCustom3LayerName As String = Nothing
         Dim strTextFont As String = "monotxt"
 
         listExtraProperties.Add("Contour lines")
@@ -333,15 +333,15 @@ Partial Public Class frmSheetMetalExport
                                 Case "Text lines"
                                     strPropertyLayerName = Layers.Attributes.GetNamedItem("Name").Value
                                 Case "Custom lines 1"
-                                    sInteriorLayerName = Layers.Attributes.GetNamedItem("Name").Value
+                                    sCustom1LayerName = Layers.Attributes.GetNamedItem("Name").Value
                                     strLayersOn1(0, 15) = Layers.Attributes.GetNamedItem("Name").Value
                                     strLayersOn1(1, 15) = Layers.Attributes.GetNamedItem("Color").Value
                                 Case "Custom lines 2"
-                                    sLayerName3 = Layers.Attributes.GetNamedItem("Name").Value
+                                    sCustom2LayerName = Layers.Attributes.GetNamedItem("Name").Value
                                     strLayersOn1(0, 16) = Layers.Attributes.GetNamedItem("Name").Value
                                     strLayersOn1(1, 16) = Layers.Attributes.GetNamedItem("Color").Value
                                 Case "Custom lines 3"
-                                    sLayerName4 = Layers.Attributes.GetNamedItem("Name").Value
+                                    sCustom3LayerName = Layers.Attributes.GetNamedItem("Name").Value
                             End Select
                         End If
                     End If
@@ -353,20 +353,20 @@ Partial Public Class frmSheetMetalExport
                 Case "Renvalia"
                     ChangeColorOfBendLines(lines, oDocDim, oFlatPattern, strLayersOn1)
                 Case "CalnerexLaser"
-                    lines = FindPointHoles(lines, DXFprops, arrayThreadHoles, sLayerName4, strDXFVersion)
-                    lines = ChangeHolesLayer(lines, DXFprops, sInteriorLayerName, sLayerName3)
+                    lines = FindPointHoles(lines, sThickness, arrayThreadHoles, sCustom3LayerName, strDXFVersion)
+                    lines = ChangeHolesLayer(lines, sThickness, sCustom1LayerName, sCustom2LayerName)
             End Select
         End If
 
         If CustomerCode = "CalnerexPlasma" Then
             ' The plasma code always uses 120 instead of HolesThreadPercentage, and the marker and
             ' size settings are not consulted.
-            lines = ReduceHolesDXF(lines, DXFprops, sSheetMetalHolesLayerName, arrayThreadHoles, 120)
+            lines = ReduceHolesDXF(lines, sThickness, sSheetMetalHolesLayerName, arrayThreadHoles, 120)
         ElseIf My.Settings.HolesCreateMarker Or My.Settings.HolesDecreaseSize = True Then
             ' In VB an unset string equals String.Empty, so a missing Hole lines layer falls back
             ' to layer "0".
             If sSheetMetalHolesLayerName = String.Empty Then sSheetMetalHolesLayerName = "0"
-            lines = ReduceHolesDXF(lines, DXFprops, sSheetMetalHolesLayerName, arrayThreadHoles, My.Settings.HolesThreadPercentage)
+            lines = ReduceHolesDXF(lines, sThickness, sSheetMetalHolesLayerName, arrayThreadHoles, My.Settings.HolesThreadPercentage)
         Else
             'change the Hole Lines layer if it is different
             If sSheetMetalHolesLayerName <> String.Empty Then

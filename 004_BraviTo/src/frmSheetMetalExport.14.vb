@@ -44,41 +44,41 @@ Partial Public Class frmSheetMetalExport
 
 
         Dim arrInfoText As New ArrayList
-        Dim strLayersOn1 As String(,) = MatpropLib.XMLlib.readPropList(oLayerXMLfile, "Default/TextOnDXF")
+        Dim textOnDXF As String(,) = MatpropLib.XMLlib.readPropList(oLayerXMLfile, "Default/TextOnDXF")
         ' Stops one column before the end, so the last column of the list never becomes a text
         ' line.
-        For index = 0 To strLayersOn1.GetLength(1) - 2
-            Select Case strLayersOn1(1, index)
+        For index = 0 To textOnDXF.GetLength(1) - 2
+            Select Case textOnDXF(1, index)
                 Case "File Name"
-                    strLayersOn1(1, index) = DXFproperties(1)
+                    textOnDXF(1, index) = DXFproperties(1)
                 Case "Qty"
-                    strLayersOn1(1, index) = DXFproperties(6)
+                    textOnDXF(1, index) = DXFproperties(6)
                 Case "Thickness"
-                    strLayersOn1(1, index) = DXFproperties(5)
+                    textOnDXF(1, index) = DXFproperties(5)
                 Case "Job Number"
-                    strLayersOn1(1, index) = DXFproperties(2)
+                    textOnDXF(1, index) = DXFproperties(2)
                 Case "Item"
-                    strLayersOn1(1, index) = DXFproperties(3)
+                    textOnDXF(1, index) = DXFproperties(3)
                 Case "Material"
-                    strLayersOn1(1, index) = DXFproperties(4)
+                    textOnDXF(1, index) = DXFproperties(4)
                 Case Else
                     ' Any other name is looked up as an iProperty in the property set named by
                     ' iProps after iProp is set. If the lookup fails, the name stays in the text
                     ' with " not found!" so the missing property is still visible.
                     Try
 
-                        iProps.iProp = strLayersOn1(1, index)
-                        Dim propName As String = iProps.iProp2
+                        iProps.iProp = textOnDXF(1, index)
+                        Dim propSetName As String = iProps.iProp2
 
-                        Dim tempPropValue = oDocDim.PropertySets.Item(propName).Item(strLayersOn1(1, index)).Value()
-                        strLayersOn1(1, index) = tempPropValue
+                        Dim tempPropValue = oDocDim.PropertySets.Item(propSetName).Item(textOnDXF(1, index)).Value()
+                        textOnDXF(1, index) = tempPropValue
                     Catch ex As Exception
-                        strLayersOn1(1, index) &= " not found!"
+                        textOnDXF(1, index) &= " not found!"
 
                     End Try
             End Select
             ' The label (row 0) and the value (row 1) are joined with no separator between them.
-            arrInfoText.Add(strLayersOn1(0, index) & strLayersOn1(1, index))
+            arrInfoText.Add(textOnDXF(0, index) & textOnDXF(1, index))
 
         Next
 
@@ -90,9 +90,9 @@ Partial Public Class frmSheetMetalExport
         For index = 0 To arrInfoText.Count - 1
             ' Each text is inserted just before the first ENDSEC after ENTITIES. The search
             ' restarts for every entry because each insertion moves that ENDSEC.
-            Dim lineCount As Integer = lines.IndexOf("ENTITIES")
+            Dim entitiesIndex As Integer = lines.IndexOf("ENTITIES")
             'search for endsec sequence om te zien of er al blockheaders op andere klassen o layers staan bodise staan er rand om alles standaard objectklasse nodig te creeeren
-            For lineIndex = lineCount To lines.Count - 1
+            For lineIndex = entitiesIndex To lines.Count - 1
                 If lines(lineIndex) = "ENDSEC" Then
                     ' Y is lowered before inserting, so even the first line sits one step below
                     ' the start position. Each step is the text height plus 0.2 cm (2 mm, or about
@@ -208,9 +208,9 @@ Partial Public Class frmSheetMetalExport
                 dIPosX /= 2
                 dIPosY /= 2
                 dIPosY += extraSpacing
-                Dim lineCount As Integer = lines.IndexOf("ENTITIES")
+                Dim entitiesIndex As Integer = lines.IndexOf("ENTITIES")
                 'search for endsec sequence om te zien of er al blockheaders op andere klassen o layers staan bodise staan er rand om alles standaard objectklasse nodig te creeeren
-                For lineIndex = lineCount To lines.Count - 1
+                For lineIndex = entitiesIndex To lines.Count - 1
                     If lines(lineIndex) = "ENDSEC" Then
                         lines = MatpropLib.DXFlib.insertProps(lines, BendParameters, dInfoTextLayer, dIPosX, dIPosY, dTextHeight, 5, BendLineAngle, oFont, lineIndex - 1) 'index geeft -1 terug
                         Exit For
@@ -223,14 +223,14 @@ Partial Public Class frmSheetMetalExport
     End Function
 
     ''' <summary>
-    ''' Moves every entity on a layer named "&lt;n&gt;-NOTUSED" onto the bend layer
+    ''' Moves every entity on a layer named "&lt;n&gt;-NOTUSED" onto the contour layer
     ''' (LayersAsTopList(1)) with that slot's colour. It then does the same for "1-NOTUSED" and
     ''' finally deletes those layers.
     ''' </summary>
     Function ChangeTopLayerDXF(ByVal lines As ArrayList, ByVal LayersAsTopList() As String, ByVal ColorsAsTopList() As String, DXFversion As String) As ArrayList
 
         'casefloop voor kleuren bepaling layers zoeken naar juiste kleur
-        Dim strLayerBend As String = LayersAsTopList(1) 'bendcolor as pass temp
+        Dim strLayerContour As String = LayersAsTopList(1) 'bendcolor as pass temp
         Dim strLayerTemp As String = "1-NOTUSED" ' c1 code
         Dim strC1 As String = "  7"
         Dim strColors As String = Nothing
@@ -270,7 +270,7 @@ Partial Public Class frmSheetMetalExport
                     strC1 = strColors
             End Select
             If LayersAsTopList(lagen) = lagen & "-NOTUSED" Then
-                lines = InsertTopLayerDXF(lines, strLayerBend, LayersAsTopList(lagen), strC1)
+                lines = InsertTopLayerDXF(lines, strLayerContour, LayersAsTopList(lagen), strC1)
             End If
         Next
         strColors = ColorsAsTopList(1)
@@ -285,7 +285,7 @@ Partial Public Class frmSheetMetalExport
         End Select
 
         ' The temporary layer gets colour slot 1 and is handled after the numbered layers.
-        lines = InsertTopLayerDXF(lines, strLayerBend, strLayerTemp, strC1)
+        lines = InsertTopLayerDXF(lines, strLayerContour, strLayerTemp, strC1)
 
         'cleanup not used layers if still there
         'and cleanup tempLayer
@@ -365,8 +365,8 @@ Partial Public Class frmSheetMetalExport
                         Dim holeY As Double = oHole.BasePoint.Y * dimFactor
                         Dim offsetY As Double = Math.Abs(flatrange.MinPoint.Y) * dimFactor
                         Dim holePosY As Double = Math.Round(holeY + offsetY, 5)
-                        Dim tDiam As String = oHole.Radius * dimFactor   'mm
-                        FlatPatternThreadHolesList.Add(tDiam)
+                        Dim tRadius As String = oHole.Radius * dimFactor   'mm
+                        FlatPatternThreadHolesList.Add(tRadius)
                     ElseIf oFace.SurfaceType = SurfaceTypeEnum.kConeSurface Then
                         Dim oCountersink As Cone = oFace.Geometry
                     End If
@@ -395,8 +395,8 @@ Partial Public Class frmSheetMetalExport
         Dim endPosition As Integer = 0
         Dim PosX, PosY As String
         Dim key As Integer = 0
-        Dim PosXInsert As Double = My.Settings.HolesMarkerSize / 2.0 'cm
-        Dim dimensionA As Double = 0.0  'temp plaatdikte
+        Dim markerRadius As Double = My.Settings.HolesMarkerSize / 2.0 'cm
+        Dim sheetThickness As Double = 0.0  'temp plaatdikte
         Dim dimPercentage As Double = My.Settings.HolesPercentage / 100.0
         Dim dimPercentageThread As Double = HolesThreadPercentage / 100.0
         'get the proper thickness  and test if its ' or mm
@@ -405,19 +405,19 @@ Partial Public Class frmSheetMetalExport
             ' mm" becomes "3" and "1.5 in" becomes "1.5". CDbl then parses it in the current
             ' culture.
             plaatdikte = plaatdikte.Substring(0, plaatdikte.Length - 3)
-            dimensionA = CDbl(plaatdikte)
+            sheetThickness = CDbl(plaatdikte)
         Else
-            dimensionA = CDbl(plaatdikte)
+            sheetThickness = CDbl(plaatdikte)
         End If
         Dim soortHole As String = Nothing
-        Dim Holediam As Double
+        Dim holeRadius As Double
         Dim holeDecrease As Double = My.Settings.HolesDecrease
         ' Halved because the setting is applied to the radius.
         holeDecrease /= 2
         'lijnen zoeken en insert naam na het woordje circle en geef aantalnodig inserpoint op
-        Dim lineCount As Integer = lines.IndexOf("ENTITIES")
+        Dim entitiesIndex As Integer = lines.IndexOf("ENTITIES")
         'search for endsec sequence om te zien of er al blockheaders op andere klassen o layers staan bodise staan er rand om alles standaard objectklasse nodig te creeeren
-        For lineIndex = lineCount To lines.Count - 1
+        For lineIndex = entitiesIndex To lines.Count - 1
             ' Only lines equal to "  0" start an entity; all other lines are passed over.
             If Not (lineIndex Mod 2 <= 0 And lines(lineIndex) <> "  0") Then
                 If lines(lineIndex) = "  0" Then
@@ -446,14 +446,13 @@ Partial Public Class frmSheetMetalExport
                         End While
                         endPosition = lineIndex + 2
                         ' The DXF uses a dot as the decimal mark, so it is swapped for sep before
-                        ' parsing. A failed parse leaves Holediam at 0. Group 40 is the radius, so
-                        ' Holediam holds a radius.
-                        Double.TryParse(Replace(Replace(soortHole, ".", sep), ", ", sep), Holediam)
-                        Dim ThreadListCheck As Boolean = IsHoleThreaded(PosX, PosY, Holediam, FlatPatternThreadHolesList)
+                        ' parsing. A failed parse leaves holeRadius at 0. Group 40 is the radius.
+                        Double.TryParse(Replace(Replace(soortHole, ".", sep), ", ", sep), holeRadius)
+                        Dim ThreadListCheck As Boolean = IsHoleThreaded(PosX, PosY, holeRadius, FlatPatternThreadHolesList)
                         'thread Tests
                         If ThreadListCheck = True Then
                             'helft van plaatdikt diameter
-                            If (Holediam * 2.0 < dimensionA * dimPercentageThread Or HolesThreadPercentage = 120) AndAlso My.Settings.HolesDecreaseSize Then
+                            If (holeRadius * 2.0 < sheetThickness * dimPercentageThread Or HolesThreadPercentage = 120) AndAlso My.Settings.HolesDecreaseSize Then
                                 ' Twice the radius, the diameter, is compared with thickness times
                                 ' percentage. For example, with 3 mm at 100%, holes with a radius
                                 ' under 1.5 qualify.
@@ -467,13 +466,13 @@ Partial Public Class frmSheetMetalExport
                                     ' This replaces the radius only when group 40 comes last. For
                                     ' example, radius 2.5 with a decrease of 0.5 becomes 2.25,
                                     ' written with a dot.
-                                    lines(lineIndex + 1) = (Holediam - holeDecrease).ToString(globalization.CultureInfo.InvariantCulture)
+                                    lines(lineIndex + 1) = (holeRadius - holeDecrease).ToString(globalization.CultureInfo.InvariantCulture)
                                 End If
                             End If
                             'not thread l
                         Else
                             'helft van plaatdikte diameter
-                            If My.Settings.HolesCreateMarker = True AndAlso (Holediam * 2.0 < dimensionA * dimPercentage Or My.Settings.HolesPercentage = 120) Then
+                            If My.Settings.HolesCreateMarker = True AndAlso (holeRadius * 2.0 < sheetThickness * dimPercentage Or My.Settings.HolesPercentage = 120) Then
                                 'kruisje plaatsen
                                 If My.Settings.HolesMarkerCross Then
                                     ' RemoveList and MarkerList are filled together in ascending
@@ -482,7 +481,7 @@ Partial Public Class frmSheetMetalExport
                                     MarkerList.Add(PosX & ";" & PosY)
                                 Else
                                     'cirkel verkleinen
-                                    lines(lineIndex + 1) = PosXInsert.ToString(globalization.CultureInfo.InvariantCulture)
+                                    lines(lineIndex + 1) = markerRadius.ToString(globalization.CultureInfo.InvariantCulture)
                                     ' Moves the reduced circle to the hole layer through its group
                                     ' 8 value.
                                     lines(key + 1) = strHoleLayerName 'naar andere layer 
@@ -516,13 +515,13 @@ Partial Public Class frmSheetMetalExport
         ' closest to the bend line and passes it on to be recoloured. Bends up to 135° use the
         ' pair in column 15, and larger bends use column 16. The angle here is the raw bend angle,
         ' not adjusted for the exterior angle type.
-        Dim strFind4 As String = Nothing
-        Dim strFind5 As String = Nothing
-        Dim strLayerOld As String = strLayersOn1(0, 1)
-        Dim strLayerOldC As String = strLayersOn1(1, 15)
-        Dim strLayer2 As String = strLayersOn1(0, 15)
-        Dim strLayerOld1 As String = strLayersOn1(1, 16)
-        Dim strLayerOld1C As String = strLayersOn1(0, 16)
+        Dim strNewColor As String = Nothing
+        Dim strNewLayer As String = Nothing
+        Dim strBendUpLayer As String = strLayersOn1(0, 1)
+        Dim strCustom1Color As String = strLayersOn1(1, 15)
+        Dim strCustom1Layer As String = strLayersOn1(0, 15)
+        Dim strCustom2Color As String = strLayersOn1(1, 16)
+        Dim strCustom2Layer As String = strLayersOn1(0, 16)
         Dim tempListX As New ArrayList ' Stores X Difference values in the file
         Dim tempListY As New ArrayList ' Stores Y Difference values in the file
         Dim foundIndex As Integer = 0
@@ -539,7 +538,7 @@ Partial Public Class frmSheetMetalExport
         End If
         ' DXF values use a dot, so the dot is replaced by the current culture's separator before
         ' CType parses them.
-        Dim dPos As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
+        Dim decimalSep As String = System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator
         Dim bendsPresent As FlatBendResults = oFlatPattern.FlatBendResults
         For Each bend As FlatBendResult In bendsPresent
             'only when visible ....cant have it as the middle bend in a U profile on the bottom
@@ -550,11 +549,11 @@ Partial Public Class frmSheetMetalExport
                     bendAngle = Math.Round(bendAngle, 1) ' Only the bend with the first decimal
                     If Not (bendAngle <= 100 Or bendAngle > 155) Then
                         If bendAngle <= 135 Then
-                            strFind4 = strLayerOldC
-                            strFind5 = strLayer2
+                            strNewColor = strCustom1Color
+                            strNewLayer = strCustom1Layer
                         Else
-                            strFind4 = strLayerOld1
-                            strFind5 = strLayerOld1C
+                            strNewColor = strCustom2Color
+                            strNewLayer = strCustom2Layer
                         End If
                         'find location of the bendline startpoint
                         Dim bendStartX As Double = Math.Round((bend.Edge.StartVertex.Point.X - range.MinPoint.X) * ScaleFactor, RoundPrecision)
@@ -593,17 +592,17 @@ Partial Public Class frmSheetMetalExport
                                             End Select
                                         End While
                                         ' The layer name is matched as written or in upper case.
-                                        If (lines.Item(foundIndex + 1) = strLayerOld) OrElse (lines.Item(foundIndex + 1) = strLayerOld.ToUpper) Then
-                                            lineStartX = lineStartX.Replace(".", dPos)
+                                        If (lines.Item(foundIndex + 1) = strBendUpLayer) OrElse (lines.Item(foundIndex + 1) = strBendUpLayer.ToUpper) Then
+                                            lineStartX = lineStartX.Replace(".", decimalSep)
                                             Dim x1 As Double = CType(lineStartX, Double)
                                             x1 = Math.Round(x1, 2)
-                                            lineStartY = lineStartY.Replace(".", dPos)
+                                            lineStartY = lineStartY.Replace(".", decimalSep)
                                             Dim y1 As Double = Math.Round(CType(lineStartY, Double), 2)
 
-                                            lineEndX = lineEndX.Replace(".", dPos)
+                                            lineEndX = lineEndX.Replace(".", decimalSep)
                                             Dim x2 As Double = CType(lineEndX, Double)
                                             x2 = Math.Round(x2, 2)
-                                            lineEndY = lineEndY.Replace(".", dPos)
+                                            lineEndY = lineEndY.Replace(".", decimalSep)
                                             Dim y2 As Double = CType(lineEndY, Double)
                                             y2 = Math.Round(y2, 2)
 
@@ -631,7 +630,7 @@ Partial Public Class frmSheetMetalExport
                             YValue = Math.Min(YValue, item)
                         Next
                         'Correct the bendline layer
-                        lines = findCorrectValue(lines, entitiesIndex, strLayerOld, strFind5, strFind4, Xvalue, YValue, bendStartX + bendEndX, bendStartY + bendEndY, dPos)
+                        lines = findCorrectValue(lines, entitiesIndex, strBendUpLayer, strNewLayer, strNewColor, Xvalue, YValue, bendStartX + bendEndX, bendStartY + bendEndY, decimalSep)
                     End If
                 End If
             End If
@@ -655,9 +654,9 @@ Partial Public Class frmSheetMetalExport
         ' RemoveList was reversed above, so later ranges are removed first and earlier start
         ' indices stay valid. Reverse changes the caller's list.
         For Each item As String In RemoveList
-            Dim test() As String = item.Split(";"c)
-            startPosition = test(0)
-            endPosition = test(1)
+            Dim parts() As String = item.Split(";"c)
+            startPosition = parts(0)
+            endPosition = parts(1)
             lines.RemoveRange(startPosition, endPosition - startPosition)
         Next
         Return lines
@@ -669,14 +668,14 @@ Partial Public Class frmSheetMetalExport
         'Here we shold have the marker list with circles
 
         For Each item As String In MarkerList
-            Dim test() As String = item.Split(";"c)
+            Dim parts() As String = item.Split(";"c)
             'code for inserting the 5 lines
             Dim lineStart As Integer = lines.IndexOf("ENTITIES")
             'search for endsec sequence om te zien of er al blockheaders op andere klassen o layers staan bodise staan er rand om alles standaard objectklasse nodig te creeeren
             For lineIndex = lineStart To lines.Count - 1
                 ' The ENDSEC is searched again for every marker because each insertion moves it.
                 If lines(lineIndex) = "ENDSEC" Then
-                    lines = MatpropLib.DXFlib.insertHoleMarker(lines, test(0), test(1), strHoleLayerName, lineIndex - 1) 'index geeft -1 terug
+                    lines = MatpropLib.DXFlib.insertHoleMarker(lines, parts(0), parts(1), strHoleLayerName, lineIndex - 1) 'index geeft -1 terug
                     Exit For
                 End If
             Next
@@ -691,13 +690,13 @@ Partial Public Class frmSheetMetalExport
     Public Function InsertPoints(ByVal lines As ArrayList, ByVal PointList As ArrayList, ByVal strHoleLayerName As String) As ArrayList
         'Here we shold have the marker list with circles,swap the circle for crosslines?
         For Each item As String In PointList
-            Dim test() As String = item.Split(";"c)
+            Dim parts() As String = item.Split(";"c)
             'code for inserting the 3 lines
             Dim lineStart As Integer = lines.IndexOf("ENTITIES")
             'search for endsec sequence om te zien of er al blockheaders op andere klassen o layers staan bodise staan er rand om alles standaard objectklasse nodig te creeeren
             For lineIndex = lineStart To lines.Count - 1
                 If lines(lineIndex) = "ENDSEC" Then
-                    lines = MatpropLib.DXFlib.insertPoint(lines, test(0), test(1), strHoleLayerName, lineIndex - 1) 'index geeft -1 terug
+                    lines = MatpropLib.DXFlib.insertPoint(lines, parts(0), parts(1), strHoleLayerName, lineIndex - 1) 'index geeft -1 terug
                     Exit For
                 End If
             Next

@@ -14,14 +14,14 @@ Partial Public Class frmSheetMetalExport
     ''' start number must not repeat a handle already in the file.
     ''' </summary>
     Public Function InsertDriekwartHoleR12(ByVal lines As ArrayList, MarkerListQ As ArrayList, oStartCode As String, oStartNr As Integer, oColorIndex As String, strHoleLayerName As String) As ArrayList
-        Dim firstT = False
+        Dim notFirst = False
         Dim oMarkerSection As String = Nothing
         For Each Line As String In MarkerListQ
             Dim LineArr() As String = Line.Split(";")
             ' Each marker ends on "360" without a line break, so every marker after the first
             ' starts with one; the joined text then reads as consecutive lines.
-            oMarkerSection += insertDriekwartHoleMarkerR12(oStartCode, oStartNr, LineArr(0), LineArr(1), LineArr(2), oColorIndex, strHoleLayerName, firstT)
-            firstT = True
+            oMarkerSection += insertDriekwartHoleMarkerR12(oStartCode, oStartNr, LineArr(0), LineArr(1), LineArr(2), oColorIndex, strHoleLayerName, notFirst)
+            notFirst = True
             oStartNr += 1
         Next
 
@@ -42,7 +42,7 @@ Partial Public Class frmSheetMetalExport
     ''' Returns the DXF text of one ARC marker at the hole centre. Text that does not parse gives 0,
     ''' because TryParse leaves the value at zero.
     ''' </summary>
-    Public Function insertDriekwartHoleMarkerR12(ByVal oCode As String, ByVal oNr As Integer, ByVal dTextx As String, ByVal dTexty As String, ByVal dRadius As String, ByVal oColorIndex As String, LayerName As String, ByVal oFT As Boolean) As String
+    Public Function insertDriekwartHoleMarkerR12(ByVal oCode As String, ByVal oNr As Integer, ByVal dTextx As String, ByVal dTexty As String, ByVal dRadius As String, ByVal oColorIndex As String, LayerName As String, ByVal notFirst As Boolean) As String
         Dim dTextxV As Double = 0
         Dim dTextyV As Double = 0
         Dim dRadiusV As Double = 0
@@ -72,7 +72,7 @@ Partial Public Class frmSheetMetalExport
             End Select
         End If
 
-        If oFT = True Then
+        If notFirst = True Then
             oMarkerSection = vbNewLine + "0" + vbNewLine
         Else
             oMarkerSection = "0" + vbNewLine
@@ -103,7 +103,7 @@ Partial Public Class frmSheetMetalExport
     Public Function ChangeHolesLayer(ByVal lines As ArrayList, ByVal plaatdikte As String, ByVal Layer1 As String, ByVal Layer2 As String) As ArrayList
 
         Dim circleNameFoundIdx As Integer = 0
-        Dim radius As Double = 0
+        Dim sheetThickness As Double = 0
 
         Dim percentage As Double = My.Settings.HolesPercentage / 100
 
@@ -111,9 +111,8 @@ Partial Public Class frmSheetMetalExport
         ' mm" becomes "3"; any other ending returns the lines unchanged.
         If plaatdikte.Chars(plaatdikte.Length - 1) = "n" Or plaatdikte.Chars(plaatdikte.Length - 1) = "m" Then
             plaatdikte = plaatdikte.Substring(0, plaatdikte.Length - 3)
-            ' radius holds the sheet thickness from here on, converted from text with the current
-            ' culture.
-            radius = plaatdikte
+            ' The thickness is converted from text with the current culture.
+            sheetThickness = plaatdikte
         Else
             Return lines
         End If
@@ -156,9 +155,9 @@ Partial Public Class frmSheetMetalExport
                     Case valConv >= 60
                         idxStartPosition += 1
                         Continue While
-                    Case valConv >= radius - 1 And valConv < 60
+                    Case valConv >= sheetThickness - 1 And valConv < 60
                         lines.Item(circleNameFoundIdx + 1) = Layer1.ToString
-                    Case valConv >= radius * percentage And valConv < radius - 1
+                    Case valConv >= sheetThickness * percentage And valConv < sheetThickness - 1
                         lines.Item(circleNameFoundIdx + 1) = Layer2.ToString
                 End Select
             End If
@@ -205,14 +204,14 @@ Partial Public Class frmSheetMetalExport
     End Function
     ''' <summary>
     ''' Moves the first LINE on layer oOldBend (as given or upper case) whose summed end points
-    ''' match xMax and yMax against aaa and ccc to strLayerName. Only that first match changes.
+    ''' match minDiffX and minDiffY against bendSumX and bendSumY to strLayerName. Only that first match changes.
     ''' </summary>
-    Public Function findCorrectValue(lines As ArrayList, indexOfMyApple As Integer, oOldBend As String, strLayerName As String, oColorIndex As String, xMax As Double, yMax As Double, aaa As Double, ccc As Double, decimalSeparator As String)
+    Public Function findCorrectValue(lines As ArrayList, entitiesIndex As Integer, oOldBend As String, strLayerName As String, oColorIndex As String, minDiffX As Double, minDiffY As Double, bendSumX As Double, bendSumY As Double, decimalSeparator As String)
         Dim xStr, yStr, x1Str, y1Str As String
         Dim dLineXMin, dLineYMin, dLineXMax, dLineYMax, dLineXMin2, dLineYMin2, dLineXMax2 As Double
         Dim layerLineText As Integer = 0
         Dim colrLineText As Integer = 0
-        For i = indexOfMyApple To lines.Count - 1
+        For i = entitiesIndex To lines.Count - 1
             If i Mod 2 <= 0 And lines.Item(i) <> "  0" Then Continue For
             xStr = Nothing
             yStr = Nothing
@@ -260,9 +259,9 @@ Partial Public Class frmSheetMetalExport
                     dLineXMin2 = dLineXMin + dLineXMax
                     dLineYMin2 = dLineYMin + dLineYMax
 
-                    ' Doubles are compared with =, so with aaa 100 that line needs xMax exactly
-                    ' 60; callers must derive xMax and yMax with the same rounding.
-                    If xMax = Math.Abs(aaa - dLineXMin2) And yMax = Math.Abs(ccc - dLineYMin2) Then
+                    ' Doubles are compared with =, so with bendSumX 100 that line needs minDiffX
+                    ' exactly 60; callers must derive minDiffX and minDiffY with the same rounding.
+                    If minDiffX = Math.Abs(bendSumX - dLineXMin2) And minDiffY = Math.Abs(bendSumY - dLineYMin2) Then
                         lines.Item(layerLineText + 1) = strLayerName
                         lines.Item(colrLineText + 1) = oColorIndex
                         Exit For

@@ -135,9 +135,9 @@ Partial Public Class frmSheetMetalExport
                                                 Continue For
                                             End If
                                             DataGridView1.Rows(i).Cells(9).Value = imgCheck2.ToBitmap
-                                            Dim ThicknessFF() As String
-                                            ThicknessFF = UpdateDimensions(sFullFilename, partDoc, CompDef)
-                                            Me.DataGridView1.Item(7, i).Value = ThicknessFF(0)
+                                            Dim aDimensions() As String
+                                            aDimensions = UpdateDimensions(sFullFilename, partDoc, CompDef)
+                                            Me.DataGridView1.Item(7, i).Value = aDimensions(0)
                                         Catch ex As Exception
                                             DataGridView1.Rows(i).Cells(9).Value = My.Resources.Warning.ToBitmap
                                         End Try
@@ -197,12 +197,12 @@ Partial Public Class frmSheetMetalExport
                         ' row.
                         If isLibraryFile(sFullFilename) Then Continue For
                         Try
-                            Dim test1 As String = Path.GetFileNameWithoutExtension(sFullFilename).ToString
-                            Dim test2 As String = PartDoc.DisplayName.ToString
-                            Dim test3 As String = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value.ToString
+                            Dim sFileBaseName As String = Path.GetFileNameWithoutExtension(sFullFilename).ToString
+                            Dim sDisplayName As String = PartDoc.DisplayName.ToString
+                            Dim sPartNumber As String = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value.ToString
                             ' The file is listed unless its file name, display name and Part
                             ' Number all match. A change sets the last two to the file name.
-                            If Not ((test1 = test2) And (test1 = test3)) Then
+                            If Not ((sFileBaseName = sDisplayName) And (sFileBaseName = sPartNumber)) Then
                                 uFile.Add(Path.GetFileName(sFullFilename))
                                 If change = True Then
                                     intMaxExportCount += 1
@@ -273,7 +273,7 @@ Partial Public Class frmSheetMetalExport
         Return PartsArray
     End Function
     Function AddToVault(change As Boolean)
-        Dim PartDoc As Object
+        Dim sPartFile As Object
         Dim oReferencedDocuments As Inventor.DocumentsEnumerator
         oReferencedDocuments = DirectCast(IV.ActiveDocument, Inventor.AssemblyDocument).AllReferencedDocuments
         Dim Vault As New ArrayList()
@@ -281,15 +281,15 @@ Partial Public Class frmSheetMetalExport
         intMaxExportCount = 0
         For i As Integer = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(1).Value = True Then
-                For Each PartDoc In AllPartsList
+                For Each sPartFile In AllPartsList
                     ' AllPartsList holds full paths. Column 0 holds the name without extension, so
                     ' only the base names are compared.
-                    If Path.GetFileNameWithoutExtension(PartDoc) = DataGridView1.Rows(i).Cells(0).Value Then
-                        Dim OpenDoc As Inventor.Document = IV.Documents.ItemByName(PartDoc)
+                    If Path.GetFileNameWithoutExtension(sPartFile) = DataGridView1.Rows(i).Cells(0).Value Then
+                        Dim OpenDoc As Inventor.Document = IV.Documents.ItemByName(sPartFile)
                         ' A drawing is looked for beside the part under the same base name. The
                         ' .idw is used when both it and a .dwg exist.
-                        Dim sPath_idw As String = Path.GetDirectoryName(PartDoc) & "\" & Path.GetFileNameWithoutExtension(PartDoc) & ".idw"
-                        Dim sPath_dwg As String = Path.GetDirectoryName(PartDoc) & "\" & Path.GetFileNameWithoutExtension(PartDoc) & ".dwg"
+                        Dim sPath_idw As String = Path.GetDirectoryName(sPartFile) & "\" & Path.GetFileNameWithoutExtension(sPartFile) & ".idw"
+                        Dim sPath_dwg As String = Path.GetDirectoryName(sPartFile) & "\" & Path.GetFileNameWithoutExtension(sPartFile) & ".dwg"
                         If File.Exists(sPath_idw) Then
                             Dim attr As FileAttribute = FileSystem.GetAttr(sPath_idw)
                             ' Read-only drawings are neither listed nor checked in.
@@ -402,7 +402,7 @@ Partial Public Class frmSheetMetalExport
         Dim ContentByte As PdfContentByte = Nothing
         Dim ImportedPage As PdfImportedPage = Nothing
         Dim Rotation As Integer = 0
-        Dim Font15 As iTextSharp.text.Font = FontFactory.GetFont("Helvetica", 8, iTextSharp.text.Font.NORMAL, BaseColor.WHITE)
+        Dim fileNameFont As iTextSharp.text.Font = FontFactory.GetFont("Helvetica", 8, iTextSharp.text.Font.NORMAL, BaseColor.WHITE)
         Try
             PdfCount = pdfFiles.Length
             ' Fewer than two files produce no output and return False.
@@ -435,7 +435,7 @@ Partial Public Class frmSheetMetalExport
                             ' The file name goes in white 8 pt text, giving each source file a
                             ' numbered chapter entry with no visible title. For example, the
                             ' second file becomes chapter 2.
-                            Dim paragraph As New Paragraph(Path.GetFileNameWithoutExtension(SourceFile).ToUpper, Font15)
+                            Dim paragraph As New Paragraph(Path.GetFileNameWithoutExtension(SourceFile).ToUpper, fileNameFont)
                             Dim ch1 As New Chapter(paragraph, PdfIndex + 1)
                             Document.Add(ch1)
                         End If

@@ -95,8 +95,8 @@ Partial Public Class frmSheetMetalExport
 
         '--------------------------------------------------------------------------------------------------
 
-        Dim strPartNumber As String = ""
-        Dim PartStatus As String = ""
+        Dim strReadOnlyMark As String = ""
+        Dim strFullFileName As String = ""
 
         Dim oDesignProject As Inventor.DesignProject = IV.DesignProjectManager.ActiveDesignProject
         Me.Icon = My.Resources.LogoPT
@@ -257,19 +257,19 @@ Partial Public Class frmSheetMetalExport
             DrawingFolders(oDesignProject.WorkspacePath)
         Else
 
-            PartStatus = oDoc.FullFileName
+            strFullFileName = oDoc.FullFileName
 
             Try
-                If (GetAttr(PartStatus) And FileAttribute.ReadOnly) = FileAttribute.ReadOnly Then
-                    strPartNumber = " [" & lng("READ ONLY") & "]"
+                If (GetAttr(strFullFileName) And FileAttribute.ReadOnly) = FileAttribute.ReadOnly Then
+                    strReadOnlyMark = " [" & lng("READ ONLY") & "]"
                 End If
             Catch ex As Exception
             End Try
 
-            If PartStatus = "" Then
+            If strFullFileName = "" Then
                 Me.Text = strAppName & " - [" & oDoc.DisplayName & "]"
             Else
-                Me.Text = strAppName & " - [" & System.IO.Path.GetFileName(PartStatus) & "]" & strPartNumber
+                Me.Text = strAppName & " - [" & System.IO.Path.GetFileName(strFullFileName) & "]" & strReadOnlyMark
             End If
 
             Select Case oDoc.DocumentSubType.DocumentSubTypeID
@@ -304,7 +304,7 @@ Partial Public Class frmSheetMetalExport
 
                 btnExpand.Enabled = False
 
-                If PartStatus = "" Then
+                If strFullFileName = "" Then
                     MessageBox.Show("Part is not saved" & vbCrLf & "Please save part first.", strAppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Dim otDoc As Inventor.FileDialog = Nothing
                     IV.CreateFileDialog(otDoc)

@@ -26,7 +26,7 @@ Partial Public Class frmSheetMetalExport
         lblProgressExport.Visible = True
         lblProgressExport.Refresh()
         lblProgressExport.Text = lng("Loading") & "..."
-        Dim flag1, ignoreLibraries, flag3 As Boolean
+        Dim sheetMetalFileCheck, ignoreLibraries, libraryOnlyFileCheck As Boolean
         Dim ignoreLibrariesIn As Boolean = My.Settings.IgnoreLibrariesIn
         Dim ignoreLibrariesEx As Boolean = My.Settings.IgnoreLibrariesEx
         Dim selectedItem As String = tsCB0.Text
@@ -76,10 +76,10 @@ Partial Public Class frmSheetMetalExport
                 tsmResetDisplayName.Enabled = True
                 tsmToggleUnitsToIN.Enabled = False
                 tsmToggleUnitsToMM.Enabled = False
-                flag1 = False
+                sheetMetalFileCheck = False
                 ' Custom layouts follow IgnoreLibrariesEx, the same setting as filter 6.
                 ignoreLibraries = My.Settings.IgnoreLibrariesEx
-                flag3 = False
+                libraryOnlyFileCheck = False
                 layoutNumbers = My.Settings.LayoutNumbers
                 layoutType = CChar((2).ToString())
                 Try
@@ -101,9 +101,9 @@ Partial Public Class frmSheetMetalExport
                     tsmiCreateDrawings.Tag = "0"
                     SheetMetalRead(Filter, selectedItem)
                 ElseIf layoutType = "2" Then
-                    AllPartsRead(flag1, ignoreLibraries, flag3, selectedItem, Filter)
+                    AllPartsRead(sheetMetalFileCheck, ignoreLibraries, libraryOnlyFileCheck, selectedItem, Filter)
                 ElseIf layoutType = "3" Then
-                    AllPartsRead(flag1, ignoreLibraries, flag3, selectedItem, Filter)
+                    AllPartsRead(sheetMetalFileCheck, ignoreLibraries, libraryOnlyFileCheck, selectedItem, Filter)
                 End If
             Else
                 ' This re-enables the button a custom filter may have disabled for lack of a
@@ -193,11 +193,11 @@ Partial Public Class frmSheetMetalExport
                         tsmResetDisplayName.Enabled = False
                         tsmToggleUnitsToIN.Enabled = False
                         tsmToggleUnitsToMM.Enabled = False
-                        flag1 = False
-                        ' Filter 4 forces ignoreLibraries and flag3 on regardless of settings.
+                        sheetMetalFileCheck = False
+                        ' Filter 4 forces ignoreLibraries and libraryOnlyFileCheck on regardless of settings.
                         ignoreLibraries = True
-                        flag3 = True
-                        AllPartsRead(flag1, ignoreLibraries, flag3, selectedItem, Filter)
+                        libraryOnlyFileCheck = True
+                        AllPartsRead(sheetMetalFileCheck, ignoreLibraries, libraryOnlyFileCheck, selectedItem, Filter)
                     Case 5
                         DataGridView1.ColumnCount = 0
                         rbnExportOptionsDXF.Enabled = False

@@ -21,15 +21,15 @@ Partial Public Class frmSheetMetalExport
 
         'Variable declaration
         Dim FilterNumber As Integer
-        Dim FilterLoop As Integer
+        Dim qtyColumn As Integer
 
-        Dim Var1 As String
-        Dim Folder1 As String
+        Dim SubFolder As String
+        Dim SubFolderPath As String
         Dim Var2 As String
-        Dim Folder2 As String
+        Dim StepFolder As String
         Dim FileType As String
-        Dim Var4 As String
-        Dim Var5 As String
+        Dim Prefix As String
+        Dim PartsList As String
         Dim Stempel As Boolean
 
         Dim sJobNumber As String = tsmJobNumber.Text
@@ -86,7 +86,7 @@ Partial Public Class frmSheetMetalExport
         End If
 
         'xml Document - start -----
-        Var1 = Nothing
+        SubFolder = Nothing
         Var2 = Nothing
 
         Dim ABLAUFDATEI As New XmlDocument
@@ -111,31 +111,31 @@ Partial Public Class frmSheetMetalExport
             ' These are reset for every step so one step's settings do not carry into the next.
             ' FilterNumber is not reset, so a step without a Filter entry reuses the previous
             ' filter.
-            Var1 = Nothing
+            SubFolder = Nothing
             Var2 = Nothing
             FileType = Nothing
-            Var4 = Nothing
-            Var5 = Nothing
+            Prefix = Nothing
+            PartsList = Nothing
             Stempel = False
 
             For Each xml2 As XmlNode In auswertung
                 ' Every setting element needs a Name attribute; unknown names are ignored.
-                Dim bla As String = xml2.Attributes.GetNamedItem("Name").Value
+                Dim settingName As String = xml2.Attributes.GetNamedItem("Name").Value
 
-                Select Case bla
+                Select Case settingName
                     Case "Filter"
                         FilterNumber = CInt(xml2.Attributes.GetNamedItem("Value").Value)
 
                     Case "Subfolder"
-                        Var1 = xml2.Attributes.GetNamedItem("Value").Value
+                        SubFolder = xml2.Attributes.GetNamedItem("Value").Value
                     Case "Export"
                         FileType = xml2.Attributes.GetNamedItem("Value").Value
                     Case "Prefix"
-                        Var4 = xml2.Attributes.GetNamedItem("Value").Value
+                        Prefix = xml2.Attributes.GetNamedItem("Value").Value
                     Case "Masterdwg"
                         Stempel = CBool(xml2.Attributes.GetNamedItem("Value").Value)
                     Case "Partslist"
-                        Var5 = xml2.Attributes.GetNamedItem("Value").Value
+                        PartsList = xml2.Attributes.GetNamedItem("Value").Value
                 End Select
 
             Next xml2
@@ -161,9 +161,9 @@ Partial Public Class frmSheetMetalExport
                 Continue For
             End Try
             ' Layout '1' passes 4 to FindJobQuantity; every other layout passes 5.
-            FilterLoop = 5
+            qtyColumn = 5
             If LayoutNummer.ToString = "1" Then
-                FilterLoop = 4
+                qtyColumn = 4
             End If
 
             'Menge schreiben
@@ -171,11 +171,11 @@ Partial Public Class frmSheetMetalExport
 
             ' The Import Parts list holds no quantities to scale.
             If FilterNumber <> 202 And Not FolderPartsFlag Then
-                FindJobQuantity(sFileQty, False, FilterLoop)
+                FindJobQuantity(sFileQty, False, qtyColumn)
             End If
 
 
-            Folder1 = sFolderJob & "\" & Var1 & "\"
+            SubFolderPath = sFolderJob & "\" & SubFolder & "\"
 
             ' An empty grid skips the step. The one exception is a merged PDF step whose assembly
             ' has a drawing.
@@ -194,17 +194,17 @@ Partial Public Class frmSheetMetalExport
             End If
 
             'Erstellen der Ordner gemäss Ablaufliste
-            If Not Directory.Exists(Folder1) Then
+            If Not Directory.Exists(SubFolderPath) Then
                 Try
-                    Directory.CreateDirectory(Folder1)
-                    arrSubFolder.Add(Var1)
-                    CreateLogFile("    Subfolder: '" & Var1 & "' new created!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
+                    Directory.CreateDirectory(SubFolderPath)
+                    arrSubFolder.Add(SubFolder)
+                    CreateLogFile("    Subfolder: '" & SubFolder & "' new created!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
 
                 Catch ex As Exception
 
                 End Try
             Else
-                CreateLogFile("    Subfolder: '" & Var1 & "' already exists!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
+                CreateLogFile("    Subfolder: '" & SubFolder & "' already exists!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
             End If
 
 
@@ -219,19 +219,19 @@ Partial Public Class frmSheetMetalExport
             CreateLogFile("    All files selected.  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
 
             'Foldername für Speicherort der Files
-            Folder2 = sJobNumber & "\" & Var1 & "\"
+            StepFolder = sJobNumber & "\" & SubFolder & "\"
 
             Select Case FileType
                 Case "DXF"
                     OutputFile = "FLAT PATTERN DXF?AcadVersion="
-                    ' Var5 is overwritten with the file extension, so a Partslist setting has no
+                    ' PartsList is overwritten with the file extension, so a Partslist setting has no
                     ' effect on DXF or STEP steps.
-                    Var5 = ".dxf"
+                    PartsList = ".dxf"
                     If LayoutNummer.ToString = "1" Then
-                        SheetMetalWrite(OutputFile, Var5, oSTEPaddIn, FolderPartsFlag, Folder2)
+                        SheetMetalWrite(OutputFile, PartsList, oSTEPaddIn, FolderPartsFlag, StepFolder)
                         CreateLogFile("    Sheet metal DXF-files exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
                     Else
-                        GenerateSTEP(oSTEPaddIn, Folder2)
+                        GenerateSTEP(oSTEPaddIn, StepFolder)
                         CreateLogFile("     ?????!", logfile)
                     End If
                     TSProgressBar1.Value = 0
@@ -239,12 +239,12 @@ Partial Public Class frmSheetMetalExport
 
                 Case "STEP"
 
-                    Var5 = ".stp"
+                    PartsList = ".stp"
                     If LayoutNummer.ToString = "1" Then
-                        SheetMetalWrite(OutputFile, Var5, oSTEPaddIn, FolderPartsFlag, Folder2)
+                        SheetMetalWrite(OutputFile, PartsList, oSTEPaddIn, FolderPartsFlag, StepFolder)
                         CreateLogFile("    Sheet metal STEP-files exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
                     Else
-                        GenerateSTEP(oSTEPaddIn, Folder2)
+                        GenerateSTEP(oSTEPaddIn, StepFolder)
                         CreateLogFile("    STEP-files exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
                     End If
                     TSProgressBar1.Value = 0
@@ -253,17 +253,17 @@ Partial Public Class frmSheetMetalExport
                 Case "2DPDF"
 
                     If FilterNumber = 202 Then
-                        GeneratePDFfromFolder(PDFAddIn, Folder2, False)
+                        GeneratePDFfromFolder(PDFAddIn, StepFolder, False)
                     Else
                         If LayoutNummer.ToString = "1" Then
                             ' Layout '1' passes 10 and other layouts pass 8. A False result skips
                             ' the rest of the step.
-                            If Not GeneratePDFlist(sFolderJob, 10, Folder2, strLoop, False, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 10, StepFolder, strLoop, False, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
                         Else
-                            If Not GeneratePDFlist(sFolderJob, 8, Folder2, strLoop, False, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 8, StepFolder, strLoop, False, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
@@ -273,15 +273,15 @@ Partial Public Class frmSheetMetalExport
                 Case "2DPDFmerged"
 
                     If FilterNumber = 202 Then
-                        GeneratePDFfromFolder(PDFAddIn, Folder2, True)
+                        GeneratePDFfromFolder(PDFAddIn, StepFolder, True)
                     Else
                         If LayoutNummer.ToString = "1" Then
-                            If Not GeneratePDFlist(sFolderJob, 10, Folder2 & Var4, strLoop, True, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 10, StepFolder & Prefix, strLoop, True, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
                         Else
-                            If Not GeneratePDFlist(sFolderJob, 8, Folder2 & Var4, strLoop, True, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 8, StepFolder & Prefix, strLoop, True, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
@@ -292,19 +292,19 @@ Partial Public Class frmSheetMetalExport
                     Dim ABLAUF As New XmlDocument
                     ' A Partslist value selects a named configuration from the project's Matprop
                     ' folder. Without one, the layout picks mode 1 or 0.
-                    If Var5 <> Nothing Then
+                    If PartsList <> Nothing Then
                         ABLAUF.Load(oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\Partslist Configuration.xml")
-                        ExportPartsListPDF2(Var5, Folder2 & Var4, ABLAUF)
+                        ExportPartsListPDF2(PartsList, StepFolder & Prefix, ABLAUF)
                     Else
                         If LayoutNummer.ToString = "1" Then
-                            ExportPartsListPDF(1, Folder2 & Var4)
+                            ExportPartsListPDF(1, StepFolder & Prefix)
                         Else
-                            ExportPartsListPDF(0, Folder2 & Var4)
+                            ExportPartsListPDF(0, StepFolder & Prefix)
                         End If
                     End If
 
                     TSProgressBar1.Value = 0
-                    CreateLogFile("    Partslist with Prefix '" & Var4 & "' exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
+                    CreateLogFile("    Partslist with Prefix '" & Prefix & "' exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
 
                 Case "CSV"
                     Dim strCSVlist As String = Nothing
@@ -312,12 +312,12 @@ Partial Public Class frmSheetMetalExport
                         ' The column list file follows the layout: CSVlist1.txt for layout '1',
                         ' CSVlist2.txt otherwise.
                         strCSVlist = readListCSVfrmFile(oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\CSVlist1.txt")
-                        ExportPartsListCSV(strCSVlist, 1, Folder2 & Var4)
+                        ExportPartsListCSV(strCSVlist, 1, StepFolder & Prefix)
                     Else
                         strCSVlist = readListCSVfrmFile(oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\CSVlist2.txt")
-                        ExportPartsListCSV(strCSVlist, 2, Folder2 & Var4)
+                        ExportPartsListCSV(strCSVlist, 2, StepFolder & Prefix)
                     End If
-                    CreateLogFile("    CSV-file with Prefix '" & Var4 & "' exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
+                    CreateLogFile("    CSV-file with Prefix '" & Prefix & "' exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
 
             End Select
 
@@ -344,9 +344,9 @@ Partial Public Class frmSheetMetalExport
                 End If
 
                 Threading.Thread.Sleep(2000)
-                Dim sCheckForDotNet As String = ".zip"
+                Dim sArchiveExt As String = ".zip"
                 If File.Exists(AssembliesFolder & "\zipper\7z.exe") Then
-                    sCheckForDotNet = ".7z"
+                    sArchiveExt = ".7z"
                     Dim pro As New ProcessStartInfo
                     pro.FileName = AssembliesFolder & "\zipper\7z.exe"
                     ' Chr(&H22) quotes both paths so spaces survive. The trailing \* adds the
@@ -364,7 +364,7 @@ Partial Public Class frmSheetMetalExport
                 End If
 
                 'Log-Message ZIP
-                CreateLogFile("    ZIP-file '" & strSub & "-" & sJobNumber & sCheckForDotNet & "' new created!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
+                CreateLogFile("    ZIP-file '" & strSub & "-" & sJobNumber & sArchiveExt & "' new created!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
             End If
 
         Next strSub

@@ -53,12 +53,12 @@ Partial Public Class frmSheetMetalExport
             End If
         End If
 
-        Dim oPropp As String = Nothing
-        Dim pvar As String = Nothing
-        Dim Pprop As String = Nothing
+        Dim propSetName As String = Nothing
+        Dim propName As String = Nothing
+        Dim wantedValue As String = Nothing
         Dim thickness As String = Nothing
         Dim kFactorValue As String = Nothing
-        Dim oprop As String = Nothing
+        Dim itemText As String = Nothing
         Dim oRefDoc As Inventor.Document
         Dim drawingName As String
         Dim material As String = Nothing
@@ -137,13 +137,13 @@ Partial Public Class frmSheetMetalExport
                 End If
 
 
-                oprop = ""
+                itemText = ""
                 Dim UnfoldList As List(Of String) = Nothing
                 ' UnfoldList stays Nothing when UnfoldCheck is off, which skips the colouring
                 ' further down.
                 If UnfoldCheck = True Then UnfoldList = readUnfoldList()
                 For Each oRefDoc In ReferDoc
-                    Dim boolMatNameCorrect As Boolean = False
+                    Dim skipPart As Boolean = False
                     ' Only documents with this subtype ID get a row. The casts to PartDocument and
                     ' SheetMetalComponentDefinition below depend on this check.
                     If oRefDoc.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
@@ -157,31 +157,30 @@ Partial Public Class frmSheetMetalExport
                             If Parts.Count > 1 Then
                                 For x = 0 To Parts.Count - 2
                                     If x Mod 2 > 0 Then 'Every even item NOT mod2
-                                        pvar = Parts(x)
+                                        propName = Parts(x)
                                         ' Assigning the property name to iProps.iProp is what
                                         ' makes iProps.iProp2 return the property set to look in,
                                         ' so these two lines must stay in this order.
-                                        iProps.iProp = pvar
-                                        oPropp = iProps.iProp2
-                                        Pprop = Parts(x + 1)
+                                        iProps.iProp = propName
+                                        propSetName = iProps.iProp2
+                                        wantedValue = Parts(x + 1)
                                         Try
-                                            ' Exact, case-sensitive text comparison. Despite its
-                                            ' name, boolMatNameCorrect = True means the part
-                                            ' failed a pair and is skipped.
-                                            If CStr(oRefDoc.PropertySets(oPropp).Item(pvar).Value) <> Pprop Then
-                                                boolMatNameCorrect = True
+                                            ' Exact, case-sensitive text comparison. skipPart =
+                                            ' True means the part failed a pair and is skipped.
+                                            If CStr(oRefDoc.PropertySets(propSetName).Item(propName).Value) <> wantedValue Then
+                                                skipPart = True
                                                 Exit For
                                             End If
                                         Catch ex As Exception
                                             ' A missing property set or property also skips the
                                             ' part.
-                                            boolMatNameCorrect = True
+                                            skipPart = True
                                             Exit For
                                         End Try
                                     End If
                                 Next
                             End If
-                            If boolMatNameCorrect Then Continue For
+                            If skipPart Then Continue For
                         End If
 
                         oPartCompdef = CType(CType(oRefDoc, Inventor.PartDocument).ComponentDefinition, Inventor.SheetMetalComponentDefinition)
@@ -341,9 +340,9 @@ Partial Public Class frmSheetMetalExport
                                         End Try
                                     End Try
 
-                                    ' Order must match the eight columns above. oprop is always ""
+                                    ' Order must match the eight columns above. itemText is always ""
                                     ' here, so the Item column is empty.
-                                    Dim row() As String = New String() {drawingName, orevision, oprop, CStr(AssemblyOccurrences.Count - RefOccCount), thickness, material, oDimensions, kFactorValue}
+                                    Dim row() As String = New String() {drawingName, orevision, itemText, CStr(AssemblyOccurrences.Count - RefOccCount), thickness, material, oDimensions, kFactorValue}
 
                                     .Rows.Add(row)
 

@@ -74,7 +74,7 @@ Partial Public Class frmSheetMetalExport
         Dim strPropertySet As String = Nothing
         Dim oKleurSert As String = Nothing
 
-        Dim aStatus As Boolean = True
+        Dim bHasTopSide As Boolean = True
         ' The checked-row count also bounds the duplicate-name scan further down.
         For i = 0 To DataGridView1.RowCount - 1
             If DataGridView1.Rows(i).Cells(1).Value = True Then
@@ -190,21 +190,21 @@ Partial Public Class frmSheetMetalExport
                     Exit Sub
                 End If
 
-                Dim strProductGroup As String = Nothing
-                Dim strStockNumber As String = Nothing
+                Dim strItem As String = Nothing
+                Dim strMaterial As String = Nothing
                 Dim strThickness As String = Nothing
-                Dim strStockFormat As String = Nothing
-                Dim strStockMaterial As String = Nothing
+                Dim strQty As String = Nothing
+                Dim strDimensions As String = Nothing
                 For jRow = 0 To DataGridView1.RowCount - 1
                     oTypeSpecificColorDescription = Nothing
                     ' Only checked rows whose first cell equals the part file name without its
                     ' extension are processed.
                     If Not DataGridView1.Rows(jRow).Cells(1).Value = False Then
                         If System.IO.Path.GetFileNameWithoutExtension(Part) = DataGridView1.Rows(jRow).Cells(0).Value Then
-                            ' aStatus is cleared for each matched row and set again only if the
+                            ' bHasTopSide is cleared for each matched row and set again only if the
                             ' chosen node has a TopSide entry. It decides whether the STEP export
                             ' recolours the marked faces.
-                            aStatus = False
+                            bHasTopSide = False
 
                             ' The Import Parts list holds only File Name, Export, Folder and Flat. For
                             ' its rows, the thickness, material and dimensions of the sheet-metal
@@ -219,12 +219,12 @@ Partial Public Class frmSheetMetalExport
                             End If
                             Dim RowCell = Function(iCell As Integer) If(FolderPartsFlag, oImportRow(iCell), DataGridView1.Rows(jRow).Cells(iCell).Value)
 
-                            strStockNumber = RowCell(6)
-                            strStockNumber = findIllegalChars(strStockNumber)
+                            strMaterial = RowCell(6)
+                            strMaterial = findIllegalChars(strMaterial)
                             oThickNode = oFactoryNode
                             ' Stock numbers ending in Composite use the second configuration node
                             ' regardless of thickness.
-                            If strStockNumber.EndsWith("Composite") Then
+                            If strMaterial.EndsWith("Composite") Then
                                 oThickNode = oThickNode1
                                 oTypeSpecificColorDescription = "Renvalia"
                             End If
@@ -350,7 +350,7 @@ Partial Public Class frmSheetMetalExport
                                     Catch ex As Exception
                                     End Try
                                 ElseIf oBendLayer.Name = "TopSide" Then
-                                    aStatus = True
+                                    bHasTopSide = True
                                     oKleurSert = oBendLayer.Attributes.GetNamedItem("Color").Value
                                 End If
                             Next
@@ -451,18 +451,18 @@ Partial Public Class frmSheetMetalExport
                                 If My.Settings.CreateFolders Then
                                     ' Spaces are removed for the folder name, so "12 mm" becomes
                                     ' "12mm". This must run before the unit is stripped below.
-                                    ExportFolder = CreateFolderStructure(strStockNumber, Replace(strThickness, " ", ""), oCustomDescription, oDocStock, ExportFolder, My.Settings.TopFolder, My.Settings.SubFolder) & "\"
+                                    ExportFolder = CreateFolderStructure(strMaterial, Replace(strThickness, " ", ""), oCustomDescription, oDocStock, ExportFolder, My.Settings.TopFolder, My.Settings.SubFolder) & "\"
                                 End If
 
-                                strProductGroup = RowCell(3)
+                                strItem = RowCell(3)
                                 ' From here on, strThickness holds only the number, so "12 mm"
                                 ' becomes "12" for the file name.
                                 strThickness = strThickness.Substring(0, strThickness.LastIndexOf(" "))
-                                strStockFormat = RowCell(4)
-                                ' A material of "N/A" leaves strStockMaterial unset, so it adds
+                                strQty = RowCell(4)
+                                ' A size of "N/A" leaves strDimensions unset, so it adds
                                 ' nothing to the file name.
                                 If RowCell(7) <> "N/A" Then
-                                    strStockMaterial = RowCell(7)
+                                    strDimensions = RowCell(7)
                                 End If
 
                                 ' Index 0 is unused. FileName2 reads the name parts from slots 1
@@ -470,11 +470,11 @@ Partial Public Class frmSheetMetalExport
                                 Dim aStringArray(7) As String
                                 aStringArray(1) = fPartFile
                                 aStringArray(2) = JobnummerTekst
-                                aStringArray(3) = strProductGroup
-                                aStringArray(4) = strStockNumber
+                                aStringArray(3) = strItem
+                                aStringArray(4) = strMaterial
                                 aStringArray(5) = strThickness
-                                aStringArray(6) = strStockFormat
-                                aStringArray(7) = strStockMaterial
+                                aStringArray(6) = strQty
+                                aStringArray(7) = strDimensions
 
                                 ' Parts without a flat pattern are handled here for every format
                                 ' except STEP. Multi-body parts, rows of the Import Parts list, and
@@ -499,8 +499,8 @@ Partial Public Class frmSheetMetalExport
                                             ' tag on the first row's column 9 decides whether the
                                             ' row stays checked with a warning or is unchecked.
                                             If IsFlat(jRow, oDrDoc) Then
-                                                Dim oBmpStock As String = CType(DataGridView1(9, 0).Tag, String)
-                                                If oBmpStock = "100" Then
+                                                Dim sFlatCode As String = CType(DataGridView1(9, 0).Tag, String)
+                                                If sFlatCode = "100" Then
                                                     DataGridView1.Rows(jRow).Cells(9).Value = My.Resources.Warning.ToBitmap
                                                     DataGridView1.Rows(jRow).Cells(1).Value = True
                                                 Else
@@ -514,7 +514,7 @@ Partial Public Class frmSheetMetalExport
                                                 Dim DimArray() As String
                                                 DimArray = UpdateDimensions(Part, oDrDoc, oSMdef)
                                                 ' The value is written to column 7 after
-                                                ' strStockMaterial was read, so it does not change
+                                                ' strDimensions was read, so it does not change
                                                 ' this file's name.
                                                 DataGridView1(7, jRow).Value = DimArray(0)
                                             End If
@@ -675,7 +675,7 @@ Partial Public Class frmSheetMetalExport
                                     ' Faces carrying the EldevoName attribute get the TopSide
                                     ' colour for the export and are restored afterwards. Faces
                                     ' whose colour cannot be set are left unchanged.
-                                    If aStatus = True Then
+                                    If bHasTopSide = True Then
                                         oFaceFound = oDrDoc.AttributeManager.FindObjects("EldevoNameSet", "EldevoName", "Geslepen zijde")
 
                                         For Each item As Face In oFaceFound
@@ -731,7 +731,7 @@ Partial Public Class frmSheetMetalExport
 
                                         ' Only faces still showing the TopSide colour go back to
                                         ' the document's active appearance.
-                                        If aStatus = True Then
+                                        If bHasTopSide = True Then
                                             For Each BodyFace As Face In oFaceFound
                                                 Try
                                                     If BodyFace.Appearance.DisplayName = oKleurSert Then BodyFace.Appearance = CType(oDrDoc.ActiveAppearance, Asset)

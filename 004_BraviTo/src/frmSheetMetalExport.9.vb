@@ -254,7 +254,7 @@ Partial Public Class frmSheetMetalExport
         Dim strtParam As Double
         Dim endParam As Double
         Dim lenAtParam As Double
-        Dim ListofEdges As New List(Of Double)
+        Dim edgeLengths As New List(Of Double)
 
 
         For Each oEdge As Edge In oEdgeColl
@@ -270,14 +270,14 @@ Partial Public Class frmSheetMetalExport
             Catch ex As Exception
             End Try
 
-            ListofEdges.Add(lenAtParam)
+            edgeLengths.Add(lenAtParam)
 
         Next
 
         ' With an empty collection this stays at Double.MinValue, so the result is True.
         Dim longestLength As Double = Double.MinValue
 
-        For Each edgeLength As Double In ListofEdges
+        For Each edgeLength As Double In edgeLengths
             longestLength = Math.Max(longestLength, edgeLength)
         Next
 
@@ -292,8 +292,8 @@ Partial Public Class frmSheetMetalExport
     Public Function FindOuterEdge(oOuterEdgeColl As EdgeCollection, oEdge As Edge) As Boolean
         FindOuterEdge = False
 
-        For Each oEdgeColl As Edge In oOuterEdgeColl
-            If oEdgeColl Is oEdge Then
+        For Each oOuterEdge As Edge In oOuterEdgeColl
+            If oOuterEdge Is oEdge Then
                 FindOuterEdge = True
                 Exit Function
             End If
