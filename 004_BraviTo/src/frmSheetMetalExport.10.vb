@@ -476,8 +476,7 @@ KeepDocument:
     ''' Sorts by several columns in list order, each with its own direction; True means ascending.
     ''' </summary>
     Friend Sub PerformSort(ByVal sortOrderList As List(Of KeyValuePair(Of DataGridViewColumn, Boolean)))
-        Dim sorter As New DataGridViewMultiSort.GridRowComparer(sortOrderList)
-        DataGridView1.Sort(sorter)
+        DataGridView1.Sort(New DataGridViewMultiSort.GridRowComparer(sortOrderList))
     End Sub
 
     Public Sub ImportDrawings(ByVal oDrawingFolder As String)

@@ -471,9 +471,7 @@ Partial Public Class frmSheetMetalExport
 
                                             Dim PdfStampName As String = String.Empty
                                             Dim TmpFilename As String = strNachname & "Temp_" & System.IO.Path.GetFileNameWithoutExtension(Dateiname) & ".pdf"
-                                            Dim bWorked As Boolean = AddWatermarkText(Dateiname, TmpFilename, strStatus, Nothing, 48, Nothing, 0.3, 45)
-
-                                            If bWorked = True Then
+                                            If AddWatermarkText(Dateiname, TmpFilename, strStatus, Nothing, 48, Nothing, 0.3, 45) = True Then
                                                 System.IO.File.Delete(Dateiname)
                                                 Dateiname = System.IO.Path.GetFileName(TmpFilename)
                                                 ' This strips the five-character "Temp_" prefix, so

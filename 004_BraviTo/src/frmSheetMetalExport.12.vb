@@ -429,7 +429,7 @@ Partial Public Class frmSheetMetalExport
         Dim strValue As String = String.Empty
         Select Case oSheetMetalCompDef.UnfoldMethod.UnfoldMethodType
             Case UnfoldMethodTypeEnum.kBendTableUnfoldMethod
-                strValue = oSheetMetalCompDef.UnfoldMethod.Name.ToString
+                strValue = oSheetMetalCompDef.UnfoldMethod.Name
             Case UnfoldMethodTypeEnum.kLinearUnfoldMethod
                 ' Trims a unit suffix of three characters. Example: "0.44 ul" -> "0.44".
                 If oSheetMetalCompDef.UnfoldMethod.kFactor.ToString.EndsWith("ul") Then

@@ -70,8 +70,7 @@ Partial Public Class frmSheetMetalExport
                         iProps.iProp = textOnDXF(1, index)
                         Dim propSetName As String = iProps.iProp2
 
-                        Dim tempPropValue = oDocDim.PropertySets.Item(propSetName).Item(textOnDXF(1, index)).Value()
-                        textOnDXF(1, index) = tempPropValue
+                        textOnDXF(1, index) = oDocDim.PropertySets.Item(propSetName).Item(textOnDXF(1, index)).Value()
                     Catch ex As Exception
                         textOnDXF(1, index) &= " not found!"
 
@@ -448,9 +447,8 @@ Partial Public Class frmSheetMetalExport
                         ' The DXF uses a dot as the decimal mark, so it is swapped for sep before
                         ' parsing. A failed parse leaves holeRadius at 0. Group 40 is the radius.
                         Double.TryParse(Replace(Replace(soortHole, ".", sep), ", ", sep), holeRadius)
-                        Dim ThreadListCheck As Boolean = IsHoleThreaded(PosX, PosY, holeRadius, FlatPatternThreadHolesList)
                         'thread Tests
-                        If ThreadListCheck = True Then
+                        If IsHoleThreaded(PosX, PosY, holeRadius, FlatPatternThreadHolesList) Then
                             'helft van plaatdikt diameter
                             If (holeRadius * 2.0 < sheetThickness * dimPercentageThread Or HolesThreadPercentage = 120) AndAlso My.Settings.HolesDecreaseSize Then
                                 ' Twice the radius, the diameter, is compared with thickness times

@@ -198,9 +198,7 @@ Partial Public Class frmSheetMetalExport
     ''' gives "abc".
     ''' </summary>
     Public Function RemoveWhitespace(ByVal fullString As String) As String
-        Dim noSpaceString As String = fullString
-        noSpaceString = New String(noSpaceString.Where(Function(x) Not Char.IsWhiteSpace(x)).ToArray())
-        Return noSpaceString
+        Return New String(fullString.Where(Function(x) Not Char.IsWhiteSpace(x)).ToArray())
     End Function
     ''' <summary>
     ''' Moves the first LINE on layer oOldBend (as given or upper case) whose summed end points
@@ -326,16 +324,12 @@ Partial Public Class frmSheetMetalExport
                     ' Threaded holes use HolesThreadPercentage, others HolesPercentage; with
                     ' thickness 2 and 100 percent, holes under 2 in diameter are collected.
                     If valConv * 2 < plaatdiktenumber2 * perc_threads Then
-                        Dim hcpx As String = xStr
-                        Dim hcpy As String = yStr
                         ' The raw coordinate text is kept as "x;y", not the parsed value.
-                        HolesPointList.Add(hcpx + ";" + hcpy)
+                        HolesPointList.Add(xStr + ";" + yStr)
                     End If
                 Else
                     If valConv * 2 < plaatdiktenumber2 * percentage Then
-                        Dim hcpx As String = xStr
-                        Dim hcpy As String = yStr
-                        HolesPointList.Add(hcpx + ";" + hcpy)
+                        HolesPointList.Add(xStr + ";" + yStr)
                     End If
                 End If
             End If
@@ -353,10 +347,9 @@ Partial Public Class frmSheetMetalExport
     ''' entry valued 1. If the folder cannot be read, only that first entry shows.
     ''' </summary>
     Public Sub DrawingFolders(ByVal strFolder As String)
-        Dim path As String = strFolder
         Dim dict As New Dictionary(Of String, Integer)
         dict.Add("Select Folder....", 1)
-        Dim di As New IO.DirectoryInfo(path)
+        Dim di As New IO.DirectoryInfo(strFolder)
         Dim dSubInfo As System.IO.DirectoryInfo
         Dim aryFi As System.IO.DirectoryInfo() = Nothing
         Dim iStart As Integer = 2
@@ -488,8 +481,7 @@ Partial Public Class frmSheetMetalExport
     ''' the tab shown. btnExpand shows only on tab 1 with PDF checked.
     ''' </summary>
     Private Sub TabControlExport_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControlExport.SelectedIndexChanged
-        Dim iTabIndex As Integer = TabControlExport.SelectedIndex
-        Select Case iTabIndex
+        Select Case TabControlExport.SelectedIndex
             Case 0
                 MergePDFPanel("<<")
                 Select Case True

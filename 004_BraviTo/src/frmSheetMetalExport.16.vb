@@ -49,8 +49,7 @@ Partial Public Class frmSheetMetalExport
                 ' current cell is left first, as the filter rebuild does.
                 DataGridView1.CurrentCell = Nothing
                 DataGridView1.ColumnCount = 0
-                Dim sFolder As String = .SelectedPath
-                ImportDrawings(sFolder)
+                ImportDrawings(.SelectedPath)
             End If
         End With
     End Sub
@@ -63,8 +62,7 @@ Partial Public Class frmSheetMetalExport
             If .SelectedPath <> Nothing Then
                 DataGridView1.CurrentCell = Nothing
                 DataGridView1.ColumnCount = 0
-                Dim sFolder As String = .SelectedPath
-                ImportParts(sFolder)
+                ImportParts(.SelectedPath)
             End If
         End With
     End Sub
@@ -176,10 +174,8 @@ Partial Public Class frmSheetMetalExport
                 End If
             Next
         End If
-        Dim PartsArray() As String
         uFile.Sort()
-        PartsArray = uFile.ToArray(GetType(String))
-        Return PartsArray
+        Return uFile.ToArray(GetType(String))
     End Function
     Function UpdatePartNumber(change As Boolean)
         Dim PartDoc As Inventor.Document
@@ -197,8 +193,8 @@ Partial Public Class frmSheetMetalExport
                         ' row.
                         If isLibraryFile(sFullFilename) Then Continue For
                         Try
-                            Dim sFileBaseName As String = Path.GetFileNameWithoutExtension(sFullFilename).ToString
-                            Dim sDisplayName As String = PartDoc.DisplayName.ToString
+                            Dim sFileBaseName As String = Path.GetFileNameWithoutExtension(sFullFilename)
+                            Dim sDisplayName As String = PartDoc.DisplayName
                             Dim sPartNumber As String = PartDoc.PropertySets.Item("{32853F0F-3444-11D1-9E93-0060B03C1CA6}").Item("Part Number").Value.ToString
                             ' The file is listed unless its file name, display name and Part
                             ' Number all match. A change sets the last two to the file name.
@@ -223,10 +219,8 @@ Partial Public Class frmSheetMetalExport
                 End If
             Next
         Next
-        Dim PartsArray() As String
         uFile.Sort()
-        PartsArray = uFile.ToArray(GetType(String))
-        Return PartsArray
+        Return uFile.ToArray(GetType(String))
     End Function
     Function UpdateUnits(change As Boolean, oUnits As Inventor.UnitsTypeEnum)
         Dim UnitsOfMeasure As Inventor.UnitsOfMeasure
@@ -267,10 +261,8 @@ Partial Public Class frmSheetMetalExport
                 Next
             End If
         Next
-        Dim PartsArray() As String
         uFile.Sort()
-        PartsArray = uFile.ToArray(GetType(String))
-        Return PartsArray
+        Return uFile.ToArray(GetType(String))
     End Function
     Function AddToVault(change As Boolean)
         Dim sPartFile As Object
@@ -331,10 +323,8 @@ Partial Public Class frmSheetMetalExport
                 Next
             End If
         Next
-        Dim PartsArray() As String
         Vault.Sort()
-        PartsArray = Vault.ToArray(GetType(String))
-        Return PartsArray
+        Return Vault.ToArray(GetType(String))
     End Function
     Function AddToVaultFromFolder(change As Boolean)
         Dim Vault As New ArrayList()
@@ -366,10 +356,8 @@ Partial Public Class frmSheetMetalExport
                 End If
             End If
         Next
-        Dim PartsArray() As String
         Vault.Sort()
-        PartsArray = Vault.ToArray(GetType(String))
-        Return PartsArray
+        Return Vault.ToArray(GetType(String))
     End Function
     Function isLibraryFile(ByVal strBestandsnaam As String) As Boolean
         Dim LibraryName(0) As String

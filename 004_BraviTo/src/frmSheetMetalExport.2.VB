@@ -449,8 +449,7 @@ Partial Public Class frmSheetMetalExport
     End Sub
 
     Public Function IsOnScreen(ByVal form As Form) As Boolean
-        Dim screens() As Screen = Screen.AllScreens
-        For Each oScreen As Screen In screens
+        For Each oScreen As Screen In Screen.AllScreens
             Dim formRectangle As New Rectangle(form.Left, form.Top, form.Width, form.Height)
             If oScreen.WorkingArea.Contains(formRectangle) Then
                 Return True

@@ -81,7 +81,7 @@ Partial Public Class frmSheetMetalExport
                 ignoreLibraries = My.Settings.IgnoreLibrariesEx
                 libraryOnlyFileCheck = False
                 layoutNumbers = My.Settings.LayoutNumbers
-                layoutType = CChar((2).ToString())
+                layoutType = "2"c
                 Try
                     ' GetChar is 1-based, so filter 7 reads the 7th character of LayoutNumbers. If
                     ' the setting is empty or shorter than Filter, GetChar throws and the default
@@ -291,7 +291,6 @@ Partial Public Class frmSheetMetalExport
                         Dim workspacePath As String = IV.DesignProjectManager.ActiveDesignProject.WorkspacePath
                         ImportDrawings(workspacePath)
                     Case 203
-                        DataGridView1.ColumnCount = 0
                         DataGridView1.ColumnCount = 0
                         rbnExportOptionsDXF.Enabled = True
                         rbnExportOptionsDWG.Enabled = True

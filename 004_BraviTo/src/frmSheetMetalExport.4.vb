@@ -115,8 +115,7 @@ Partial Public Class frmSheetMetalExport
                             ' Column 9 holds the flat-pattern check codes. Its menu is rebuilt for
                             ' this row before it is assigned.
                             Case 9 'FlatPattern Orientation
-                                Dim fC = DataGridView1.CurrentCell.RowIndex
-                                ContextMenuStripFlatPatternCheck(fC)
+                                ContextMenuStripFlatPatternCheck(DataGridView1.CurrentCell.RowIndex)
                                 DataGridView1.ContextMenuStrip = cmsFlatPatternCheck
                                 Exit Sub
                             Case Else

@@ -145,7 +145,7 @@ Partial Public Class frmSheetMetalExport
             ' GetChar is 1-based, so the filter number picks one character of the LayoutNumbers
             ' setting. Example: "1212" with filter 3 gives '1'. A filter of 0 or past the end
             ' throws, and the default '2' is kept.
-            Dim LayoutNummer As Char = 2.ToString
+            Dim LayoutNummer As Char = "2"c
             Try
                 LayoutNummer = GetChar(strLayoutFilter, FilterNumber)
             Catch ex As Exception
@@ -154,7 +154,7 @@ Partial Public Class frmSheetMetalExport
 
             ' If selecting the filter throws, the step is logged and skipped.
             Try
-                tsCB0.ComboBox.SelectedValue = CInt(FilterNumber)
+                tsCB0.ComboBox.SelectedValue = FilterNumber
                 CreateLogFile("    Set filter: " & tsCB0.ComboBox.Text & "  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
             Catch ex As Exception
                 CreateLogFile("    Filter does not exist: " & FilterNumber, logfile)
@@ -351,8 +351,7 @@ Partial Public Class frmSheetMetalExport
                     pro.FileName = AssembliesFolder & "\zipper\7z.exe"
                     ' Chr(&H22) quotes both paths so spaces survive. The trailing \* adds the
                     ' folder's contents, not the folder itself.
-                    Dim args As String = "a " & Chr(&H22) & sZipFile & Chr(&H22) & " " & Chr(&H22) & FolderSource & Chr(&H22) & "\*"
-                    pro.Arguments = args
+                    pro.Arguments = "a " & Chr(&H22) & sZipFile & Chr(&H22) & " " & Chr(&H22) & FolderSource & Chr(&H22) & "\*"
                     Dim p As Process = Process.Start(pro)
                     ' Waits for 7z to finish so the log entry and the next archive follow a
                     ' completed one.

@@ -25,20 +25,15 @@ Partial Public Class frmSheetMetalExport
         'oFilt = 3 = Without Bends
         'ofilt = 200 = Assembly Mode with Filter
 
-        Dim Icon20, Icon19, Icon18 As Drawing.Icon
-
         ' Any option other than DXF or DWG, PDF included, shows the STEP icon on the export
         ' button.
         If rbnExportOptionsDXF.Checked = True Then
-            Icon20 = My.Resources.DXF_2015
-            btnExportFlatPattern.Image = (Icon20.ToBitmap)
+            btnExportFlatPattern.Image = My.Resources.DXF_2015.ToBitmap
         Else
             If rbnExportOptionsDWG.Checked = True Then
-                Icon19 = My.Resources.DWG
-                btnExportFlatPattern.Image = (Icon19.ToBitmap)
+                btnExportFlatPattern.Image = My.Resources.DWG.ToBitmap
             Else
-                Icon18 = My.Resources.STEP2
-                btnExportFlatPattern.Image = (Icon18.ToBitmap)
+                btnExportFlatPattern.Image = My.Resources.STEP2.ToBitmap
             End If
         End If
 

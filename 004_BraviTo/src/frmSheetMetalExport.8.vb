@@ -45,10 +45,9 @@ Partial Public Class frmSheetMetalExport
         Dim ExportFormatSTEP As String = "214"
         Dim bBendUp As Boolean
         Dim sSplineTolerance As Double
-        Dim strSplineTolerance = My.Settings.SplineTol
         ' An unrecognised setting leaves simplification on with a tolerance of 0, and that 0 is
         ' later sent as SplineTolerance.
-        Select Case strSplineTolerance
+        Select Case My.Settings.SplineTol
             Case "None"
                 bSplineTolerance = False
             Case "Fine"
@@ -793,11 +792,9 @@ Partial Public Class frmSheetMetalExport
 
                                     If Extensie = ".dxf" Then
                                         If bSheetMetalLic = True Or bPartOnlyForm = True Then
-                                            Dim oSMDXFdef As SheetMetalComponentDefinition
                                             Dim oFlatPattern As FlatPattern = Nothing
                                             Try
-                                                oSMDXFdef = oSMdef
-                                                oFlatPattern = oSMDXFdef.FlatPattern
+                                                oFlatPattern = oSMdef.FlatPattern
                                                 ' Only runs with a licence flag post-process the
                                                 ' DXF. A failure shows a message, advances the
                                                 ' progress bar and moves to the next row, which

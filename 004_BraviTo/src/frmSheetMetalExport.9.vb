@@ -34,7 +34,6 @@ Partial Public Class frmSheetMetalExport
             Dim oFlatPatternFeatureDef As FlatPattern = oSheetMetalCompDef.FlatPattern
             Dim oSheetThickness As Double = oSheetMetalCompDef.Thickness.Value
             Dim oSheetMetalUOM As UnitsTypeEnum = FPdoc.UnitsOfMeasure.LengthUnits
-            Dim IPDoc As PartDocument
             Dim oLinksAndCutout As EdgeCollection
 
             Dim oNewLayerName As String = Nothing
@@ -42,8 +41,7 @@ Partial Public Class frmSheetMetalExport
             Dim oCutFeature As CutFeature = Nothing
             Dim oExtentDistance As Double
 
-            IPDoc = FPdoc
-            oSheetMetalCompDef = IPDoc.ComponentDefinition
+            oSheetMetalCompDef = FPdoc.ComponentDefinition
 
             ' The top face's outer loop is collected first so that edges lying on the part's
             ' outline are never tagged.
@@ -61,7 +59,7 @@ Partial Public Class frmSheetMetalExport
             Next
 
             '-------this just find the end face of first pattern and /cut extent of the flange--------------
-            For Each oFeature As PartFeature In CType(IPDoc.ComponentDefinition, SheetMetalComponentDefinition).Features
+            For Each oFeature As PartFeature In CType(FPdoc.ComponentDefinition, SheetMetalComponentDefinition).Features
                 If oFeature.Suppressed = False Then
                     If oFeature.HealthStatus <> CType(11785, HealthStatusEnum) Then
                         ' Reset for every feature so that a name or extent from the previous
@@ -155,8 +153,6 @@ Partial Public Class frmSheetMetalExport
 
                                     For Each oEdge As Edge In oFace.Edges
 
-                                        Dim nouterEdge As Boolean
-
                                         ' Circular edges are never tagged.
                                         If oEdge.GeometryType <> CurveTypeEnum.kCircleCurve Then
                                             Dim start As Double = oEdge.StartVertex.Point.Z
@@ -177,8 +173,7 @@ Partial Public Class frmSheetMetalExport
                                                 If (CBool(start) And CBool(endPt)) = False Then
                                                     ' Edges shared with the top face's outer loop are
                                                     ' left out.
-                                                    nouterEdge = FindOuterEdge(oOuterEdgeCollLayer, oEdge)
-                                                    If nouterEdge = False Then
+                                                    If Not FindOuterEdge(oOuterEdgeCollLayer, oEdge) Then
                                                         oLinksAndCutout.Add(oEdge)
                                                     End If
                                                 End If
@@ -194,9 +189,7 @@ Partial Public Class frmSheetMetalExport
                             ' tagged.
                             If oLinksAndCutout.Count >= 3 Then
                                 ' Tagging also requires every edge to be shorter than 6.
-                                Dim nFindEdgeLength As Boolean = FindEdgeLength(oLinksAndCutout)
-
-                                If nFindEdgeLength = True Then
+                                If FindEdgeLength(oLinksAndCutout) Then
 
                                     For Each oEdge As Edge In oLinksAndCutout
                                         Try
