@@ -222,8 +222,8 @@ Partial Public Class frmSheetMetalExport
         myprocess.StartInfo.FileName = AssembliesFolder & "\PublishToolBatch.exe"
         ' The arguments are joined with ";" in a fixed order, and that order is the contract with
         ' PublishToolBatch.exe. Quoted, they reach it as one argument with every "\" and space.
-        myprocess.StartInfo.Arguments = Chr(34) & oJobFolder2 & ";" & My.Settings.ApprenticePrinter & ";" & My.Settings.ApprenticeFolder &
-                                        ";" & oOutputPath & ";" & oMerge.ToString & ";" & oJobname & ";" & oMasterdwg.ToString & ";" & oLog & ";" & TimerStartZenvelin & Chr(34)
+        myprocess.StartInfo.Arguments = ControlChars.Quote & oJobFolder2 & ";" & My.Settings.ApprenticePrinter & ";" & My.Settings.ApprenticeFolder &
+                                        ";" & oOutputPath & ";" & oMerge.ToString & ";" & oJobname & ";" & oMasterdwg.ToString & ";" & oLog & ";" & TimerStartZenvelin & ControlChars.Quote
         myprocess.Start()
         myprocess.EnableRaisingEvents = True
 

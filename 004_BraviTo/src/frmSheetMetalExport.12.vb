@@ -367,7 +367,7 @@ Partial Public Class frmSheetMetalExport
                         Dim oActiveView As DesignViewRepresentation = oRepMgr.ActiveDesignViewRepresentation
                         Try
                             omasterView.Item("Master").Activate()
-                            oDoc.SetThumbnailSaveOption(CType(79875, ThumbnailSaveOptionEnum))
+                            oDoc.SetThumbnailSaveOption(ThumbnailSaveOptionEnum.kActiveComponentIsoViewOnSave)
                             oDoc.Save()
                             oDoc.Close()
                             iChanges += 1
@@ -573,7 +573,7 @@ Partial Public Class frmSheetMetalExport
                                 Next
 
                                 Dim oFileDesc2 As ReferencedOLEFileDescriptor
-                                oFileDesc2 = oDoc.ReferencedOLEFileDescriptors.Add(oStr & strFilename, CType(3331, OLEDocumentTypeEnum))
+                                oFileDesc2 = oDoc.ReferencedOLEFileDescriptors.Add(oStr & strFilename, OLEDocumentTypeEnum.kOLEDocumentLinkObject)
                                 oDoc.Save()
                             End If
 

@@ -157,7 +157,7 @@ Partial Public Class frmSheetMetalExport
             bSheetMetalLic = True
             cmsiAddToFile.Enabled = True
             cmsiDeleteFromFile.Enabled = True
-            If oDesignProject.ProjectType = CType(36357, DesignProjectTypeEnum) Then
+            If oDesignProject.ProjectType = DesignProjectTypeEnum.kVaultMode Then
                 tsmSeparator2.Visible = True
                 tsmAddToVault.Visible = True
             End If

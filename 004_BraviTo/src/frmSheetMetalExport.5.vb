@@ -349,9 +349,9 @@ Partial Public Class frmSheetMetalExport
                     sArchiveExt = ".7z"
                     Dim pro As New ProcessStartInfo
                     pro.FileName = AssembliesFolder & "\zipper\7z.exe"
-                    ' Chr(&H22) quotes both paths so spaces survive. The trailing \* adds the
+                    ' Both paths are quoted so spaces survive. The trailing \* adds the
                     ' folder's contents, not the folder itself.
-                    pro.Arguments = "a " & Chr(&H22) & sZipFile & Chr(&H22) & " " & Chr(&H22) & FolderSource & Chr(&H22) & "\*"
+                    pro.Arguments = "a " & ControlChars.Quote & sZipFile & ControlChars.Quote & " " & ControlChars.Quote & FolderSource & ControlChars.Quote & "\*"
                     Dim p As Process = Process.Start(pro)
                     ' Waits for 7z to finish so the log entry and the next archive follow a
                     ' completed one.
@@ -378,8 +378,7 @@ Partial Public Class frmSheetMetalExport
         Dim answer As Integer = MessageBox.Show("Finished in " & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & " seconds!" & vbNewLine & "View log file?", strAppName, MessageBoxButtons.YesNo, MessageBoxIcon.Information)
         ' The end marker is written only after the dialog is closed.
         CreateLogFile("-------------------------------------------------" & vbNewLine & "END OF LOG FILE", logfile)
-        ' 6 is the DialogResult value for Yes.
-        If answer = 6 Then
+        If answer = DialogResult.Yes Then
             System.Diagnostics.Process.Start(logfile)
         End If
 

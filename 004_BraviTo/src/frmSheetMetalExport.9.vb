@@ -61,7 +61,7 @@ Partial Public Class frmSheetMetalExport
             '-------this just find the end face of first pattern and /cut extent of the flange--------------
             For Each oFeature As PartFeature In CType(FPdoc.ComponentDefinition, SheetMetalComponentDefinition).Features
                 If oFeature.Suppressed = False Then
-                    If oFeature.HealthStatus <> CType(11785, HealthStatusEnum) Then
+                    If oFeature.HealthStatus <> HealthStatusEnum.kUnknownHealth Then
                         ' Reset for every feature so that a name or extent from the previous
                         ' feature cannot carry over. The extent starts at the thickness so that
                         ' patterns, which measure no range box, still pass the thickness test.
