@@ -1,4 +1,4 @@
-' Stand-in for Microsoft Excel ("Excel.Application"), as 004's parts lists drive it late-bound: it
+' Stand-in for Microsoft Excel ("Excel.Application"), as BraviTo's parts lists drive it late-bound: it
 ' opens a workbook, saves it under another name, fills cells and rows of its sheets and places
 ' pictures on them. It is not Excel: workbooks are .xlsx files read and written with ClosedXML,
 ' there is no window (Visible is only kept), and every change is written through to the

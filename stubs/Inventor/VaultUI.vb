@@ -1,4 +1,4 @@
-' Stand-in for Autodesk Inventor's API: the members the Vault add-in (001) calls. Environments and
+' Stand-in for Autodesk Inventor's API: the members the Vault add-in (Connectivity.InventorAddin.EdmAddin) calls. Environments and
 ' their change event, the application menu, help menu and command bars, command categories,
 ' popups, separators, key tips, progressive tooltips and the application's ready event. Not
 ' Inventor: plain objects the host example and the add-in's own code fill and read.

@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# The printers that the print dialog (006) lists, as an office has them: Debian's CUPS with two
+# The printers that the print dialog (MatPropPrint) lists, as an office has them: Debian's CUPS with two
 # cups-pdf queues, the A4 printer "A4-Printer" and the A3 plotter "A3-Plotter". Installs cups and
 # printer-driver-cups-pdf where missing, starts cupsd if it is not running and adds the queues where
 # missing. Mono reads the system's printers from CUPS.

@@ -1,5 +1,5 @@
 ' Stand-in for the Autodesk Vault server (continued from VaultServer.vb): the search, folder,
-' property and numbering calls of the Vault replacement that the Vault file functions (005) make.
+' property and numbering calls of the Vault replacement that the Vault file functions (FindFileInVault) make.
 ' A search runs over the vault's vault.xml, one page at a time; a numbering scheme keeps its next
 ' number in vault.xml. Only the members the add-ins call are here.
 

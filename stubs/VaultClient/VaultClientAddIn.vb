@@ -1,5 +1,5 @@
 ' Stand-in for the Vault client's add-in for Inventor: not the Vault client. It registers with the
-' Vault add-in (001) as its full ribbon consumer, shows the Vault tab of the active ribbon, and
+' Vault add-in (Connectivity.InventorAddin.EdmAddin) as its full ribbon consumer, shows the Vault tab of the active ribbon, and
 ' gives the one Vault command the project runs, VaultCheckinTop, its action: it saves the active
 ' document and checks it into the Vault replacement. The other Vault commands keep no handler.
 

@@ -1,5 +1,5 @@
 ' Stand-in for one member of the Visual Basic runtime, Interaction.CreateObject, for a project
-' whose assembly is loaded from bytes (BraviTo: 002 loads it that way). Mono's CreateObject looks
+' whose assembly is loaded from bytes (BraviTo: InventorEldeVo loads it that way). Mono's CreateObject looks
 ' for the class with the ProgId beside the calling assembly's Location, which is "" for such an
 ' assembly, and so throws "Cannot create ActiveX component". This one looks in the add-in folder
 ' (the program's folder and the application domain's base folder) for a class marked with that

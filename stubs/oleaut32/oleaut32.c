@@ -1,4 +1,4 @@
-/* Stand-in for Windows' oleaut32.dll, for the one export the publish tool (004) calls:
+/* Stand-in for Windows' oleaut32.dll, for the one export the publish tool (BraviTo) calls:
    OleSavePictureFile(picture, BSTR file name). Built by the build (stubs/Inventor/Inventor.vbproj)
    with gcc as liboleaut32.so into the add-in folder, where Mono finds it for "oleaut32.dll".
    The Inventor stand-in's thumbnails are blank placeholders and nothing is rendered here: the

@@ -10,7 +10,7 @@ Imports WS = Autodesk.Connectivity.WebServices
 ''' and handed to the Vault add-in's sign-in state; each test works on its own files in $/Parts.
 ''' </summary>
 Public Class VaultFileTests
-    Private Shared ReadOnly Server As String = Path.Combine(Path.GetTempPath(), "vault-005-" & Guid.NewGuid().ToString("N"))
+    Private Shared ReadOnly Server As String = Path.Combine(Path.GetTempPath(), "vault-" & Guid.NewGuid().ToString("N"))
     Private Shared ReadOnly Work As String = Server & ".work"
     Private Shared ReadOnly Conn As Connection
 

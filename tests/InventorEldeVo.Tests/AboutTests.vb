@@ -1,4 +1,4 @@
-''' <summary>The About button reaches the activation dialog of 003 through clsConnections.</summary>
+''' <summary>The About button reaches the activation dialog of MatPropActivation through clsConnections.</summary>
 Public Class AboutTests
     <Fact>
     Public Sub AboutShowsTheActivationDialogInTrial()
