@@ -26,7 +26,7 @@ Partial Public Class frmSheetMetalExport
         Dim SubFolder As String
         Dim SubFolderPath As String
         Dim Var2 As String
-        Dim StepFolder As String
+        Dim JobSubFolder As String
         Dim FileType As String
         Dim Prefix As String
         Dim PartsList As String
@@ -219,7 +219,7 @@ Partial Public Class frmSheetMetalExport
             CreateLogFile("    All files selected.  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
 
             'Foldername für Speicherort der Files
-            StepFolder = sJobNumber & "\" & SubFolder & "\"
+            JobSubFolder = sJobNumber & "\" & SubFolder & "\"
 
             Select Case FileType
                 Case "DXF"
@@ -228,10 +228,10 @@ Partial Public Class frmSheetMetalExport
                     ' effect on DXF or STEP steps.
                     PartsList = ".dxf"
                     If LayoutNummer.ToString = "1" Then
-                        SheetMetalWrite(OutputFile, PartsList, oSTEPaddIn, FolderPartsFlag, StepFolder)
+                        SheetMetalWrite(OutputFile, PartsList, oSTEPaddIn, FolderPartsFlag, JobSubFolder)
                         CreateLogFile("    Sheet metal DXF-files exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
                     Else
-                        GenerateSTEP(oSTEPaddIn, StepFolder)
+                        GenerateSTEP(oSTEPaddIn, JobSubFolder)
                         CreateLogFile("     ?????!", logfile)
                     End If
                     TSProgressBar1.Value = 0
@@ -241,10 +241,10 @@ Partial Public Class frmSheetMetalExport
 
                     PartsList = ".stp"
                     If LayoutNummer.ToString = "1" Then
-                        SheetMetalWrite(OutputFile, PartsList, oSTEPaddIn, FolderPartsFlag, StepFolder)
+                        SheetMetalWrite(OutputFile, PartsList, oSTEPaddIn, FolderPartsFlag, JobSubFolder)
                         CreateLogFile("    Sheet metal STEP-files exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
                     Else
-                        GenerateSTEP(oSTEPaddIn, StepFolder)
+                        GenerateSTEP(oSTEPaddIn, JobSubFolder)
                         CreateLogFile("    STEP-files exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
                     End If
                     TSProgressBar1.Value = 0
@@ -253,17 +253,17 @@ Partial Public Class frmSheetMetalExport
                 Case "2DPDF"
 
                     If FilterNumber = 202 Then
-                        GeneratePDFfromFolder(PDFAddIn, StepFolder, False)
+                        GeneratePDFfromFolder(PDFAddIn, JobSubFolder, False)
                     Else
                         If LayoutNummer.ToString = "1" Then
                             ' Layout '1' passes 10 and other layouts pass 8. A False result skips
                             ' the rest of the step.
-                            If Not GeneratePDFlist(sFolderJob, 10, StepFolder, strLoop, False, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 10, JobSubFolder, strLoop, False, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
                         Else
-                            If Not GeneratePDFlist(sFolderJob, 8, StepFolder, strLoop, False, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 8, JobSubFolder, strLoop, False, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
@@ -273,15 +273,15 @@ Partial Public Class frmSheetMetalExport
                 Case "2DPDFmerged"
 
                     If FilterNumber = 202 Then
-                        GeneratePDFfromFolder(PDFAddIn, StepFolder, True)
+                        GeneratePDFfromFolder(PDFAddIn, JobSubFolder, True)
                     Else
                         If LayoutNummer.ToString = "1" Then
-                            If Not GeneratePDFlist(sFolderJob, 10, StepFolder & Prefix, strLoop, True, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 10, JobSubFolder & Prefix, strLoop, True, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
                         Else
-                            If Not GeneratePDFlist(sFolderJob, 8, StepFolder & Prefix, strLoop, True, Stempel, logfile, Startup) Then
+                            If Not GeneratePDFlist(sFolderJob, 8, JobSubFolder & Prefix, strLoop, True, Stempel, logfile, Startup) Then
                                 Continue For
                             End If
 
@@ -294,12 +294,12 @@ Partial Public Class frmSheetMetalExport
                     ' folder. Without one, the layout picks mode 1 or 0.
                     If PartsList <> Nothing Then
                         ABLAUF.Load(oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\Partslist Configuration.xml")
-                        ExportPartsListPDF2(PartsList, StepFolder & Prefix, ABLAUF)
+                        ExportPartsListPDF2(PartsList, JobSubFolder & Prefix, ABLAUF)
                     Else
                         If LayoutNummer.ToString = "1" Then
-                            ExportPartsListPDF(1, StepFolder & Prefix)
+                            ExportPartsListPDF(1, JobSubFolder & Prefix)
                         Else
-                            ExportPartsListPDF(0, StepFolder & Prefix)
+                            ExportPartsListPDF(0, JobSubFolder & Prefix)
                         End If
                     End If
 
@@ -312,10 +312,10 @@ Partial Public Class frmSheetMetalExport
                         ' The column list file follows the layout: CSVlist1.txt for layout '1',
                         ' CSVlist2.txt otherwise.
                         strCSVlist = readListCSVfrmFile(oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\CSVlist1.txt")
-                        ExportPartsListCSV(strCSVlist, 1, StepFolder & Prefix)
+                        ExportPartsListCSV(strCSVlist, 1, JobSubFolder & Prefix)
                     Else
                         strCSVlist = readListCSVfrmFile(oDesignProjectMgr.ActiveDesignProject.DesignDataPath & "Matprop\CSVlist2.txt")
-                        ExportPartsListCSV(strCSVlist, 2, StepFolder & Prefix)
+                        ExportPartsListCSV(strCSVlist, 2, JobSubFolder & Prefix)
                     End If
                     CreateLogFile("    CSV-file with Prefix '" & Prefix & "' exported!  <" & Math.Round(Now.Subtract(Startup).TotalSeconds, 2) & ">", logfile)
 
