@@ -47,6 +47,7 @@ Namespace InventorEldeVo
         Private AssemblyFolder As String = My.Application.Info.DirectoryPath & "\"
 
         Private NoDocsOpen As Boolean
+        Private m_SaveDocument As Document
 
         Private PTlic As Boolean
         Private PTBlic As Boolean
@@ -295,10 +296,14 @@ Namespace InventorEldeVo
             End If
 
             If DocumentObject.DocumentType = DocumentTypeEnum.kPartDocumentObject Then
-                ' The subtype is read from ActiveEditDocument, not from DocumentObject, so it
-                ' checks the document being edited rather than the one being saved.
-                If g_inventorApplication.ActiveEditDocument.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
-                    LoadSheetMetalParameters()
+                ' The subtype is read from DocumentObject, so it checks the document being saved.
+                If DocumentObject.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
+                    m_SaveDocument = DocumentObject
+                    Try
+                        LoadSheetMetalParameters()
+                    Finally
+                        m_SaveDocument = Nothing
+                    End Try
                 End If
             End If
 
@@ -339,6 +344,7 @@ Namespace InventorEldeVo
             ' looked up in the publish tool library under the BraviTo namespace.
             Dim sheetMetalParams As Object = Activator.CreateInstance(Reflection.Assembly.LoadFrom(BraviToExist).GetType("BraviTo.Parameters"))
             Dim oDoc As Document = g_inventorApplication.ActiveDocument
+            If m_SaveDocument IsNot Nothing Then oDoc = m_SaveDocument
             Dim BlockModifyAsk As Boolean = False
             Dim FirstLoad As Boolean = True
             ' The arguments are positional. BlockModifyAsk False and FirstLoad True must match the
@@ -361,6 +367,7 @@ Namespace InventorEldeVo
                 ' A key without a Language value makes CStr(Nothing) return Nothing, not the
                 ' strLng passed in. The passed value is kept only when the key itself is missing.
                 strLng = CStr(regsubkey.GetValue("Language"))
+                regsubkey.Close()
             End If
             Return strLng
         End Function
@@ -376,6 +383,7 @@ Namespace InventorEldeVo
                 Catch ex As Exception
 
                 End Try
+                regsubkey.Close()
 
             End If
             GetModalForm = bModal

@@ -188,6 +188,19 @@ Public Class PublishToolTests
         Assert.Equal("=<G_L>x<XB>mm / t=<Thickness>mm", CStr(part.Descendants("Property").Single(Function(p) CStr(p.Attribute("name")) = "Dimensions").Attribute("value")))
     End Sub
 
+    ''' <summary>A part saved from its assembly, as Save with dependents does, gets its own extents.</summary>
+    <Fact>
+    Public Sub SavingASheetMetalPartWhileItsAssemblyIsActiveWritesThePartsExtents()
+        Dim dir As String = Folder()
+        Dim app As Inventor.Application = StartAddIn(dir, "frame.iam")
+        KeepingSettings(Sub()
+                            SaveSettings("CreateExtends", True)
+                            app.Documents.Open(IO.Path.Combine(dir, "plateB.ipt"), False).Save()
+                        End Sub)
+        Assert.Contains("frame.iam", DirectCast(app.ActiveDocument, Inventor.Document).FullFileName)
+        Assert.Equal("20", CStr(Xml.Linq.XElement.Load(IO.Path.Combine(dir, "plateB.ipt")).Elements("Parameter").Single(Function(p) CStr(p.Attribute("name")) = "G_L").Attribute("value")))
+    End Sub
+
     ''' <summary>DrawingScale finds the host's application as the running one and writes the first view's scale.</summary>
     <Fact>
     Public Sub SavingADrawingWritesItsScaleProperty()
