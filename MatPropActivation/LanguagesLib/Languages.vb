@@ -109,18 +109,17 @@ Public Class Languages
                 ' the line begins with //, or
                 ' there is text that contains a //
                 If ln.StartsWith("//") = True Then Continue Do
-                If ln.Contains("//") = True Then ln = ln.Remove(ln.IndexOf("//") - 1)
+                If ln.Contains("//") = True Then ln = ln.Remove(ln.IndexOf("//")).TrimEnd()
 
                 tmpString = ln.Split(New Char() {"="c}, 2)
-                _lngKeys.Add(tmpString(0).ToLower())
                 _lngValues.Add(tmpString(1))
+                _lngKeys.Add(tmpString(0).ToLower())
             Catch
                 ' Do not worry about errors
                 ' Ignore line
-                ln = ""
             End Try
 
-        Loop Until ln = ""
+        Loop Until ln Is Nothing
 
         ' Close the file
         reader.Close()
