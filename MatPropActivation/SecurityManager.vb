@@ -274,8 +274,10 @@ Public Class SecurityManager
                 If (result1 = DialogResult.Yes) Then
                     Try
                         System.IO.File.Copy(oVersion, BetonmallenExist, True)
+                        UpdateSoftware = True
                     Catch ex As Exception
                         My.Computer.FileSystem.CopyFile(oVersion, BetonmallenExist, FileIO.UIOption.OnlyErrorDialogs, FileIO.UICancelOption.DoNothing)
+                        UpdateSoftware = True
                     End Try
                 End If
 
