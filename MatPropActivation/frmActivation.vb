@@ -312,6 +312,7 @@ Public Class frmActivation
                 Else
                     ' Clearing the box raises CheckedChanged again, so a nested AutoUpdate call
                     ' writes PT_Update "0" before this call exits.
+                    If (regVersion IsNot Nothing) Then regVersion.Close()
                     chkAutoUpdate.Checked = False
                     Exit Sub
                 End If
