@@ -13,7 +13,8 @@ Partial Public Class frmSheetMetalExport
         If IV.ActiveEditDocument.DocumentType = DocumentTypeEnum.kPartDocumentObject Then
             oDoc = IV.ActiveEditDocument
             Dim oSheetMetalDef As SheetMetalComponentDefinition
-            oSheetMetalDef = CType(CType(oDoc, PartDocument).ComponentDefinition, SheetMetalComponentDefinition)
+            oSheetMetalDef = TryCast(CType(oDoc, PartDocument).ComponentDefinition, SheetMetalComponentDefinition)
+            If oSheetMetalDef Is Nothing Then Exit Sub
 
             For Each oFeature As Inventor.PartFeature In oSheetMetalDef.Features
                 If oFeature.Type = ObjectTypeEnum.kCornerFeatureObject Then
@@ -29,8 +30,8 @@ Partial Public Class frmSheetMetalExport
             ' stored.
             oDoc.Update()
             oDoc.Save()
-        Else
-            ' Any document that is not a part is cast to an assembly here.
+        ElseIf IV.ActiveEditDocument.DocumentType = DocumentTypeEnum.kAssemblyDocumentObject Then
+            ' Only an assembly document is cast to an assembly here.
             For Each oDoc In CType(IV.ActiveEditDocument, Inventor.AssemblyDocument).AllReferencedDocuments
                 ' Only referenced documents with this subtype ID are processed.
                 If oDoc.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
@@ -122,8 +123,8 @@ Partial Public Class frmSheetMetalExport
         Dim oOptions As Inventor.NameValueMap
         oOptions = IV.TransientObjects.CreateNameValueMap
 
-        ' The export only runs when the translator reports save options for the active document.
-        If STEPAddIn.HasSaveCopyAsOptions(IV.ActiveDocument, oSaveContext, oOptions) Then
+        ' The export only runs when the translator reports save options for the opened document.
+        If STEPAddIn.HasSaveCopyAsOptions(CType(importedDoc, Inventor.Document), oSaveContext, oOptions) Then
             ' Set the save option to be a STEP
             Dim oResultMedium As Inventor.DataMedium
             Select Case ExportFormatSTEP
@@ -153,10 +154,12 @@ Partial Public Class frmSheetMetalExport
             ' Finally save a copy as a STEP file. Note that the active document
             ' should remain the Inventor part document and not be the newly saved
             ' STEP file. This is what SaveCopyAs does.
-            STEPAddIn.SaveCopyAs(IV.ActiveDocument, oSaveContext, oOptions, oResultMedium)
-            ' Passing True skips saving, so the active document is closed without storing any
+            STEPAddIn.SaveCopyAs(CType(importedDoc, Inventor.Document), oSaveContext, oOptions, oResultMedium)
+            ' Passing True skips saving, so the opened document is closed without storing any
             ' changes.
-            IV.ActiveDocument.Close(True)
+            CType(importedDoc, Inventor.Document).Close(True)
+        Else
+            CType(importedDoc, Inventor.Document).Close(True)
         End If
 
     End Sub
@@ -262,6 +265,10 @@ Partial Public Class frmSheetMetalExport
         AddHandler Me.EventFired, AddressOf frm.ParentEventFired ' open verbinding tussen 2 forms
         ' in onderstaande verbinding zou moeten volstaan
         AddHandler Me.FormClosing, AddressOf frm.ParentEventClosing ' open verbinding tussen 2 forms(sluit nieuwe form als deze form wordt afgesloten)
+        AddHandler frm.FormClosed, Sub(closedSender As Object, closedArgs As FormClosedEventArgs)
+                                       RemoveHandler Me.EventFired, AddressOf frm.ParentEventFired
+                                       RemoveHandler Me.FormClosing, AddressOf frm.ParentEventClosing
+                                   End Sub
 
         frm.Show()
 
