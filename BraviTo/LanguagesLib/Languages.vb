@@ -56,25 +56,28 @@ Namespace LanguagesLib
             Dim reader As New IO.StreamReader(CurrentFile)
 
             Dim line As String
-            ' Reading stops at the first blank line, at end of file, or at a line without "=",
-            ' each ending the loop through the catch.
+            ' A blank line or a line without "=" is skipped through the catch; reading stops at
+            ' end of file.
             Do
                 Dim twoParts As String() = New String(1) {}
                 line = reader.ReadLine()
                 Try
                     If line.StartsWith("//") Then Continue Do
-                    ' Also removes the character before "//", so "ok=Yes //note" gives "ok=Yes".
-                    If line.Contains("//") Then line = line.Remove(line.IndexOf("//") - 1)
+                    ' Also removes one space before "//", so "ok=Yes //note" gives "ok=Yes".
+                    If line.Contains("//") Then
+                        Dim cut As Integer = line.IndexOf("//")
+                        If line(cut - 1) = " "c Then cut -= 1
+                        line = line.Remove(cut)
+                    End If
 
                     ' A limit of two keeps later "=" in the value: "a=b=c" gives key "a", value
                     ' "b=c".
                     twoParts = line.Split(New Char() {"="c}, 2)
-                    _lngKeys.Add(twoParts(0).ToLower())
                     _lngValues.Add(twoParts(1))
+                    _lngKeys.Add(twoParts(0).ToLower())
                 Catch
-                    line = ""
                 End Try
-            Loop While line <> ""
+            Loop While line IsNot Nothing
 
             reader.Close()
         End Sub

@@ -8,7 +8,7 @@ Public Class MenuTests
     Public Sub TheHelpMenuListsTheLanguagesAndStoresTheChoiceAndTheModalStart()
         Dim folder As String = Path.Combine(My.Application.Info.DirectoryPath, "Languages")
         Directory.CreateDirectory(folder)
-        File.WriteAllText(Path.Combine(folder, "Nederlands.lng"), "Tools=Gereedschap" & vbLf)
+        File.WriteAllText(Path.Combine(folder, "Nederlands.lng"), "// Nederlands" & vbLf & vbLf & "Tools=Gereedschap" & vbLf)
         Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\EldeVo\2012")
         Dim oldLanguage As Object = key.GetValue("Language"), oldModal As Object = key.GetValue("LoadModal")
         Try
