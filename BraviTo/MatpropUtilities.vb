@@ -15,19 +15,20 @@ Public Module MatpropUtilities
             If System.IO.File.Exists(itextAsm) Then System.Reflection.Assembly.LoadFrom(itextAsm)
         End Sub
         Public Function MyResolveEventHandler(sender As Object, args As ResolveEventArgs) As [Assembly]
+            Dim reqName As String = args.Name.Split(","c)(0)
             For Each asmName As System.Reflection.AssemblyName In System.Reflection.Assembly.GetExecutingAssembly().GetReferencedAssemblies()
                 ' Only the simple name before the first comma is compared, so a reference resolves
                 ' whatever version or culture is requested.
-                If asmName.FullName.Substring(0, asmName.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+                If asmName.FullName.Substring(0, asmName.FullName.IndexOf(",")) = reqName Then
                     Dim sAsm As String = ""
-                    If args.Name.Substring(0, args.Name.IndexOf(",")) = "Interop.SHDocVw" Then
+                    If reqName = "Interop.SHDocVw" Then
                         ' Interop.SHDocVw is loaded from the assembly folder; every other
                         ' referenced assembly comes from the user folder.
                         sAsm = _AssyFolder
                     Else
                         sAsm = _userMPFolder
                     End If
-                    Return System.Reflection.Assembly.LoadFrom(sAsm & args.Name.Substring(0, args.Name.IndexOf(",")) & ".dll")
+                    Return System.Reflection.Assembly.LoadFrom(sAsm & reqName & ".dll")
                 End If
             Next
             ' Names this assembly does not reference are left to the runtime.
