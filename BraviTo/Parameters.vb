@@ -61,7 +61,7 @@ Public Class Parameters
                 ' stop the update.
                 If CType(iPartComponent.ReferencedDocumentDescriptor.ReferencedDocument, PartDocument).DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
                     Try
-                        Dim DerivedPartcomp = CType(CType(oDoc23, PartDocument).ComponentDefinition.Features.ReferenceFeatures(1).ReferenceComponent, DerivedPartComponent)
+                        Dim DerivedPartcomp As DerivedPartComponent = iPartComponent
                         Dim iDer As DerivedPartDefinition = DerivedPartcomp.Definition
                         ' Exclusion is applied only when more than one parameter is derived.
                         If DerivedPartcomp.Parameters.Count > 1 Then
@@ -104,7 +104,7 @@ Public Class Parameters
                 ' This cast depends on the subtype check above.
                 SM_CompDef = CType(oDoc23, PartDocument).ComponentDefinition
                 Dim internalToUomFactor As Double
-                Dim uom_ As Integer
+                Dim uom_ As Integer = oDoc23.UnitsOfMeasure.LengthUnits
                 If SM_CompDef IsNot Nothing Then
                     If SM_CompDef.HasFlatPattern Then
                         ' Flat pattern sizes come in centimetres, the API's internal length unit.
