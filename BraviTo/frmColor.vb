@@ -139,7 +139,7 @@ Public Class frmColor
                 strR = 255 : strG = 0 : strB = 0
                 RGB = "FF00"
             Case 11
-                strR = 255 : strG = 170 : strB = 179
+                strR = 255 : strG = 170 : strB = 170
                 RGB = "FFAAAA"
             Case 12
                 strR = 189 : strG = 0 : strB = 0
@@ -187,6 +187,7 @@ Public Class frmColor
                 strR = 255 : strG = 170 : strB = 170
                 RGB = "FFAAAA"
         End Select
+        If RGB IsNot Nothing Then RGB = strR.ToString("X2") & strG.ToString("X2") & strB.ToString("X2")
         FindColorIndex = RGB
     End Function
 
