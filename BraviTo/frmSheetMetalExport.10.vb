@@ -72,7 +72,7 @@ Partial Public Class frmSheetMetalExport
 
             oItem = ""
 
-            Dim propArray() As String = Nothing
+            Dim propArray() As String = New String() {}
             ' This range matches Case 7 To 199 below, where propArray is indexed. The rules are
             ' looked up only for these filter values.
             If oFilt > 6 And oFilt < 200 Then
@@ -378,9 +378,9 @@ KeepDocument:
             For iCounter = 0 To DataGridView1.RowCount - 1
 
                 For Each pPath In AllPartsList
-                    ' Rows are matched to paths by file name without extension, because that is
-                    ' all column 0 holds.
-                    If (System.IO.Path.GetFileNameWithoutExtension(pPath)) = DataGridView1.Rows(iCounter).Cells(0).Value Then
+                    ' Rows are matched to paths by the document path stored first in the column 0
+                    ' Tag.
+                    If pPath = CType(DataGridView1.Rows(iCounter).Cells(0).Tag, System.Collections.Generic.List(Of String))(0) Then
 
 
                         Dim drawingFile As String = FindDrawingFile(pPath)
