@@ -155,9 +155,9 @@ Partial Public Class frmSheetMetalExport
                     bendAngle = Math.PI - bendAngle
                 End If
                 bendAngle = Math.Round(bendAngle / Math.PI * 180, precision)
-                ' The radius is always multiplied by 10 and so is written in millimetres, even
-                ' when the document uses inches.
-                bendRadius = Math.Round(bend.InnerRadius * 10, precision)
+                ' The radius is multiplied by ScaleFactor and so is written in the document's
+                ' length units, like the other values.
+                bendRadius = Math.Round(bend.InnerRadius * ScaleFactor, precision)
                 Dim BendParameters As String = Nothing
 
                 If My.Settings.BendDirection = True Then
