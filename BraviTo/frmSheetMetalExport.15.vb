@@ -215,6 +215,7 @@ Partial Public Class frmSheetMetalExport
             yStr = Nothing
             x1Str = Nothing
             y1Str = Nothing
+            colrLineText = 0
             If lines.Item(i) = "  0" AndAlso lines.Item(i + 1) = "LINE" Then
                 While lines.Item(i + 2) <> "  0"
                     ' Stepping by two keeps i on a group code and i + 1 on its value.
@@ -261,7 +262,7 @@ Partial Public Class frmSheetMetalExport
                     ' exactly 60; callers must derive minDiffX and minDiffY with the same rounding.
                     If minDiffX = Math.Abs(bendSumX - dLineXMin2) And minDiffY = Math.Abs(bendSumY - dLineYMin2) Then
                         lines.Item(layerLineText + 1) = strLayerName
-                        lines.Item(colrLineText + 1) = oColorIndex
+                        If colrLineText > 0 Then lines.Item(colrLineText + 1) = oColorIndex
                         Exit For
                     End If
 
