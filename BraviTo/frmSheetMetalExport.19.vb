@@ -128,7 +128,9 @@ Partial Public Class frmSheetMetalExport
 
         ' FileMode.Create replaces an existing file. The stream is finished through
         ' document.Close().
-        PdfWriter.GetInstance(document, New FileStream(sFile, FileMode.Create))
+        Dim pdfStream As New FileStream(sFile, FileMode.Create)
+        PdfWriter.GetInstance(document, pdfStream)
+        Try
         document.Open()
 
         ' New Page in export PDF Document
@@ -447,8 +449,14 @@ Partial Public Class frmSheetMetalExport
         ' Add table to Page
         document.Add(table)
 
-        ' Close current Document
-        document.Close()
+        Finally
+            ' Close current Document
+            Try
+                document.Close()
+            Finally
+                pdfStream.Dispose()
+            End Try
+        End Try
 
         ' Delete Temp files
         For Each FileNameEntry As String In FileNameList
