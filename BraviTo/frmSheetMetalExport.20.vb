@@ -75,8 +75,12 @@ Partial Public Class frmSheetMetalExport
         'PDF bestand aanmaken en openen.
         Dim doc As New iTextSharp.text.Document(oPageSize, 40, 40, 40, 10)
         ' FileMode.Create overwrites an existing PDF with the same name.
-        Dim writer As PdfWriter = PdfWriter.GetInstance(doc, New FileStream(PDFfile, FileMode.Create))
+        Dim pdfStream As New FileStream(PDFfile, FileMode.Create)
+        Dim writer As PdfWriter = PdfWriter.GetInstance(doc, pdfStream)
+        ' Collects every temporary thumbnail so the files can be deleted once the PDF is closed.
+        Dim myItems As New ArrayList
         doc.Open()
+        Try
 
         'Voorblad aanmake. Indien deze proputie aanstaat in de instellingen.
         If My.Settings.InsertFrontSheet = True Then
@@ -183,8 +187,6 @@ Partial Public Class frmSheetMetalExport
         Next
 
 
-        ' Collects every temporary thumbnail so the files can be deleted once the PDF is closed.
-        Dim myItems As New ArrayList
         myItems.Clear()
 
         For i = 0 To DataGridView1.RowCount - 1
@@ -234,10 +236,6 @@ Partial Public Class frmSheetMetalExport
                         myItems.Add(strThumbBMP)
                         myItems.Add(strThumbJpeg)
 
-                        ' The document currently being edited is left open. Other documents are
-                        ' closed without saving.
-                        If IV.ActiveEditDocument.FullFileName <> oFile Then oDocPDF.Close(False)
-
                         ' This reads strThumbJpeg, so ConvertBMP must have produced that file by
                         ' now.
                         Dim thumbImage As iTextSharp.text.Image = iTextSharp.text.Image.GetInstance(strThumbJpeg)
@@ -277,6 +275,10 @@ Partial Public Class frmSheetMetalExport
                             table.AddCell(cell2)
                         Next
 
+                        ' The document currently being edited is left open. Other documents are
+                        ' closed without saving.
+                        If IV.ActiveEditDocument.FullFileName <> oFile Then oDocPDF.Close(False)
+
                         TSProgressBar1.PerformStep()
                     End If
 
@@ -289,6 +291,15 @@ Partial Public Class frmSheetMetalExport
         ' Thumbnails are deleted only after this, when all images have been written. Delete errors
         ' are swallowed, so a locked file simply stays.
         doc.Close()
+        Finally
+            If doc.IsOpen() Then
+                Try
+                    doc.Close()
+                Catch
+
+                End Try
+            End If
+            pdfStream.Close()
 
         'Unused thumbnails from the thumbnail directory
         For Each fileD As String In myItems
@@ -300,6 +311,7 @@ Partial Public Class frmSheetMetalExport
             End Try
 
         Next
+        End Try
 
     End Sub
 
@@ -439,6 +451,7 @@ Partial Public Class frmSheetMetalExport
         End If
         ' Overwrites any existing file and writes in the system ANSI code page.
         Dim oWrite As New StreamWriter(saveFileName, False, System.Text.Encoding.Default)
+        Try
         ' The header line is the column list itself. Each data row has one field per
         ' semicolon-separated word in it.
         oWrite.WriteLine(CSVlist)
@@ -467,7 +480,7 @@ Partial Public Class frmSheetMetalExport
                         End If
 
 
-                        oDocCSV.Close(False)
+                        If IV.ActiveEditDocument.FullFileName <> oFile Then oDocCSV.Close(False)
 
                     End If
 
@@ -480,7 +493,9 @@ Partial Public Class frmSheetMetalExport
             oWrite.WriteLine("Please visit www.product-info.example for more information.")
         End If
 
-        oWrite.Close()
+        Finally
+            oWrite.Close()
+        End Try
 
 
     End Sub

@@ -41,6 +41,17 @@ Public Class PartsListTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CsvListOfTheOpenPartLeavesItOpen()
+        Using run As PublishToolRun = TwoPlates()
+            File.WriteAllText(run.DesignData("CSVlist1.txt"), "Part Number" & vbCrLf)
+            run.Open(document:="plate1.ipt")
+            run.TickAll(True)
+            run.Click("tsmPartsListCSV", PublishToolRun.Press("btnOkcsv"), PublishToolRun.Close)
+            Assert.EndsWith("plate1.ipt", DirectCast(run.App.ActiveDocument, Inventor.Document).FullFileName)
+        End Using
+    End Sub
+
     Private Shared Function PdfText(file As String) As String
         Dim reader As New iTextSharp.text.pdf.PdfReader(file)
         Return Text.Encoding.ASCII.GetString(reader.GetPageContent(reader.NumberOfPages))

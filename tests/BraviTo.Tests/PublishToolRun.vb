@@ -52,8 +52,8 @@ Friend Class PublishToolRun
         Return Path.Combine(Folder, "Design Data", "Matprop", name)
     End Function
 
-    Friend Function Open(Optional licence As String = "1011") As Global.BraviTo.frmSheetMetalExport
-        App.Documents.Open(Path.Combine(Folder, "asm.iam"))
+    Friend Function Open(Optional licence As String = "1011", Optional document As String = "asm.iam") As Global.BraviTo.frmSheetMetalExport
+        App.Documents.Open(Path.Combine(Folder, document))
         Form = New Global.BraviTo.frmSheetMetalExport(App, licence, False)
         Form.Show()
         Control(Of ComboBox)("cboFlatPatternMap").Text = Path.Combine(Folder, "out")
