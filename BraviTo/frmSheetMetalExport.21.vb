@@ -18,13 +18,13 @@ Partial Public Class frmSheetMetalExport
             Dim lngDirectory As New IO.DirectoryInfo(My.Application.Info.DirectoryPath.ToString & "\Languages")
             If lngDirectory.Exists = False Then
                 Me.tsmiChangeLanguage.Enabled = False
-                Exit Sub
+                Exit Try
             End If
             Dim FILITER As System.IO.FileInfo() = lngDirectory.GetFiles("*.lng")
 
             If FILITER.Count < 1 Then
                 Me.tsmiChangeLanguage.Enabled = False
-                Exit Sub
+                Exit Try
             Else
                 For Each file As IO.FileInfo In FILITER
                     Try
@@ -280,7 +280,9 @@ Partial Public Class frmSheetMetalExport
         ' front views show the folded part.
         oNameValMaps.Add("SheetMetalFoldedModel", False)
 
-        Dim oMetalDoc As Document = Me.IV.Documents.Open(strBestandsnaam, False)
+        Dim oMetalDoc As Document = Nothing
+        Try
+        oMetalDoc = Me.IV.Documents.Open(strBestandsnaam, False)
         SheetMetalDefinition = DirectCast(DirectCast(oMetalDoc, PartDocument).ComponentDefinition, SheetMetalComponentDefinition)
 
         Dim intFlatW As Double = 0
@@ -343,6 +345,14 @@ Partial Public Class frmSheetMetalExport
         End If
 
         oDrawDoc.SaveAs(IO.Path.GetDirectoryName(strBestandsnaam) & "\" & StrDrawingFilename, False)
+        Catch ex As Exception
+            If oMetalDoc IsNot Nothing Then
+                oMetalDoc.Close(True)
+            End If
+            oDrawDoc.Close(True)
+            MessageBox.Show(ex.Message, Me.strAppName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Return False
+        End Try
 
         ' The KeepOpen choice only keeps the drawing open; the part is always closed without
         ' saving.
