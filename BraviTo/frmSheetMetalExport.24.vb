@@ -353,8 +353,9 @@ Partial Public Class frmSheetMetalExport
             oDoc23.Update()
             oDoc23.Save()
             CuttingFileLink = True
+        Finally
+            IV.SilentOperation = bSilentOperation
         End Try
-        IV.SilentOperation = bSilentOperation
     End Function
 #End Region
 
