@@ -106,6 +106,7 @@ Partial Public Class frmSheetMetalExport
                 ExcelBook.saveas(strPartList)
             Catch ex As Exception
                 ExcelApp.Workbooks.close
+                ExcelApp.Quit()
                 MessageBox.Show("Unable to copy Excel template")
                 Exit Sub
             End Try
