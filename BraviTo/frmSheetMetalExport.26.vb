@@ -107,6 +107,9 @@ Partial Public Class frmSheetMetalExport
                 oExcel.Workbooks.Close()
             Catch ex As Exception
                 oExcel.Workbooks.Close()
+                oExcel.Quit()
+                MessageBox.Show(ex.Message, strAppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
             End Try
             oWorkbook = oExcel.Workbooks.Open(strPartList)
             Try
@@ -115,6 +118,9 @@ Partial Public Class frmSheetMetalExport
                 oFrontSheet = Nothing
                 oExcel.Workbooks.Close()
                 oWorkbook = Nothing
+                oExcel.Quit()
+                MessageBox.Show(ex.Message, strAppName, MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Exit Sub
             End Try
 
             oExcel.Visible = True
