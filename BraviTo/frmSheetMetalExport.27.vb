@@ -11,6 +11,7 @@ Partial Public Class frmSheetMetalExport
         Dim strLocAdd As String
         If CheckIfFolderExist(IO.Path.GetDirectoryName(strPartList)) = True Then
             oXLT = CreateObject("Excel.Application")
+            Try
             ' Open the template, save it under the new path, then close and reopen that copy so
             ' all edits land in the new file and the template stays unchanged.
             oXLTPL = oXLT.Workbooks.Open(strTemplatePL)
@@ -33,7 +34,7 @@ Partial Public Class frmSheetMetalExport
                 owksElecBOM = Nothing
                 oXLT.Workbooks.Close() : oXLTPL = Nothing
             End Try
-            If Not oXLT Is Nothing Then
+            If Not owksMechBOM Is Nothing AndAlso Not owksElecBOM Is Nothing Then
                 oXLT.Visible = True
                 ' Company comes from the Document Summary Information property set and Title from
                 ' the Summary Information set of the active edit document. Both go into column B,
@@ -114,7 +115,14 @@ Partial Public Class frmSheetMetalExport
                         Next
                     End If
                 Next
+            Else
+                oXLT.Quit()
             End If
+            Catch exXL As Exception
+                oXLT.DisplayAlerts = False
+                oXLT.Quit()
+                Throw
+            End Try
         End If
     End Sub
     Public Sub ExcelMibevia(ByVal strTemplatePL As String, ByVal strPartList As String)
@@ -138,7 +146,7 @@ Partial Public Class frmSheetMetalExport
                 owksBOM = Nothing
                 oXLT.Workbooks.Close() : oXLTPL = Nothing
             End Try
-            If Not oXLT Is Nothing Then
+            If Not owksBOM Is Nothing Then
                 oXLT.Visible = True
                 oDoc = Nothing
                 ' BOM data starts at row 7.
@@ -172,6 +180,8 @@ Partial Public Class frmSheetMetalExport
                         Next
                     End If
                 Next
+            Else
+                oXLT.Quit()
             End If
         End If
     End Sub
