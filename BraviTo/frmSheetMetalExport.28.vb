@@ -26,6 +26,7 @@ Partial Public Class frmSheetMetalExport
                 objWorkBook.SaveAs(strPartList)
             Catch ex As Exception
                 objExcel.Workbooks.Close
+                objExcel.Quit
                 MessageBox.Show("Unable to copy Excel template")
                 Exit Sub
             End Try
