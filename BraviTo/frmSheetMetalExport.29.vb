@@ -35,6 +35,7 @@ Partial Public Class frmSheetMetalExport
                 excelWorkbook.SaveAs(strPartList)
             Catch Ex As Exception
                 excelApp.Workbooks.Close 'Close Excel
+                excelApp.Quit()
                 MessageBox.Show("Unable to copy Excel template")
                 Exit Sub
             End Try
