@@ -361,6 +361,7 @@ Partial Public Class frmSheetMetalExport
                 Case DialogResult.OK
                     Dim settingsForm As New frmSheetMetalSettings(IV, strSheetMetalLic, 4)
                     settingsForm.ShowDialog()
+                    settingsForm.Dispose()
             End Select
         End If
     End Sub
