@@ -33,6 +33,7 @@ Partial Public Class frmSheetMetalExport
                     oWb.SaveAs(strPartList)
                 Catch ex As Exception
                     oExcelApp.Workbooks.Close()
+                    oExcelApp.Quit()
                     MessageBox.Show("Unable to copy Excel template")
                     Exit Sub
                 End Try
@@ -135,6 +136,7 @@ Partial Public Class frmSheetMetalExport
                     oWb.SaveAs(strPartList)
                 Catch ex As Exception
                     oExcelApp.Workbooks.Close()
+                    oExcelApp.Quit()
                     MessageBox.Show("Unable to copy Excel template")
                     Exit Sub
                 End Try
