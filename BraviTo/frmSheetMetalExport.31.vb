@@ -45,6 +45,7 @@ Partial Public Class frmSheetMetalExport
                 oOpenWb.SaveAs(strPartList)
             Catch ex As Exception
                 xl.Workbooks.Close                                       'Close Temmplate-file
+                xl.Quit()
                 MessageBox.Show("Unable to copy Excel template")
                 Exit Sub
             End Try
@@ -156,6 +157,7 @@ Partial Public Class frmSheetMetalExport
                 oOpenWb.SaveAs(strPartList)
             Catch ex As Exception
                 xl.Workbooks.Close                                       'Close Temmplate-file
+                xl.Quit()
                 MessageBox.Show("Unable to copy Excel template")
                 Exit Sub
             End Try
