@@ -226,12 +226,14 @@ Partial Public Class frmSheetMetalExport
                                 End If
                                 DataGridView1.Columns(5).ValueType = GetType(String)
 
-                                ' Runs over every row after the sort, putting the display text
-                                ' back into Value and keeping the number in Tag.
+                                ' Runs over every row after the sort. Rows that were swapped get
+                                ' the display text back into Value and keep the number in Tag.
                                 For ii = 0 To DataGridView1.RowCount - 1
-                                    previous = DataGridView1.Rows(ii).Cells(5).Value
-                                    DataGridView1.Rows(ii).Cells(5).Value = DataGridView1.Rows(ii).Cells(5).Tag
-                                    DataGridView1.Rows(ii).Cells(5).Tag = previous
+                                    If TypeOf DataGridView1.Rows(ii).Cells(5).Value Is Double Then
+                                        previous = DataGridView1.Rows(ii).Cells(5).Value
+                                        DataGridView1.Rows(ii).Cells(5).Value = DataGridView1.Rows(ii).Cells(5).Tag
+                                        DataGridView1.Rows(ii).Cells(5).Tag = previous
+                                    End If
                                 Next
                             Case Else
                                 ' Clicking any other header clears the qty glyph, so the next qty
