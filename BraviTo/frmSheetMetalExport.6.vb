@@ -149,7 +149,7 @@ Partial Public Class frmSheetMetalExport
                             ' compared. Example: "X;Material;Steel;Thickness;2 mm" requires
                             ' Material="Steel" and Thickness="2 mm". A trailing name with no value
                             ' is ignored.
-                            If Parts.Count > 1 Then
+                            If Parts IsNot Nothing AndAlso Parts.Count > 1 Then
                                 For x = 0 To Parts.Count - 2
                                     If x Mod 2 > 0 Then 'Every even item NOT mod2
                                         propName = Parts(x)
@@ -233,6 +233,7 @@ Partial Public Class frmSheetMetalExport
                                         thickness = NewDimensions(1)
                                     Catch ex As Exception
                                         oDimensions = "Error"
+                                        thickness = Nothing
                                     End Try
 
                                     'Getting K-Factor
@@ -690,6 +691,7 @@ Partial Public Class frmSheetMetalExport
                 ' Tag so the column sorts by number. CDbl uses the current culture. Text without a
                 ' space keeps its string value and gets no Tag.
                 DimensionString = DataGridView1.Rows(x).Cells(5).Value
+                If DimensionString Is Nothing Then Continue For
                 Dim index As Integer = DimensionString.IndexOf(" ")
                 If index <> -1 Then
                     DataGridView1.Rows(x).Cells(5).Tag = DimensionString
@@ -756,8 +758,9 @@ Partial Public Class frmSheetMetalExport
 
             For x = 0 To DataGridView1.RowCount - 1
                 ' Restores the thickness text after the sort. With Fractions on, inch values show
-                ' the Fraction of the number and the Tag keeps that number; all other rows get
-                ' back the original text from the Tag.
+                ' the Fraction of the number and the Tag keeps that number; all other rows with a
+                ' Tag get back the original text from the Tag.
+                If DataGridView1.Rows(x).Cells(5).Tag Is Nothing Then Continue For
                 If DataGridView1.Rows(x).Cells(5).Tag.ToString.EndsWith("in") And My.Settings.Fractions Then
                     DataGridView1.Rows(x).Cells(5).Tag = DataGridView1.Rows(x).Cells(5).Value
                     myFraction5.Number = DataGridView1.Rows(x).Cells(5).Value
@@ -865,7 +868,7 @@ Partial Public Class frmSheetMetalExport
                     Dim myFraction As New Fraction
                     ' The part view converts inch thickness to a fraction before the row is added.
                     ' This view has no sort step that could need the number.
-                    If thickness.EndsWith("in") And My.Settings.Fractions Then
+                    If thickness IsNot Nothing AndAlso thickness.EndsWith("in") And My.Settings.Fractions Then
                         Dim index As Integer = thickness.IndexOf(" ")
                         If index <> -1 Then
                             thickness = CDbl(thickness.Substring(0, index))
