@@ -173,6 +173,7 @@ Partial Public Class frmSheetMetalExport
             ' Each cell is cleared before the search, so a part with no BOM row stays "" and the
             ' hiding steps below can pick it up.
             DataGridView1.Rows(i).Cells(intColumn).Value = ""
+            DataGridView1.Rows(i).Cells(intColumn).Style.ForeColor = DataGridView1.Rows(i).Cells(2).Style.ForeColor
             QueryBOMRowProperties(oBOMView.BOMRows, i, intColumn, mytextBOM)
         Next
 
@@ -411,6 +412,7 @@ ExitWithoutQuestion:
         End If
 
         ' Yes shows all levels (0), No shows the first level only (1).
+        bBOMstructure = 1
         Select Case MessageBox.Show("Show all levels?", "Structured Properties", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             Case DialogResult.Yes
                 FindItem("Structured", 0, iCol)
