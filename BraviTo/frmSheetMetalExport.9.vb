@@ -109,7 +109,7 @@ Partial Public Class frmSheetMetalExport
                                     End Try
                                 Next
 
-                                If ofParentFeature Is Nothing Then Exit Function
+                                If ofParentFeature Is Nothing Then Continue For
                                 ' A pattern gets a layer name only when its parent is a cut or an
                                 ' extrude.
                                 If ofParentFeature.Type = ObjectTypeEnum.kCutFeatureObject Or ofParentFeature.Type = ObjectTypeEnum.kExtrudeFeatureObject Then
@@ -128,7 +128,7 @@ Partial Public Class frmSheetMetalExport
                                     End Try
                                 Next
 
-                                If ofParentFeature Is Nothing Then Exit Function
+                                If ofParentFeature Is Nothing Then Continue For
                                 If ofParentFeature.Type = ObjectTypeEnum.kCutFeatureObject Or ofParentFeature.Type = ObjectTypeEnum.kExtrudeFeatureObject Then
                                     oNewLayerName = oCircPatt.Name
                                 End If
