@@ -88,8 +88,10 @@ Partial Public Class frmSheetMetalSettings
 
 	Private Sub btnOkSettings_Click(sender As Object, e As EventArgs) Handles btnOkSettings.Click
 		AddSettings()
-		' Closes even when AddSettings returned early, so unsaved changes are dropped.
-		Me.Close()
+		' Closes only when AddSettings completed, which leaves the buttons disabled.
+		If btnOkSettings.Enabled = False Then
+			Me.Close()
+		End If
 	End Sub
 
 	Private Sub btnCancelSettings_Click(sender As Object, e As EventArgs) Handles btnCancelSettings.Click
@@ -330,8 +332,8 @@ Partial Public Class frmSheetMetalSettings
 		xmldoc.Load(oLayerXMLfile)
 
 		Dim ElementRoot As XmlNode
-		' Always the Default configuration, whatever oLconfig holds. UnfoldCheck and the new Text
-		' font node are appended here. If the node is missing, ElementRoot is Nothing and
+		' Always the Default configuration, whatever oLconfig holds. UnfoldCheck is appended
+		' here. If the node is missing, ElementRoot is Nothing and
 		' AppendChild throws.
 		ElementRoot = xmldoc.SelectSingleNode("/Configurations/Default")
 
@@ -347,7 +349,7 @@ Partial Public Class frmSheetMetalSettings
 		End If
 
 		' Every Text node under the selected configuration is removed before one new Text node is
-		' appended under Default.
+		' appended under that configuration.
 		xmlnode = xmldoc.SelectNodes("Configurations" & "/" & oLconfig & "/" & "Text")
 		For Each xNode In xmlnode
 			If xNode Is Nothing = False Then
@@ -356,7 +358,7 @@ Partial Public Class frmSheetMetalSettings
 		Next
 
 		node = MaakText(xmldoc, "Text", "Font", cboDXFFont.SelectedItem)
-		ElementRoot.AppendChild(node)
+		xmldoc.SelectSingleNode("/Configurations/" & oLconfig).AppendChild(node)
 
 		' The file is written before MaakTextOnDXFXML runs, so the edits above are on disk before
 		' that call.

@@ -152,6 +152,25 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
+    Public Sub TheDXFFontIsSavedUnderTheChosenLayerConfiguration()
+        Using run As New SettingsFormRun()
+            Dim f As Form = run.Open(7)
+            Chk(f, "chkInsertFileName").Checked = True
+            SettingsFormRun.Ok(f)
+            Dim layers As XElement = XElement.Load(run.DesignData("Matprop\DXFlayers.xml"))
+            layers.Add(New XElement(layers.Element("Default")) With {.Name = "Laser"})
+            layers.Save(run.DesignData("Matprop\DXFlayers.xml"))
+            f = run.Open(7)
+            Cbo(f, "cboLayerConfig").SelectedItem = "Laser"
+            Cbo(f, "cboDXFFont").SelectedItem = "RomanS"
+            SettingsFormRun.Ok(f)
+            layers = XElement.Load(run.DesignData("Matprop\DXFlayers.xml"))
+            Assert.Equal({"RomanS"}, layers.Element("Laser").Elements("Text").Select(Function(x) x.@Font).ToArray())
+            Assert.Equal({"monotxt"}, layers.Element("Default").Elements("Text").Select(Function(x) x.@Font).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FileNamingAndFolderStructuresForDXFPDFAndSTEPAreSaved()
         Using run As New SettingsFormRun()
             Dim f As Form = run.Open(6)
@@ -363,8 +382,10 @@ Public Class SettingsFormTests
             Dialogs.Field(Of Button)(f, "btnSmFileNamingRemove").PerformClick()
             Dim message As String = Nothing
             ' The list buttons mark the form changed on a mouse click, which PerformClick does not raise.
+            Dialogs.Field(Of Button)(f, "btnOkSettings").Enabled = True
             Dialogs.WhenShown(Sub() Invoke(f, "btnOkSettings_Click", Nothing, EventArgs.Empty), Sub(m) message = Dialogs.MessageText(m))
             Assert.Equal("No options selected!" & vbCrLf & "Please Select at least 1 Option", message.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
+            Assert.True(f.Visible)
         End Using
     End Sub
 
