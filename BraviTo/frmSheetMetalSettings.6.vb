@@ -217,14 +217,14 @@ Partial Public Class frmSheetMetalSettings
     End Sub
 
     ''' <summary>
-    ''' Both separator boxes call this, but only txtSeparator's text is scanned.
+    ''' Both separator boxes call this, and the text of both is scanned.
     ''' </summary>
     Sub SetButtons2()
 
         'checks if the characters are allowed
         Dim bInvalidChar As Boolean
 
-        For Each c As Char In txtSeparator.Text
+        For Each c As Char In txtSeparator.Text & txtSeparatorSTEP.Text
             ' These are the characters Windows does not allow in file names.
             If c = """"c _
             Or c = "\" _
@@ -239,7 +239,8 @@ Partial Public Class frmSheetMetalSettings
                 ' Restoring the saved separator raises TextChanged again and re-enters this
                 ' method, which enables the buttons. The lines after it then disable them again,
                 ' so the buttons end up disabled.
-                txtSeparator.Text = My.Settings.FileNameSeparator
+                If txtSeparator.Text.IndexOf(c) >= 0 Then txtSeparator.Text = My.Settings.FileNameSeparator
+                If txtSeparatorSTEP.Text.IndexOf(c) >= 0 Then txtSeparatorSTEP.Text = My.Settings.FileNameSeparatorSTEP
                 bInvalidChar = True
                 btnOkSettings.Enabled = False
                 btnApplySettings.Enabled = False
@@ -511,6 +512,7 @@ Partial Public Class frmSheetMetalSettings
             cm.RenderMode = ToolStripRenderMode.System
             cm.ShowImageMargin = True
 
+            If DataGridView2.ContextMenuStrip IsNot Nothing Then DataGridView2.ContextMenuStrip.Dispose()
             DataGridView2.ContextMenuStrip = cm
             'custom e.g. image
             Dim t As ToolStripMenuItem = New ToolStripMenuItem("Remove row", Nothing, _
@@ -543,6 +545,13 @@ Partial Public Class frmSheetMetalSettings
         'update file for Correct Unfold
         Dim sr As StreamWriter
         Try
+            For i = 0 To (
+                          DataGridView2.RowCount - 2)
+                If Not IsNumeric(DataGridView2.Rows(i).Cells(1).Value) Then
+                    MessageBox.Show("Value is not numeric." & vbCrLf & "Please enter a number.", My.Resources.AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Exit Sub
+                End If
+            Next
             ' False overwrites the file, so only the rows written in this pass remain.
             sr = New StreamWriter(CSVfileLinear, False, utf8WithoutBom)
             ' RowCount - 2 skips the last row, the empty new-row line shown when users can add
@@ -554,8 +563,7 @@ Partial Public Class frmSheetMetalSettings
                     sr.WriteLine(DataGridView2.Rows(i).Cells(0).Value & ";" & DataGridView2.Rows(i).Cells(1).Value)
                 Else
                     MessageBox.Show("Value is not numeric." & vbCrLf & "Please enter a number.", My.Resources.AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    ' Stopping here leaves only the rows before the non-numeric value in the file,
-                    ' because the earlier rows have already been written over the old content.
+                    ' Every value was checked before the file was opened, so this is not reached.
                     Exit For
                 End If
 
@@ -578,6 +586,7 @@ Partial Public Class frmSheetMetalSettings
             cm.RenderMode = ToolStripRenderMode.System
             cm.ShowImageMargin = True
 
+            If dgvWorkCenters.ContextMenuStrip IsNot Nothing Then dgvWorkCenters.ContextMenuStrip.Dispose()
             dgvWorkCenters.ContextMenuStrip = cm
             'custom e.g. image
             Dim t As ToolStripMenuItem = New ToolStripMenuItem("Remove row", Nothing, _

@@ -256,7 +256,7 @@ Public Class SettingsFormTests
             Dim message As String = Nothing
             Dialogs.WhenShown(Sub() SettingsFormRun.Ok(f), Sub(m) message = Dialogs.MessageText(m))
             Assert.Equal("Value is not numeric." & vbCrLf & "Please enter a number.", message)
-            Assert.Equal({"Steel;0.40"}, File.ReadAllLines(run.DesignData("Bend Tables\Linear.csv")))
+            Assert.Equal({"Steel;0.40", "Alu;0.35"}, File.ReadAllLines(run.DesignData("Bend Tables\Linear.csv")))
         End Using
     End Sub
 
