@@ -55,9 +55,8 @@ Public Class frmWorkCenters
             .Description = "Select folder to exclude/include"
             .ShowNewFolderButton = False
             .RootFolder = Environment.SpecialFolder.MyComputer
-            .ShowDialog()
-            ' Only a non-empty path is added; duplicates are not checked.
-            If Not .SelectedPath = Nothing Then
+            ' Only a non-empty path confirmed with OK is added; duplicates are not checked.
+            If .ShowDialog() = DialogResult.OK AndAlso Not .SelectedPath = Nothing Then
                 ListBox1.Items.Add(.SelectedPath)
                 btnOkWorkCenters.Enabled = True
                 btnApplyWorkCenters.Enabled = True
@@ -72,7 +71,7 @@ Public Class frmWorkCenters
         btnOkWorkCenters.Enabled = False
         btnApplyWorkCenters.Enabled = False
 
-        If (ListBox1.Items.Count <> 0) Then
+        If (ListBox1.Items.Count <> 0) OrElse File.Exists(LibPath) Then
             Try
                 ' False overwrites the file with one line per list entry, in list order.
                 Dim objWriter As New System.IO.StreamWriter(LibPath, False)

@@ -374,6 +374,23 @@ Public Class SettingsFormTests
     End Sub
 
     <Fact>
+    Public Sub DeletingEveryLibraryFolderEmptiesItsFile()
+        Using run As New SettingsFormRun()
+            Directory.CreateDirectory(run.DesignData("Matprop"))
+            File.WriteAllText(run.DesignData("Matprop\Libraryfolders.txt"), "C:\Lib\A" & vbCrLf)
+            Dim f As Form = run.Open(8)
+            Dialogs.WhenShown(Sub() Invoke(f, "dgvWorkCenters_CellClick", Dialogs.Field(Of DataGridView)(f, "dgvWorkCenters"), New DataGridViewCellEventArgs(2, 7)),
+                Sub(w)
+                    Dialogs.Field(Of ListBox)(w, "ListBox1").SelectedIndex = 0
+                    Dialogs.Field(Of Button)(w, "btnDeleteItem").PerformClick()
+                    Dialogs.Field(Of Button)(w, "btnOkWorkCenters").PerformClick()
+                End Sub)
+            Assert.Empty(File.ReadAllLines(run.DesignData("Matprop\Libraryfolders.txt")))
+            f.Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AnEmptyNamingListIsRefusedWithTheCodesMessage()
         Using run As New SettingsFormRun()
             Dim f As Form = run.Open(6)
