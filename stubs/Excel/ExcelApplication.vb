@@ -11,6 +11,12 @@ Imports ClosedXML.Excel
 Public Class Application
     Public ReadOnly Property Workbooks As New Workbooks()
     Public Property Visible As Boolean
+    Public Property DisplayAlerts As Boolean
+
+    ''' <summary>Closes every open workbook; there is no Excel process here to end.</summary>
+    Public Sub Quit()
+        Workbooks.Close()
+    End Sub
 End Class
 
 Public Class Workbooks
