@@ -460,16 +460,16 @@ Public Module SearchForDrawing
         ' from its Vault subfolder.
         Dim oPfad As String = IO.Path.Combine(userEldevoFolder, "Eldevo\Buttonizer")
 
+        Dim reqName As String = args.Name.Split(","c)(0)
         Dim executingAssembly As Assembly = Assembly.GetExecutingAssembly
         For Each referencedAssembly In executingAssembly.GetReferencedAssemblies
             ' Compares simple names only, the text before the first comma, so any version of a
-            ' referenced assembly matches. args.Name must contain a comma, or Substring is given
-            ' -1 and throws. The first match returns even when the DLL is absent, and the result
-            ' is then Nothing.
-            If referencedAssembly.FullName.Substring(0, referencedAssembly.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+            ' referenced assembly matches. The first match returns even when the DLL is absent,
+            ' and the result is then Nothing.
+            If referencedAssembly.FullName.Substring(0, referencedAssembly.FullName.IndexOf(",")) = reqName Then
                 Dim struserfolder = oPfad & "\Vault\"
 
-                Dim oDLL As String = struserfolder & args.Name.Substring(0, args.Name.IndexOf(",")) & ".dll"
+                Dim oDLL As String = struserfolder & reqName & ".dll"
 
                 Dim myAssembly As Assembly = Nothing
 
