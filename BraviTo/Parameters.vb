@@ -61,16 +61,15 @@ Public Class Parameters
                 ' stop the update.
                 If CType(iPartComponent.ReferencedDocumentDescriptor.ReferencedDocument, PartDocument).DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
                     Try
-                        Dim DerivedPartcomp As DerivedPartComponent = iPartComponent
-                        Dim iDer As DerivedPartDefinition = DerivedPartcomp.Definition
+                        Dim iDer As DerivedPartDefinition = iPartComponent.Definition
                         ' Exclusion is applied only when more than one parameter is derived.
-                        If DerivedPartcomp.Parameters.Count > 1 Then
+                        If iPartComponent.Parameters.Count > 1 Then
                             For i = 1 To iDer.Parameters.Count
                                 iDer.Parameters(i).IncludeEntity = False
                             Next
                             ' The edited definition is assigned back so the exclusions take
                             ' effect.
-                            DerivedPartcomp.Definition = iDer
+                            iPartComponent.Definition = iDer
                         End If
                     Catch ex As Exception
                     End Try
