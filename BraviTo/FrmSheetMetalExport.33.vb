@@ -124,7 +124,7 @@ Partial Public Class frmSheetMetalExport
         oOptions = IV.TransientObjects.CreateNameValueMap
 
         ' The export only runs when the translator reports save options for the opened document.
-        If STEPAddIn.HasSaveCopyAsOptions(CType(importedDoc, Inventor.Document), oSaveContext, oOptions) Then
+        If STEPAddIn.HasSaveCopyAsOptions(importedDoc, oSaveContext, oOptions) Then
             ' Set the save option to be a STEP
             Dim oResultMedium As Inventor.DataMedium
             Select Case ExportFormatSTEP
@@ -154,7 +154,7 @@ Partial Public Class frmSheetMetalExport
             ' Finally save a copy as a STEP file. Note that the active document
             ' should remain the Inventor part document and not be the newly saved
             ' STEP file. This is what SaveCopyAs does.
-            STEPAddIn.SaveCopyAs(CType(importedDoc, Inventor.Document), oSaveContext, oOptions, oResultMedium)
+            STEPAddIn.SaveCopyAs(importedDoc, oSaveContext, oOptions, oResultMedium)
             ' Passing True skips saving, so the opened document is closed without storing any
             ' changes.
             CType(importedDoc, Inventor.Document).Close(True)
