@@ -155,12 +155,10 @@ Partial Public Class frmSheetMetalExport
             ' should remain the Inventor part document and not be the newly saved
             ' STEP file. This is what SaveCopyAs does.
             STEPAddIn.SaveCopyAs(importedDoc, oSaveContext, oOptions, oResultMedium)
-            ' Passing True skips saving, so the opened document is closed without storing any
-            ' changes.
-            CType(importedDoc, Inventor.Document).Close(True)
-        Else
-            CType(importedDoc, Inventor.Document).Close(True)
         End If
+        ' Passing True skips saving, so the opened document is closed without storing any
+        ' changes.
+        CType(importedDoc, Inventor.Document).Close(True)
 
     End Sub
 

@@ -47,7 +47,6 @@ Namespace InventorEldeVo
         Private AssemblyFolder As String = My.Application.Info.DirectoryPath & "\"
 
         Private NoDocsOpen As Boolean
-        Private m_SaveDocument As Document
 
         Private PTlic As Boolean
         Private PTBlic As Boolean
@@ -298,12 +297,7 @@ Namespace InventorEldeVo
             If DocumentObject.DocumentType = DocumentTypeEnum.kPartDocumentObject Then
                 ' The subtype is read from DocumentObject, so it checks the document being saved.
                 If DocumentObject.DocumentSubType.DocumentSubTypeID = "{9C464203-9BAE-11D3-8BAD-0060B0CE6BB4}" Then
-                    m_SaveDocument = DocumentObject
-                    Try
-                        LoadSheetMetalParameters()
-                    Finally
-                        m_SaveDocument = Nothing
-                    End Try
+                    LoadSheetMetalParameters(DocumentObject)
                 End If
             End If
 
@@ -339,12 +333,10 @@ Namespace InventorEldeVo
 
         End Sub
 
-        Sub LoadSheetMetalParameters()
+        Sub LoadSheetMetalParameters(ByVal oDoc As Document)
             ' LoadFrom uses the path, unlike the byte loads in the button handlers. The type is
             ' looked up in the publish tool library under the BraviTo namespace.
             Dim sheetMetalParams As Object = Activator.CreateInstance(Reflection.Assembly.LoadFrom(BraviToExist).GetType("BraviTo.Parameters"))
-            Dim oDoc As Document = g_inventorApplication.ActiveDocument
-            If m_SaveDocument IsNot Nothing Then oDoc = m_SaveDocument
             Dim BlockModifyAsk As Boolean = False
             Dim FirstLoad As Boolean = True
             ' The arguments are positional. BlockModifyAsk False and FirstLoad True must match the
