@@ -558,14 +558,8 @@ Partial Public Class frmSheetMetalSettings
             ' rows. With no data rows the loop does not run, and the file is left empty.
             For i = 0 To (
                           DataGridView2.RowCount - 2)
-                If IsNumeric(DataGridView2.Rows(i).Cells(1).Value) Then
-                    ' Each row is written as "name;value", e.g. cells "A" and 1.5 become "A;1.5".
-                    sr.WriteLine(DataGridView2.Rows(i).Cells(0).Value & ";" & DataGridView2.Rows(i).Cells(1).Value)
-                Else
-                    MessageBox.Show("Value is not numeric." & vbCrLf & "Please enter a number.", My.Resources.AppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    ' Every value was checked before the file was opened, so this is not reached.
-                    Exit For
-                End If
+                ' Each row is written as "name;value", e.g. cells "A" and 1.5 become "A;1.5".
+                sr.WriteLine(DataGridView2.Rows(i).Cells(0).Value & ";" & DataGridView2.Rows(i).Cells(1).Value)
 
             Next
             sr.Close()
