@@ -535,6 +535,8 @@ Partial Public Class frmSheetMetalExport
                     ' succeeded. For example, "Tamp_Job.pdf" becomes "Job.pdf".
                     strFinalFileName = strFinalFileName.Remove(0, 5)
                     strFinalFileName = System.IO.Path.GetDirectoryName(mergeFile) & "\" & strFinalFileName
+                    ' The PDF of an earlier run is replaced.
+                    If System.IO.File.Exists(strFinalFileName) Then System.IO.File.Delete(strFinalFileName)
                     System.IO.File.Move(mergeFile, strFinalFileName)
                     MergeResult = "Files successfully merged."
                 Else
@@ -545,10 +547,10 @@ Partial Public Class frmSheetMetalExport
                 For Each Dateiname In PDFlist
                     Dim pdfFilesToMerge() As String = {My.Settings.PDFFrontFile, Dateiname}
                     ' The leading "~" added for front-sheet intermediates is dropped with
-                    ' Remove(0, 1). For example, "~P1.pdf" merges into "Tamp_P1.pdf", which is
-                    ' then renamed to "P1.pdf". MergeResult only reflects the last part in the
-                    ' list.
-                    Dim mergeFile As String = strNachname & "Tamp_" & System.IO.Path.GetFileNameWithoutExtension(Dateiname).Remove(0, 1) & ".pdf"
+                    ' Remove(0, 1). For example, "~P1.pdf" merges into "Tamp_P1.pdf" beside it,
+                    ' which is then renamed to "P1.pdf". MergeResult only reflects the last part
+                    ' in the list.
+                    Dim mergeFile As String = System.IO.Path.GetDirectoryName(Dateiname) & "\" & "Tamp_" & System.IO.Path.GetFileNameWithoutExtension(Dateiname).Remove(0, 1) & ".pdf"
                     If MergePdfFiles(pdfFilesToMerge, mergeFile) Then
                         If oDelMerge = True Then
                             System.IO.File.Delete(Dateiname)
@@ -556,6 +558,7 @@ Partial Public Class frmSheetMetalExport
                         Dim strFinalFileName As String = System.IO.Path.GetFileName(mergeFile)
                         strFinalFileName = strFinalFileName.Remove(0, 5)
                         strFinalFileName = System.IO.Path.GetDirectoryName(mergeFile) & "\" & strFinalFileName
+                        If System.IO.File.Exists(strFinalFileName) Then System.IO.File.Delete(strFinalFileName)
                         System.IO.File.Move(mergeFile, strFinalFileName)
                         MergeResult = "Files successfully merged."
                     Else

@@ -167,8 +167,9 @@ Partial Public Class frmSheetMetalExport
                     For Each line As String In PDFArray
 
                         Dim strData() As String = New String() {My.Settings.PDFFrontFile, line}
-                        ' Remove(0, 1) drops the "~" added when the PDF was written.
-                        Dim strFileMerged As String = oFolder & System.IO.Path.GetFileNameWithoutExtension(line).Remove(0, 1) & ".pdf"
+                        ' Remove(0, 1) drops the "~" added when the PDF was written. The merged
+                        ' file is written beside it.
+                        Dim strFileMerged As String = System.IO.Path.GetDirectoryName(line) & "\" & System.IO.Path.GetFileNameWithoutExtension(line).Remove(0, 1) & ".pdf"
                         If MergePdfFiles(strData, strFileMerged) = True Then
                             If My.Settings.PDFDeleteMerge Then System.IO.File.Delete(line)
                             ' MergeMessage only reflects the last file merged.
@@ -379,8 +380,6 @@ Partial Public Class frmSheetMetalExport
                             IV.DisplayOptions.NewWindowDisplayMode = oNewWindowDisplayMode
                             IV.SilentOperation = bSilentOperation
                         End Try
-
-                        If IV.ActiveEditDocument.FullFileName <> itm Then oDoc.Close()
 
 
                     End If

@@ -62,20 +62,26 @@ Public Class DrawingExportTests
         End Using
     End Sub
 
+    ''' <summary>The plates open in the tool, every row ticked, with the front sheet "front.pdf" merged in front and the merged files deleted.</summary>
+    Private Shared Function FrontSheetRun() As PublishToolRun
+        Dim run As PublishToolRun = Plates()
+        Dim front As String = Path.Combine(run.Folder, "front.pdf")
+        Inventor.PdfFile.Write(front, New List(Of List(Of String)) From {New List(Of String) From {"Front sheet"}})
+        run.Open()
+        run.Control(Of RadioButton)("rbnFlatPatternFolder").Checked = True
+        run.TickAll(True)
+        Settings().PDFMergeFrontSheet = True
+        Settings().PDFFrontFile = front
+        Settings().PDFDeleteMerge = True
+        Return run
+    End Function
+
     <Fact>
     Public Sub AssemblyDrawingsMergeBehindTheFrontSheetWithBookmarks()
-        Using run As PublishToolRun = Plates()
-            Dim front As String = Path.Combine(run.Folder, "front.pdf")
-            Inventor.PdfFile.Write(front, New List(Of List(Of String)) From {New List(Of String) From {"Front sheet"}})
-            run.Open()
-            run.Control(Of RadioButton)("rbnFlatPatternFolder").Checked = True
-            run.TickAll(True)
+        Using run As PublishToolRun = FrontSheetRun()
             Dim s As Object = Settings()
             s.FileNamePDF = True
             s.PDFPropertyField1 = "Stock Number"
-            s.PDFMergeFrontSheet = True
-            s.PDFFrontFile = front
-            s.PDFDeleteMerge = True
             Dim result As Tuple(Of String, Integer) = run.Form.GeneratePDF(CType(run.App.ApplicationAddIns.ItemById(PdfId), Inventor.TranslatorAddIn), 10, String.Empty, True)
             Assert.Equal("Files successfully merged.", result.Item1)
             Dim out As String = Path.Combine(run.Folder, "out")
@@ -83,7 +89,24 @@ Public Class DrawingExportTests
             Dim merged = Pdf(Path.Combine(out, "asm.pdf"))
             Assert.Equal(3, merged.Pages)
             Assert.Equal({"1. FRONT", "2. PLATE1_S-RELEASED", "3. PLATE2_S-WORK"}, merged.Bookmarks)
-            Assert.True(File.Exists(front))
+            Assert.True(File.Exists(Path.Combine(run.Folder, "front.pdf")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EachDrawingMergesBehindTheFrontSheetInItsOwnFolderOnEveryRun()
+        Using run As PublishToolRun = FrontSheetRun()
+            Dim s As Object = Settings()
+            s.FolderStructurePDF1 = True
+            s.TopFolder = "Stock number"
+            s.SubFolder = "Nothing"
+            For Each time As Integer In {1, 2}
+                Dim result As Tuple(Of String, Integer) = run.Form.GeneratePDF(CType(run.App.ApplicationAddIns.ItemById(PdfId), Inventor.TranslatorAddIn), 10, String.Empty, False)
+                Assert.Equal("Files successfully merged.", result.Item1)
+            Next
+            Dim out As String = Path.Combine(run.Folder, "out")
+            Assert.Equal({"asm.pdf", "S-Released/plate1.pdf", "S-Work/plate2.pdf"}, Directory.GetFiles(out, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(out.Length + 1)).OrderBy(Function(f) f).ToArray())
+            Assert.Equal(2, Pdf(Path.Combine(out, "S-Work", "plate2.pdf")).Pages)
         End Using
     End Sub
 
@@ -114,6 +137,29 @@ Public Class DrawingExportTests
             Dim merged = Pdf(Path.Combine(run.Folder, "out", "dwg.pdf"))
             Assert.Equal({"1. PLATE1", "2. PLATE2"}, merged.Bookmarks)
             Assert.Contains("(Released)", merged.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WorkspaceDrawingsMergeBehindTheFrontSheetEachBesideItsDrawing()
+        Using run As PublishToolRun = Plates()
+            Directory.CreateDirectory(Path.Combine(run.Folder, "dwg", "sub"))
+            For Each n As String In {"plate1", "sub/plate2"}
+                File.WriteAllText(Path.Combine(run.Folder, "dwg", n & ".idw"), File.ReadAllText(Path.Combine(run.Folder, Path.GetFileName(n) & ".idw")).Replace("file=""", "file=""" & run.Folder & "/"))
+            Next
+            run.Form = New Global.BraviTo.frmSheetMetalExport(run.App, "1011", True)
+            run.Form.Show()
+            GridWorkspace.Choose(run.Form, "dwg")
+            run.Control(Of RadioButton)("rbnFlatPatternLocation").Checked = True
+            run.TickAll(True)
+            Dim front As String = Path.Combine(run.Folder, "front.pdf")
+            Inventor.PdfFile.Write(front, New List(Of List(Of String)) From {New List(Of String) From {"Front sheet"}})
+            Settings().PDFMergeFrontSheet = True
+            Settings().PDFFrontFile = front
+            Settings().PDFDeleteMerge = True
+            PublishToolRun.Answer(Sub() run.Form.GeneratePDFfromFolder(CType(run.App.ApplicationAddIns.ItemById(PdfId), Inventor.TranslatorAddIn), String.Empty, True))
+            Dim dwg As String = Path.Combine(run.Folder, "dwg")
+            Assert.Equal({"plate1.idw", "plate1.pdf", "sub/plate2.idw", "sub/plate2.pdf"}, Directory.GetFiles(dwg, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(dwg.Length + 1)).OrderBy(Function(f) f).ToArray())
         End Using
     End Sub
 
