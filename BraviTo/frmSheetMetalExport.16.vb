@@ -120,7 +120,7 @@ Partial Public Class frmSheetMetalExport
                                             CompDef.FlatPattern.ExitEdit()
                                             oDocument.Save()
                                             If IsFlat(i, oDocument) Then
-                                                Dim sCellTag As String = DataGridView1.Item(9, 0).Tag
+                                                Dim sCellTag As String = DataGridView1.Item(9, i).Tag
                                                 If sCellTag = "100" Then
                                                     DataGridView1.Rows(i).Cells(9).Value = My.Resources.Warning.ToBitmap
                                                     DataGridView1.Rows(i).Cells(1).Value = True
@@ -267,7 +267,7 @@ Partial Public Class frmSheetMetalExport
     Function AddToVault(change As Boolean)
         Dim sPartFile As Object
         Dim oReferencedDocuments As Inventor.DocumentsEnumerator
-        oReferencedDocuments = DirectCast(IV.ActiveDocument, Inventor.AssemblyDocument).AllReferencedDocuments
+        If TypeOf IV.ActiveDocument Is Inventor.AssemblyDocument Then oReferencedDocuments = DirectCast(IV.ActiveDocument, Inventor.AssemblyDocument).AllReferencedDocuments
         Dim Vault As New ArrayList()
         Vault.Clear()
         intMaxExportCount = 0

@@ -478,8 +478,7 @@ Partial Public Class frmSheetMetalExport
                                 ' Parts without a flat pattern are handled here for every format
                                 ' except STEP. Multi-body parts, rows of the Import Parts list, and
                                 ' runs without either licence flag, are unchecked and skipped.
-                                ' Otherwise the flat pattern is created and the part is saved, and
-                                ' closed as well when working inside an assembly.
+                                ' Otherwise the flat pattern is created and the part is saved.
                                 If Not oSMdef.HasFlatPattern And Extensie <> ".stp" Then
                                     If oSMdef.HasMultipleSolidBodies = True Then
                                         DataGridView1.Rows(jRow).Cells(1).Value = False
@@ -490,15 +489,12 @@ Partial Public Class frmSheetMetalExport
                                             oDrDoc.Update2(True)
                                             oSMdef.FlatPattern.ExitEdit()
                                             oDrDoc.Save()
-                                            If PartDocInAssemblyFlag Then
-                                                oDrDoc.Close(True)
-                                            End If
 
                                             ' When IsFlat returns True the part is skipped. The
-                                            ' tag on the first row's column 9 decides whether the
-                                            ' row stays checked with a warning or is unchecked.
+                                            ' tag IsFlat left on this row's column 9 decides whether
+                                            ' the row stays checked with a warning or is unchecked.
                                             If IsFlat(jRow, oDrDoc) Then
-                                                Dim sFlatCode As String = CType(DataGridView1(9, 0).Tag, String)
+                                                Dim sFlatCode As String = CType(DataGridView1(9, jRow).Tag, String)
                                                 If sFlatCode = "100" Then
                                                     DataGridView1.Rows(jRow).Cells(9).Value = My.Resources.Warning.ToBitmap
                                                     DataGridView1.Rows(jRow).Cells(1).Value = True
@@ -656,7 +652,7 @@ Partial Public Class frmSheetMetalExport
                                 ' A file name equal to one already stored cancels the whole
                                 ' export. Files already written stay on disk and no summary is
                                 ' shown.
-                                For i = 0 To TotalNumberOfParts - 1
+                                For i = 0 To DataGridView1.RowCount - 1
                                     If strFileNamePart = strFileNameArray(i) Then
                                         MessageBox.Show(lng("Export process cancelled") & "!" & vbNewLine & lng("File names are not unique") & vbNewLine & lng("Please check file name settings"), strAppName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                                         TSProgressBar1.Value = 0

@@ -313,6 +313,22 @@ Public Class ExportTests
     End Sub
 
     <Fact>
+    Public Sub TwoTickedRowsBelowTheOthersThatGiveOneNameCancelTheExport()
+        Using d As New ExportData(extra:=2)
+            IO.File.WriteAllText(IO.Path.Combine(d.Dir, "Design Data", "Matprop", "DXFlayers.xml"), ExportData.Layers.Replace("<SheetMetalFileNaming ID="""" Value=""File Name"" Suffix=""""/>", ""))
+            Using f = d.Tool("asm.iam")
+                Dim g As DataGridView = Field(Of DataGridView)(f, "DataGridView1")
+                For Each r As DataGridViewRow In g.Rows
+                    r.Cells(1).Value = CStr(r.Cells(0).Value).StartsWith("strip")
+                Next
+                Assert.Equal({2, 3}, g.Rows.Cast(Of DataGridViewRow)().Where(Function(r) CBool(r.Cells(1).Value)).Select(Function(r) r.Index).ToArray())
+                Assert.Contains("File names are not unique", ExportData.Export(f))
+            End Using
+            Assert.Equal({"1mm.dxf"}, d.OutputFiles())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportPartsAndImportDrawingsFillTheGridFromAFolder()
         Using d As New ExportData()
             IO.File.WriteAllText(IO.Path.Combine(d.Dir, "plate.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")

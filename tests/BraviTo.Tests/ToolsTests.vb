@@ -142,15 +142,18 @@ Public Class ToolsTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub DrawingsAreCheckedInThroughTheVaultCommand()
+    ''' <summary>From the assembly, and from a part as the active document.</summary>
+    <Theory>
+    <InlineData("asm.iam")>
+    <InlineData("plate2.ipt")>
+    Public Sub DrawingsAreCheckedInThroughTheVaultCommand(document As String)
         Using run As PublishToolRun = Plates(2)
             File.WriteAllText(Path.Combine(run.Folder, "plate2.idw"), "<Drawing><Sheet name=""Sheet:1""/></Drawing>")
             run.App.DesignProjectManager.ActiveDesignProject.ProjectType = Inventor.DesignProjectTypeEnum.kVaultMode
             Dim checkedIn As New List(Of String)
             Dim cmd As Inventor.ButtonDefinition = run.App.CommandManager.ControlDefinitions.AddButtonDefinition("Check In", "VaultCheckinTop", Inventor.CommandTypesEnum.kQueryOnlyCmdType, "{test}")
             AddHandler cmd.OnExecute, Sub(ctx) checkedIn.Add(CType(run.App.ActiveDocument, Inventor.Document).FullFileName)
-            run.Open()
+            run.Open(document:=document)
             run.TickAll(True)
             run.Click("tsmAddToVault", PublishToolRun.Press("btnUpdateParameters"))
             Assert.Equal({Path.Combine(run.Folder, "plate2.idw")}, checkedIn)
