@@ -599,9 +599,9 @@ exitSub:
             My.Settings.ExportFeatureLayersByDefault = True
 
             For i As Integer = 0 To DataGridView1.RowCount - 1
+                Me.DataGridView1.Rows(i).Cells(12) = New DataGridViewDisableCheckBoxCell()
                 Me.DataGridView1.Rows(i).Cells(12).Value = True
                 Me.DataGridView1.Rows(i).Cells(12).ReadOnly = True
-                Me.DataGridView1.Rows(i).Cells(12) = New DataGridViewDisableCheckBoxCell()
             Next
         Else
             tsmiCheckFeatColumn.Checked = False

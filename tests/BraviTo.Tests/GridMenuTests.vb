@@ -152,6 +152,7 @@ Public Class GridMenuTests
                         Dim rows = g.Rows.Cast(Of DataGridViewRow)()
                         Assert.Equal(rows.Select(Function(r) CBool(r.Cells(1).Value) Xor CBool(r.Cells(11).Value)).ToArray(), rows.Select(Function(r) False).ToArray())
                         Assert.All(rows, Sub(r) Assert.IsType(Of Global.BraviTo.DataGridViewDisableCheckBoxCell)(r.Cells(12)))
+                        Assert.All(rows, Sub(r) Assert.True(CBool(r.Cells(12).Value) And r.Cells(12).ReadOnly))
                         Assert.True(CBool(Settings("ExportBendLayersByDefault")) And CBool(Settings("ExportFeatureLayersByDefault")))
                     End Using
                 End Sub)
