@@ -387,6 +387,8 @@ Partial Public Class frmSheetMetalSettings
 
         'zoeken node voor aanpassing waarin gaan schrijven (Configuraties/default)
         xmlNode = oXML.SelectSingleNode("Configurations/" & oLconf)
+        ' A file without this configuration gets an empty element for it, as a new file does.
+        If xmlNode Is Nothing Then xmlNode = oXML.DocumentElement.AppendChild(MaakConfiguratie(oXML, oLconf))
 
         'Reset update for every new action
         LayerInternName = Nothing
@@ -471,7 +473,7 @@ Partial Public Class frmSheetMetalSettings
         oXML.Load(oLayerXMLfile)
 
         'Verwijderen Bestaande elementen
-        xmlNodeList = oXML.SelectNodes("Configurations/Default/" & Location)
+        xmlNodeList = oXML.SelectNodes("Configurations/" & oLconf & "/" & Location)
         For Each xmlLayerNodeEmpty As XmlNode In xmlNodeList
             If xmlLayerNodeEmpty IsNot Nothing Then
                 xmlLayerNodeEmpty.ParentNode.RemoveChild(xmlLayerNodeEmpty)

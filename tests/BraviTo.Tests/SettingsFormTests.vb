@@ -167,6 +167,25 @@ Public Class SettingsFormTests
             layers = XElement.Load(run.DesignData("Matprop\DXFlayers.xml"))
             Assert.Equal({"RomanS"}, layers.Element("Laser").Elements("Text").Select(Function(x) x.@Font).ToArray())
             Assert.Equal({"monotxt"}, layers.Element("Default").Elements("Text").Select(Function(x) x.@Font).ToArray())
+            ' The file naming list is written anew under the chosen configuration, and the Default one stays.
+            Assert.Equal({"File Name"}, layers.Element("Laser").Elements("SheetMetalFileNaming").Select(Function(x) x.@Value).ToArray())
+            Assert.Equal({"File Name"}, layers.Element("Default").Elements("SheetMetalFileNaming").Select(Function(x) x.@Value).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ALayerFileWithoutTheConfigurationGetsItOnSave()
+        Using run As New SettingsFormRun()
+            Directory.CreateDirectory(run.DesignData("Matprop"))
+            File.WriteAllText(run.DesignData("Matprop\DXFlayers.xml"), "<?xml version=""1.0"" encoding=""UTF-8"" standalone=""yes""?><Configurations />")
+            Dim f As Form = run.Open(6)
+            Cbo(f, "cboPropertySmFileNaming").Text = "Part Number"
+            Dialogs.Field(Of Button)(f, "btnSmFileNamingLeft").PerformClick()
+            Dialogs.Field(Of Button)(f, "btnApplySettings").PerformClick()
+            f.Close()
+            Dim layers As XElement = XElement.Load(run.DesignData("Matprop\DXFlayers.xml"))
+            Assert.Equal({"Default"}, layers.Elements().Select(Function(x) x.Name.LocalName).ToArray())
+            Assert.NotEmpty(layers.Element("Default").Elements("Layer"))
         End Using
     End Sub
 
