@@ -381,14 +381,13 @@ Partial Public Class frmSheetMetalExport
             End Try
 
             For Each dwgfile As String In FindDrawingList
-                ' This is a substring test on the whole path, so the first list entry that
-                ' contains the name wins. For example, part "A1" also matches "...\BA1.idw".
-                If dwgfile.Contains(oPartName & ".idw") Then
+                ' The file name must equal the part name. The first .idw wins, and a .dwg is
+                ' kept only while no .idw is found.
+                If Path.GetFileName(dwgfile) = oPartName & ".idw" Then
                     oFoundBestandsnaam = dwgfile
                     Exit For
-                ElseIf dwgfile.Contains(oPartName & ".dwg") Then
+                ElseIf Path.GetFileName(dwgfile) = oPartName & ".dwg" AndAlso oFoundBestandsnaam Is Nothing Then
                     oFoundBestandsnaam = dwgfile
-                    Exit For
                 End If
             Next
         Else
@@ -447,8 +446,8 @@ Partial Public Class frmSheetMetalExport
                 FindDrawingList.Add(aFiled.FullName)
             End If
         Next
-        ' The .dwg files are added before the .idw files, so FindDrawingFile meets a matching .dwg
-        ' first and returns it even when an .idw of the same name exists.
+        ' The .dwg files are added before the .idw files. FindDrawingFile still returns an .idw of
+        ' the same name when one exists.
         For Each aFiled In di.GetFiles("*.idw", SearchOption.AllDirectories)
             If aFiled.FullName.Contains("OldVersions") Then Continue For
             FindDrawingList.Add(aFiled.FullName)

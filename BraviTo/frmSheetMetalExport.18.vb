@@ -201,18 +201,16 @@ Partial Public Class frmSheetMetalExport
         Dim f2 As New frmPDFlist(bSheetMetalLic, myListType)
         If f2.ShowDialog = Windows.Forms.DialogResult.OK Then
             Try
-                ' If this conversion or ChangeThumbnails throws, the catch still runs the export,
-                ' just without the thumbnail change. An exception from the export inside the try
-                ' makes it run a second time from the catch.
+                ' If this conversion or ChangeThumbnails throws, the export below still runs,
+                ' just without the thumbnail change.
                 Dim tempInt As Integer = CInt(f2.txtDisplayMode.Text)
                 If f2.chkChangeThumbs.Checked Then
                     ChangeThumbnails(tempInt)
                 End If
 
-                ExportPartsListPDF(myListType, Nothing)
             Catch ex As Exception
-                ExportPartsListPDF(myListType, Nothing)
             End Try
+            ExportPartsListPDF(myListType, Nothing)
             lblProgressExport.Text = "Task finished"
             MessageBox.Show("Finished!" & vbCrLf & oDoc.DisplayName & " successful created ", strAppName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             btnOpenFlatPatternFolder.Enabled = True

@@ -283,9 +283,13 @@ Partial Public Class frmSheetMetalExport
                 oOccDerivedIPT = Nothing
                 oOccDerivedIAM = Nothing
                 Dim sFilePath1 As String = IO.Path.GetDirectoryName(vBody) & "\" & IO.Path.GetFileNameWithoutExtension(vBody) & ".iam"
-                ' Returns Nothing when saving a new assembly fails, and the matching below then
-                ' has no file name to compare.
+                ' Returns Nothing when saving a new assembly fails, and this part is then left
+                ' as it is.
                 Dim oSubAssyDoc As AssemblyDocument = CreateSubAssembly(sFilePath1, Nothing)
+                If oSubAssyDoc Is Nothing Then
+                    IV.SilentOperation = bSilentOperation
+                    Continue For
+                End If
 
                 Dim oOcc2 As ComponentOccurrence
 
@@ -458,14 +462,17 @@ Partial Public Class frmSheetMetalExport
                         MessageBox.Show("Materiaal bestaat niet." & vbCrLf & "Maak deze eerst aan in: " & sMaterialString, sMaterialPart)
                     End Try
 
-                    Dim oNewAsset As Asset
-                    Try
-                        ' A failed copy is taken to mean the material is already in the document.
-                        oNewAsset = oAssetMat.CopyTo(oDocPart)
-                    Catch
-                        'Material is already in the list.
-                        oNewAsset = oDocPart.Assets.Item(sMaterialPart)
-                    End Try
+                    Dim oNewAsset As Asset = Nothing
+                    ' A material missing from the library leaves the part without one.
+                    If oAssetMat IsNot Nothing Then
+                        Try
+                            ' A failed copy is taken to mean the material is already in the document.
+                            oNewAsset = oAssetMat.CopyTo(oDocPart)
+                        Catch
+                            'Material is already in the list.
+                            oNewAsset = oDocPart.Assets.Item(sMaterialPart)
+                        End Try
+                    End If
 
                     If oNewAsset IsNot Nothing Then oDocPart.ActiveMaterial = oNewAsset
 
@@ -529,6 +536,7 @@ Partial Public Class frmSheetMetalExport
             Try
                 oSubAssyDoc.SaveAs(sFilePath1, False)
             Catch ex As Exception
+                oSubAssyDoc.Close(True)
                 Return Nothing
             End Try
 
