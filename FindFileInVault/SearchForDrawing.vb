@@ -42,6 +42,7 @@ Public Module SearchForDrawing
         Else
             mConn = VaultConnection(oDialogSupress, WelkeHandler)
         End If
+        If mConn Is Nothing Then Return Nothing
         Dim VaultWorkingFolder As String = mConn.WebServiceManager.DocumentService.GetRequiredWorkingFolderLocation
         Dim myVaultFile As FileIteration
         Dim extension As String = Path.GetExtension(VaultFileName)
@@ -86,8 +87,8 @@ Public Module SearchForDrawing
                     undoCheckOut(mConn, myVaultFile)
             End Select
         Catch ex As Exception
-            ' Any failure, including a path not found, returns Nothing. The connection and
-            ' working-folder calls above run outside this Try.
+            ' Any failure, including a path not found, returns Nothing. The working-folder call
+            ' above runs outside this Try.
             Return Nothing
         End Try
 
@@ -102,6 +103,7 @@ Public Module SearchForDrawing
         Else
             mConn = VaultConnection(False, WelkeHandler)
         End If
+        If mConn Is Nothing Then Return Nothing
         Dim VaultWorkingFolder As String = mConn.WebServiceManager.DocumentService.GetRequiredWorkingFolderLocation
         Dim myVaultFile As FileIteration
         Try
@@ -394,9 +396,8 @@ Public Module SearchForDrawing
         If vaultFolder Is Nothing Then
             Dim newName = tempVaultFolderName.Substring(0, tempVaultFolderName.LastIndexOf("/"))
             vaultFolder = connection.WebServiceManager.DocumentService.GetFolderByPath(newName)
-            ' The new folder always gets this fixed name, so the lookup that follows finds it only
-            ' when the missing folder's last path segment is that same name.
-            connection.WebServiceManager.DocumentService.AddFolder("Eldevo", vaultFolder.Id, True)
+            ' The new folder gets the missing folder's last path segment as its name.
+            connection.WebServiceManager.DocumentService.AddFolder(tempVaultFolderName.Substring(tempVaultFolderName.LastIndexOf("/") + 1), vaultFolder.Id, True)
             vaultFolder = connection.WebServiceManager.DocumentService.GetFolderByPath(tempVaultFolderName)
         End If
         ' Wraps the web-service folder in a framework Folder, which AddFile needs.

@@ -107,6 +107,14 @@ Public Class VaultFileTests
     End Sub
 
     <Fact>
+    Public Sub UploadIntoAFolderNotYetInTheVaultMakesThatFolder()
+        Directory.CreateDirectory(Path.Combine(Work, "Parts", "Brackets"))
+        IO.File.WriteAllText(Path.Combine(Work, "Parts", "Brackets", "B1.ipt"), "b1")
+        Assert.Equal(Path.Combine(Work, "Parts", "Brackets", "B1.ipt"), SearchForDrawing.CheckIfFileExistInVault(Path.Combine(Work, "Parts", "Brackets", "B1.ipt"), 4, True, False, True))
+        Assert.Equal(1, Conn.WebServiceManager.DocumentService.FindLatestFilesByPaths({"$/Parts/Brackets/B1.ipt"})(0).VerNum)
+    End Sub
+
+    <Fact>
     Public Sub UndoCheckOutReleasesTheFileAndRestoresTheCopy()
         Seed("Undo.ipt", "v1")
         SearchForDrawing.CheckIfFileExistInVault(Local("Undo.ipt"), 1, True, False, True)
@@ -215,5 +223,16 @@ Public Class VaultFileTests
     Public Sub AFileNotInTheVaultIsReportedAndGivesNothing()
         Assert.Equal("IsNotInVault", SearchForDrawing.CheckFileLifeCycleState(Local("Nope.ipt"), 0, False, True))
         Assert.Null(SearchForDrawing.CheckIfFileExistInVault(Local("Nope.ipt"), 0, True, False, True))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutSignInTheFileFunctionsGiveNothing()
+        Seed("Out.ipt", "v1")
+        EdmSecurity.Instance.SignOut()
+        Try
+            Assert.Null(SearchForDrawing.CheckIfFileExistInVault(Local("Out.ipt"), 0, True, False))
+        Finally
+            EdmSecurity.Instance.SignIn(Conn)
+        End Try
     End Sub
 End Class
