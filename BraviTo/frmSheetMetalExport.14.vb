@@ -330,15 +330,16 @@ Partial Public Class frmSheetMetalExport
         Return lines
     End Function
     ''' <summary>
-    '''  FindFlatPatternThreadHoles creates a list with the radius of each threaded hole
+    '''  FindFlatPatternThreadHoles creates a list with the radius and position of each threaded hole
     ''' </summary>
     ''' <param name="oFlatPattern"></param>
     ''' <param name="dimFactor"></param>
     ''' <returns></returns>
     Function FindFlatPatternThreadHoles(ByVal oFlatPattern As FlatPattern, ByVal dimFactor As Double) As ArrayList
         ' Returns one entry per ThreadInfo on each threaded cylinder face of the first surface
-        ' body. The entry is the radius times dimFactor, stored as a string. Cone faces add
-        ' nothing, and a face with several ThreadInfos adds several entries.
+        ' body. The entry is "radius;x;y", each times dimFactor, the position measured from the
+        ' flat's lower corner as in the exported file. Cone faces add nothing, and a face with
+        ' several ThreadInfos adds several entries.
         Dim FlatPatternThreadHolesList As New ArrayList
         Dim flatrange As Box = oFlatPattern.Body.RangeBox
         Dim oFace As Face
@@ -365,7 +366,7 @@ Partial Public Class frmSheetMetalExport
                         Dim offsetY As Double = Math.Abs(flatrange.MinPoint.Y) * dimFactor
                         Dim holePosY As Double = Math.Round(holeY + offsetY, 5)
                         Dim tRadius As String = oHole.Radius * dimFactor   'mm
-                        FlatPatternThreadHolesList.Add(tRadius)
+                        FlatPatternThreadHolesList.Add(tRadius & ";" & holePosX & ";" & holePosY)
                     ElseIf oFace.SurfaceType = SurfaceTypeEnum.kConeSurface Then
                         Dim oCountersink As Cone = oFace.Geometry
                     End If

@@ -166,8 +166,9 @@ Partial Public Class frmSheetMetalExport
         Return lines
     End Function
     ''' <summary>
-    ''' True only when FlatPatternHolesList holds an entry equal to dcircel; otherwise the function
-    ''' ends without Return and yields False, the Boolean default.
+    ''' True only when FlatPatternHolesList holds the entry of dcircel at this position, rounded to
+    ''' five decimals; otherwise the function ends without Return and yields False, the Boolean
+    ''' default.
     ''' </summary>
     Public Function IsHoleThreaded(ByVal oPosX As String, ByVal oPosY As String, ByVal dcircel As String, ByVal FlatPatternHolesList As ArrayList) As Boolean
         Dim oChkPosX As Double = 0
@@ -177,7 +178,7 @@ Partial Public Class frmSheetMetalExport
         Double.TryParse(Replace(Replace(oPosY, ".", sep), ",", sep), oChkPosY)
         oChkPosY = Math.Round(oChkPosY, 5)
 
-        If FlatPatternHolesList.Contains(dcircel) Then Return True
+        If FlatPatternHolesList.Contains(dcircel & ";" & oChkPosX & ";" & oChkPosY) Then Return True
     End Function
     ''' <summary>
     ''' Counts digits after the dot in the invariant text, e.g. 2.125 gives 3 and 4 gives 0. A value

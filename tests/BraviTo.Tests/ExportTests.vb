@@ -58,13 +58,17 @@ Public Class ExportTests
             d.SetSetting("HolesCreateMarker", True)
             d.SetSetting("HolesMarkerCross", False)
             d.SetSetting("HolesPercentage", 100)
+            ' A threaded hole of the same size elsewhere keeps its own settings, which leave it as it is.
+            Dim plate As String = IO.Path.Combine(d.Dir, "plate.ipt")
+            IO.File.WriteAllText(plate, IO.File.ReadAllText(plate).Replace("<Hole diameter=""1""", "<Hole diameter=""0.2"" x=""8"" y=""3"" threaded=""true""/><Hole diameter=""1"""))
             Using f = d.Tool("asm.iam")
                 ExportData.TickAll(f)
                 ExportData.Export(f)
             End Using
             Dim circles = Entities(d.Dxf("plate_3mm.dxf")).Where(Function(e) e(0) = "0 CIRCLE").ToList()
-            Assert.Equal(2, circles.Count)
+            Assert.Equal(3, circles.Count)
             Assert.Contains(circles, Function(e) e.Contains("8 MARK") AndAlso e.Contains("40 0.025") AndAlso e.Contains("10 30"))
+            Assert.Contains(circles, Function(e) e.Contains("8 INNER") AndAlso e.Contains("40 1") AndAlso e.Contains("10 80"))
             Assert.Contains(circles, Function(e) e.Contains("8 INNER") AndAlso e.Contains("40 5"))
         End Using
     End Sub
