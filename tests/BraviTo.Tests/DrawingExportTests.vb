@@ -62,17 +62,22 @@ Public Class DrawingExportTests
         End Using
     End Sub
 
-    ''' <summary>The plates open in the tool, every row ticked, with the front sheet "front.pdf" merged in front and the merged files deleted.</summary>
-    Private Shared Function FrontSheetRun() As PublishToolRun
-        Dim run As PublishToolRun = Plates()
+    ''' <summary>The front sheet "front.pdf" of the run's folder, merged in front of the PDFs, which are then deleted.</summary>
+    Private Shared Sub FrontSheet(run As PublishToolRun)
         Dim front As String = Path.Combine(run.Folder, "front.pdf")
         Inventor.PdfFile.Write(front, New List(Of List(Of String)) From {New List(Of String) From {"Front sheet"}})
-        run.Open()
-        run.Control(Of RadioButton)("rbnFlatPatternFolder").Checked = True
-        run.TickAll(True)
         Settings().PDFMergeFrontSheet = True
         Settings().PDFFrontFile = front
         Settings().PDFDeleteMerge = True
+    End Sub
+
+    ''' <summary>The plates open in the tool, every row ticked, exporting to "out" with the front sheet.</summary>
+    Private Shared Function FrontSheetRun() As PublishToolRun
+        Dim run As PublishToolRun = Plates()
+        run.Open()
+        run.Control(Of RadioButton)("rbnFlatPatternFolder").Checked = True
+        run.TickAll(True)
+        FrontSheet(run)
         Return run
     End Function
 
@@ -110,11 +115,12 @@ Public Class DrawingExportTests
         End Using
     End Sub
 
-    ''' <summary>The publish tool with no document open, on the drawings of the workspace's folder "dwg".</summary>
-    Private Shared Sub NoDocument(run As PublishToolRun)
-        Directory.CreateDirectory(Path.Combine(run.Folder, "dwg"))
-        For Each n As String In {"plate1", "plate2"}
-            File.WriteAllText(Path.Combine(run.Folder, "dwg", n & ".idw"), File.ReadAllText(Path.Combine(run.Folder, n & ".idw")).Replace("file=""", "file=""" & run.Folder & "/"))
+    ''' <summary>The publish tool with no document open, on the drawings of the workspace's folder "dwg" (plate1 and plate2, or where given).</summary>
+    Private Shared Sub NoDocument(run As PublishToolRun, Optional drawings As String() = Nothing)
+        For Each n As String In If(drawings, {"plate1", "plate2"})
+            Dim target As String = Path.Combine(run.Folder, "dwg", n & ".idw")
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            File.WriteAllText(target, File.ReadAllText(Path.Combine(run.Folder, Path.GetFileName(n) & ".idw")).Replace("file=""", "file=""" & run.Folder & "/"))
         Next
         run.Form = New Global.BraviTo.frmSheetMetalExport(run.App, "1011", True)
         run.Form.Show()
@@ -143,20 +149,9 @@ Public Class DrawingExportTests
     <Fact>
     Public Sub WorkspaceDrawingsMergeBehindTheFrontSheetEachBesideItsDrawing()
         Using run As PublishToolRun = Plates()
-            Directory.CreateDirectory(Path.Combine(run.Folder, "dwg", "sub"))
-            For Each n As String In {"plate1", "sub/plate2"}
-                File.WriteAllText(Path.Combine(run.Folder, "dwg", n & ".idw"), File.ReadAllText(Path.Combine(run.Folder, Path.GetFileName(n) & ".idw")).Replace("file=""", "file=""" & run.Folder & "/"))
-            Next
-            run.Form = New Global.BraviTo.frmSheetMetalExport(run.App, "1011", True)
-            run.Form.Show()
-            GridWorkspace.Choose(run.Form, "dwg")
+            NoDocument(run, {"plate1", "sub/plate2"})
             run.Control(Of RadioButton)("rbnFlatPatternLocation").Checked = True
-            run.TickAll(True)
-            Dim front As String = Path.Combine(run.Folder, "front.pdf")
-            Inventor.PdfFile.Write(front, New List(Of List(Of String)) From {New List(Of String) From {"Front sheet"}})
-            Settings().PDFMergeFrontSheet = True
-            Settings().PDFFrontFile = front
-            Settings().PDFDeleteMerge = True
+            FrontSheet(run)
             PublishToolRun.Answer(Sub() run.Form.GeneratePDFfromFolder(CType(run.App.ApplicationAddIns.ItemById(PdfId), Inventor.TranslatorAddIn), String.Empty, True))
             Dim dwg As String = Path.Combine(run.Folder, "dwg")
             Assert.Equal({"plate1.idw", "plate1.pdf", "sub/plate2.idw", "sub/plate2.pdf"}, Directory.GetFiles(dwg, "*", SearchOption.AllDirectories).Select(Function(f) f.Substring(dwg.Length + 1)).OrderBy(Function(f) f).ToArray())
